@@ -1,0 +1,1023 @@
+Option Explicit On
+Imports CodeBase.GlobalMod
+Imports System.Runtime.InteropServices
+Partial Module ASMEMod97
+
+#Region "Variable Declaration"
+
+
+    'These are the 9 independent variables that we will use to define the coefficients for each constant value in the backward equations for table 5 
+
+    'critical values added to reduce computation times
+    ''' <summary>
+    ''' Vc (about 0.0031056) splits liquid from vapor volumes in CheckSaturatedPropertyLimits, as Hc
+    ''' and Sc split enthalpy and entropy.
+    ''' </summary>
+    Private Const Vc As Double = 1 / 322
+
+    Private Const Tmax As Double = 1073.15
+    Private Const T5max As Double = 2273.15
+    Private Const T23max As Double = 863.15
+
+    Private Const Pmin As Double = 0.0006112
+
+    Private Const HvMax As Double = 2803.3
+    Private Const HfMin As Double = -42 / 1000
+
+    Private Const SvMax As Double = 9.1558
+    Private Const Sfmin As Double = -2 / 10000
+
+    Private Const VvMax As Double = 206.14
+    Private Const VfMin As Double = 0.0010002
+
+#End Region
+
+    ''' <summary>
+    ''' Reducing values for the backward equations. Each one divides h or s before the coefficient
+    ''' sums; PStar3_BWHS3a and PStar3_BWHS3b instead multiply or divide the finished sum.
+    ''' </summary>
+    Private Const HStar1_BWHS As Double = 3400
+    Private Const HStar2_BWHS2a As Double = 4200
+    Private Const SStar2_BWHS2a As Double = 12
+    Private Const HStar2_BWHS2b As Double = 4100
+    Private Const HStar2_BWHS2c As Double = 3500
+    Private Const PStar3_BWHS3a As Double = 99
+
+#Region "Table 5-4 Temperature given Pressure and Property, All calculations are in Si Units at the end, MPa for Pressure and kJ/kgC for property"
+
+    ''' <summary>
+    ''' Returns the temperature in K from p and h (Property2 = 3) or from p and s (Property2 = 6),
+    ''' for regions 1, 2 and 3. Any other property code, region or subregion falls through every
+    ''' Select and returns 0, so 0 means no result.
+    ''' </summary>
+    Private Function GetTasmeFromBackwardEquations(ByVal Pressure As Double, ByVal Property2 As Integer, ByVal Property2Value As Double, ByVal Region As Integer) As Double
+        'all input variables should be in SI Units, and Pressure should be in MPa
+        'this function can calculate Temperature only, so it will be used ONLY to get the temperature and ONLY THEN go on to get other properties
+        'Input: Pressure(MPa) Property2 Property2Value Output:Temperature(K)
+        Dim i As Integer
+        Dim SubRegion As Integer
+        Dim BackwardEqResult As Double
+
+        ' With EXE_Mode set, a runtime error skips to the next statement, and the function returns
+        ' whatever BackwardEqResult holds at that point. Without EXE_Mode the error goes to the
+        ' caller.
+        If EXE_Mode Then On Error Resume Next
+
+        Select Case Property2
+            Case 3
+                Select Case Region
+                    Case 1
+                        ' Region 1 has no subregion, so SubRegion is still 0 when it is passed to
+                        ' the setter.
+                        Call SetTemperatureBackwardEquationConstantValues(Region, Property2, SubRegion)
+                        'set backward equation constant values
+                        BackwardEqResult = 0
+                        For i = 1 To NumBackwardEqConstantValues
+                            ' Worked reduction: p = 1 MPa and h = 500 kJ/kg give a pressure term
+                            ' of 1 and an enthalpy term of 500/2500 + 1 = 1.2. The sum is the
+                            ' temperature in K as it stands.
+                            BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / 1) ^ (CapI_bw(i)) * (Property2Value / 2500 + 1) ^ (CapJ_bw(i))
+                        Next i
+                        BackwardEqResult = 1 * BackwardEqResult
+                    Case 2
+                        ' The subregion has to be found before the setter call, because it picks
+                        ' which coefficient set is loaded. The 1 marks the first value as a
+                        ' pressure, matching the type codes in CheckSaturatedPropertyLimits.
+                        SubRegion = GetSubRegion97(Region, 1, Pressure, Property2, Property2Value)
+                        Call SetTemperatureBackwardEquationConstantValues(Region, Property2, SubRegion)
+                        Select Case SubRegion
+                            Case 1
+                                'set backward equation constant values
+                                BackwardEqResult = 0
+                                For i = 1 To NumBackwardEqConstantValues
+                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / 1) ^ (CapI_bw(i)) * (Property2Value / 2000 - 2.1) ^ (CapJ_bw(i))
+                                Next i
+                                BackwardEqResult = 1 * BackwardEqResult
+                            Case 2
+                                'set backward equation constant values
+                                BackwardEqResult = 0
+                                For i = 1 To NumBackwardEqConstantValues
+                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / 1 - 2) ^ (CapI_bw(i)) * (Property2Value / 2000 - 2.6) ^ (CapJ_bw(i))
+                                Next i
+                                BackwardEqResult = 1 * BackwardEqResult
+                            Case 3
+                                'set backward equation constant values
+                                BackwardEqResult = 0
+                                For i = 1 To NumBackwardEqConstantValues
+                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / 1 + 25) ^ (CapI_bw(i)) * (Property2Value / 2000 - 1.8) ^ (CapJ_bw(i))
+                                Next i
+                                BackwardEqResult = 1 * BackwardEqResult
+                        End Select
+                    Case 3
+                        SubRegion = GetSubRegion97(Region, 1, Pressure, Property2, Property2Value)
+                        Call SetTemperatureBackwardEquationConstantValues(Region, Property2, SubRegion)
+                        Select Case SubRegion
+                            Case 4
+                                'set backward equation constant values
+                                BackwardEqResult = 0
+                                For i = 1 To NumBackwardEqConstantValues
+                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / 100 + 0.24) ^ (CapI_bw(i)) * (Property2Value / 2300 - 0.615) ^ (CapJ_bw(i))
+                                Next i
+                                ' Region 3 sums are scaled to K, by 760 in subregion 4 and by 860
+                                ' in subregion 5.
+                                BackwardEqResult = 760 * BackwardEqResult
+                            Case 5
+                                'set backward equation constant values
+                                BackwardEqResult = 0
+                                For i = 1 To NumBackwardEqConstantValues
+                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / 100 + 0.298) ^ (CapI_bw(i)) * (Property2Value / 2800 - 0.72) ^ (CapJ_bw(i))
+                                Next i
+                                BackwardEqResult = 860 * BackwardEqResult
+                        End Select
+                End Select
+            Case 6
+                Select Case Region
+                    Case 1
+                        Call SetTemperatureBackwardEquationConstantValues(Region, Property2, SubRegion)
+                        'set backward equation constant values
+                        BackwardEqResult = 0
+                        For i = 1 To NumBackwardEqConstantValues
+                            BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / 1) ^ (CapI_bw(i)) * (Property2Value / 1 + 2) ^ (CapJ_bw(i))
+                        Next i
+                        BackwardEqResult = 1 * BackwardEqResult
+                    Case 2
+                        SubRegion = GetSubRegion97(Region, 1, Pressure, Property2, Property2Value)
+                        Call SetTemperatureBackwardEquationConstantValues(Region, Property2, SubRegion)
+                        Select Case SubRegion
+                            Case 1
+                                'set backward equation constant values
+                                BackwardEqResult = 0
+                                For i = 1 To NumBackwardEqConstantValues
+                                    ' This is the one sum whose pressure exponents are read as
+                                    ' Doubles from CapIreal_bw; CapI_bw is not used here.
+                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / 1) ^ (CapIreal_bw(i)) * (Property2Value / 2 - 2) ^ (CapJ_bw(i))
+                                Next i
+                                BackwardEqResult = 1 * BackwardEqResult
+                            Case 2
+                                'set backward equation constant values
+                                BackwardEqResult = 0
+                                For i = 1 To NumBackwardEqConstantValues
+                                    ' P5max enters here only as the number 10. The term is 10
+                                    ' minus s/0.7853, so changing P5max would also change this
+                                    ' equation. Example: s = 6 gives 10 - 7.6404 = 2.3596.
+                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / 1) ^ (CapI_bw(i)) * (P5max - Property2Value / (SStar2_BWPS2b)) ^ (CapJ_bw(i))
+                                Next i
+                                BackwardEqResult = 1 * BackwardEqResult
+                            Case 3
+                                'set backward equation constant values
+                                BackwardEqResult = 0
+                                For i = 1 To NumBackwardEqConstantValues
+                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / 1) ^ (CapI_bw(i)) * (2 - Property2Value / (SStar2_BWPS2c)) ^ (CapJ_bw(i))
+                                Next i
+                                BackwardEqResult = 1 * BackwardEqResult
+                            Case Else
+                        End Select
+                    Case 3
+                        SubRegion = GetSubRegion97(Region, 1, Pressure, Property2, Property2Value)
+                        Call SetTemperatureBackwardEquationConstantValues(Region, Property2, SubRegion)
+                        Select Case SubRegion
+                            Case 4
+                                'set backward equation constant values
+                                BackwardEqResult = 0
+                                For i = 1 To NumBackwardEqConstantValues
+                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / 100 + 0.24) ^ (CapI_bw(i)) * (Property2Value / 4.4 - 0.703) ^ (CapJ_bw(i))
+                                Next i
+                                BackwardEqResult = 760 * BackwardEqResult
+                            Case 5
+                                'set backward equation constant values
+                                BackwardEqResult = 0
+                                For i = 1 To NumBackwardEqConstantValues
+                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / 100 + 0.76) ^ (CapI_bw(i)) * (Property2Value / 5.3 - 0.818) ^ (CapJ_bw(i))
+                                Next i
+                                BackwardEqResult = 860 * BackwardEqResult
+                            Case Else
+                        End Select
+                    Case Else
+                End Select
+
+        End Select
+
+
+        Return BackwardEqResult
+
+    End Function
+
+#End Region
+
+#Region "Tables 6-4 and 7-4 Pressure Given Enthalpy and Entropy"
+
+    ''' <summary>
+    ''' Returns the pressure in MPa from h and s for regions 1, 2 and 3. Any other region or
+    ''' subregion returns 0. The subregion is found with type codes 3 (enthalpy) and 6 (entropy).
+    ''' </summary>
+    Private Function GetPasmeFromBackwardEquations(ByVal Enthalpy As Double, ByVal Entropy As Double, ByVal Region As Integer) As Double
+        'all input variables should be in SI Units, and Pressure should be in MPa
+        Dim i As Integer
+        Dim SubRegion As Integer
+        Dim BackwardEqResult As Double
+
+        If EXE_Mode Then On Error Resume Next
+
+
+        Select Case Region
+            Case 1
+                Call SetPressureBackwardEquationConstantValues(Region, 0)
+                BackwardEqResult = 0
+                For i = 1 To NumBackwardEqConstantValues
+                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Enthalpy / HStar1_BWHS + 0.05) ^ (CapI_bw(i)) * (Entropy / SStar1_BWHS + 0.05) ^ (CapJ_bw(i))
+                Next i
+                ' Region 1 scales the sum by 100 to give MPa.
+                BackwardEqResult = 100 * BackwardEqResult
+
+            Case 2
+                SubRegion = GetSubRegion97(Region, 3, Enthalpy, 6, Entropy)
+                Call SetPressureBackwardEquationConstantValues(Region, SubRegion)
+                Select Case SubRegion
+                    Case 1
+                        'set backward equation constant values
+                        BackwardEqResult = 0
+                        For i = 1 To NumBackwardEqConstantValues
+                            BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Enthalpy / HStar2_BWHS2a - 0.5) ^ (CapI_bw(i)) * (Entropy / SStar2_BWHS2a - 1.2) ^ (CapJ_bw(i))
+                        Next i
+                        ' In region 2 the sum is raised to the fourth power, so its sign is lost.
+                        ' A sum of -0.5 and a sum of 0.5 both give 4 × 0.0625 = 0.25 MPa.
+                        ' Subregion 1 scales by 4, the other two by 100.
+                        BackwardEqResult = 4 * (BackwardEqResult) ^ 4
+                    Case 2
+                        'set backward equation constant values
+                        BackwardEqResult = 0
+                        For i = 1 To NumBackwardEqConstantValues
+                            BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Enthalpy / HStar2_BWHS2b - 0.6) ^ (CapI_bw(i)) * (Entropy / SStar2_BWHS2b - 1.01) ^ (CapJ_bw(i))
+                        Next i
+                        BackwardEqResult = 100 * (BackwardEqResult) ^ 4
+                    Case 3
+                        'set backward equation constant values
+                        BackwardEqResult = 0
+                        For i = 1 To NumBackwardEqConstantValues
+                            BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Enthalpy / HStar2_BWHS2c - 0.7) ^ (CapI_bw(i)) * (Entropy / SStar2_BWHS2c - 1.1) ^ (CapJ_bw(i))
+                        Next i
+                        BackwardEqResult = 100 * (BackwardEqResult) ^ 4
+                End Select
+            Case 3
+                SubRegion = GetSubRegion97(Region, 3, Enthalpy, 6, Entropy)
+                Call SetPressureBackwardEquationConstantValues(Region, SubRegion)
+                Select Case SubRegion
+                    Case 4
+                        'set backward equation constant values
+                        BackwardEqResult = 0
+                        For i = 1 To NumBackwardEqConstantValues
+                            BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Enthalpy / 2300 - 1.01) ^ (CapI_bw(i)) * (Entropy / 4.4 - 0.75) ^ (CapJ_bw(i))
+                        Next i
+                        BackwardEqResult = PStar3_BWHS3a * BackwardEqResult
+                    Case 5
+                        'set backward equation constant values
+                        BackwardEqResult = 0
+                        For i = 1 To NumBackwardEqConstantValues
+                            BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Enthalpy / 2800 - 0.681) ^ (CapI_bw(i)) * (Entropy / 5.3 - 0.792) ^ (CapJ_bw(i))
+                        Next i
+                        ' Subregion 5 divides instead of multiplying, so p = 16.6 / sum. A sum of
+                        ' exactly 0 gives a Double infinity rather than an exception.
+                        BackwardEqResult = PStar3_BWHS3b / BackwardEqResult
+                    Case Else
+                End Select
+            Case Else
+        End Select
+
+        Return BackwardEqResult
+
+    End Function
+
+#End Region
+
+#Region "Check Saturated Property Limits"
+
+    ''' <summary>
+    ''' Returns True when the value lies outside the saturation range for its property type, and
+    ''' sets ErrorNumber: 9200 pressure, 9210 temperature, 9220 enthalpy, 9230 specific volume, 9240
+    ''' density, 9250 entropy. ErrorFlag is left alone. stateSaturation 0 checks the liquid side and
+    ''' 1 the vapor side. Any other value, or a type not listed, checks nothing and returns False.
+    ''' </summary>
+    Private Function CheckSaturatedPropertyLimits(ByVal PropertyType As Integer, ByVal PropertyValueIn As Double, ByVal stateSaturation As Integer)
+        If EXE_Mode Then On Error Resume Next
+
+        CheckSaturatedPropertyLimits = False
+
+        Dim PropertyValueIn2 As Double : PropertyValueIn2 = PropertyValueIn
+
+        Select Case PropertyType
+            Case 1 'Pressure
+                If PropertyValueIn2 < Pmin Or PropertyValueIn2 > Pc Then
+                    CheckSaturatedPropertyLimits = True : ErrorNumber = 9200
+                End If
+            Case 2 'Temperature
+                If PropertyValueIn2 < Tmin Or PropertyValueIn2 > Tc Then
+                    CheckSaturatedPropertyLimits = True : ErrorNumber = 9210
+                End If
+            Case 3 'Enthalpy
+                Select Case stateSaturation
+                    Case 0 'Liquid
+                        ' Hc splits the two sides: liquid runs from HfMin up to Hc, vapor from Hc
+                        ' up to HvMax, and Hc itself passes on both.
+                        If PropertyValueIn2 < HfMin Or PropertyValueIn2 > Hc Then
+                            CheckSaturatedPropertyLimits = True : ErrorNumber = 9220
+                        End If
+                    Case 1 'Vapor
+                        If PropertyValueIn2 < Hc Or PropertyValueIn2 > HvMax Then
+                            CheckSaturatedPropertyLimits = True : ErrorNumber = 9220
+                        End If
+                End Select
+            Case 4, 5 'Density or nu
+                ' Density is turned into specific volume so that both types share the Vc split.
+                ' Example: density 500 gives 0.002, which lies inside VfMin to Vc (about
+                ' 0.0031056) on the liquid side. A density of 0 gives infinity and fails both
+                ' sides.
+                If PropertyType = 4 Then PropertyValueIn2 = 1 / PropertyValueIn2
+                Select Case stateSaturation
+                    Case 0 'Liquid
+                        If PropertyValueIn2 < VfMin Or PropertyValueIn2 > Vc Then
+                            CheckSaturatedPropertyLimits = True
+                            If PropertyType = 5 Then ErrorNumber = 9230 Else ErrorNumber = 9240
+                        End If
+                    Case 1 'Vapor
+                        If PropertyValueIn2 < Vc Or PropertyValueIn2 > VvMax Then
+                            CheckSaturatedPropertyLimits = True
+                            If PropertyType = 5 Then ErrorNumber = 9230 Else ErrorNumber = 9240
+                        End If
+                End Select
+            Case 6 'Entropy
+                Select Case stateSaturation
+                    Case 0 'Liquid
+                        If PropertyValueIn2 < Sfmin Or PropertyValueIn2 > Sc Then
+                            CheckSaturatedPropertyLimits = True : ErrorNumber = 9250
+                        End If
+                    Case 1 'Vapor
+                        If PropertyValueIn2 < Sc Or PropertyValueIn2 > SvMax Then
+                            CheckSaturatedPropertyLimits = True : ErrorNumber = 9250
+                        End If
+                End Select
+        End Select
+
+    End Function
+
+#End Region
+
+#Region " Table 2-3, Get Region From Pressure and Property "
+    ''' <summary>
+    ''' Returns the region (1 to 5) of a point, given pressure in MPa and one of: temperature (2),
+    ''' enthalpy (3), density (4), specific volume (5) or entropy (6). Returns 0 on error, with
+    ''' ErrorFlag and ErrorNumber set. Other type codes return 0 without an error.
+    ''' </summary>
+    Private Function GetRegion97_Pressure(ByVal Pressure As Double, ByVal PropertyType As Integer, ByVal PropertyValueIn As Double) As Integer
+
+        If EXE_Mode Then On Error Resume Next
+
+        'Table 2-3 page 30 green
+
+        Dim BoundaryHigh As Double, BoundaryLow As Double
+        Dim SubRegion As Integer
+        Dim Density1 As Double, Density2 As Double, Density3 As Double, Density4 As Double
+        Dim H1T As Double, H2T As Double, H3T As Double, H4T As Double
+        Dim H1P As Double, H2P As Double, H3P As Double, H4P As Double
+        Dim S1P As Double, S2P As Double, S3P As Double, S4P As Double
+        Dim S1T As Double, S2T As Double, S3T As Double, S4T As Double
+        Dim BoundaryHighEnthalpy As Double, BoundaryLowEnthalpy As Double
+        Dim BoundaryHighEntropy As Double, BoundaryLowEntropy As Double
+        Dim BoundaryHighVoverV As Double, BoundaryLowVoverV As Double
+        Dim BoundaryHighVfoverV As Double, BoundaryLowVfoverV As Double
+        Dim DensityTemp As Double, TemperatureBoundary As Double 'used to GET dBoundary
+        Dim RangeDensityValue As Double, PsatLocal As Double
+        Dim PropertyValueIn2 As Double : PropertyValueIn2 = PropertyValueIn
+
+        ' RangeDensityValue serves as a pressure tolerance around the saturation line, not as a
+        ' density.
+        RangeDensityValue = 0.001 'used for to use RangeDensityValue*P5max if pressure is close to zero or 0.00001 for other cases
+        SubRegion = 0
+
+        ' Pressures outside Pmin to 100 MPa are refused before any property is looked at.
+        If (Pressure < Pmin Or Pressure > 100) Then
+            ErrorFlag = True : ErrorNumber = 9100
+            Return 0 : Exit Function
+        End If
+
+        Select Case PropertyType
+
+            Case 2 'input Temperature 
+
+CheckTemperatureRegion:
+
+                If (PropertyValueIn2 < Tmin Or PropertyValueIn2 > T5max) Then
+                    ErrorFlag = True : ErrorNumber = 9110
+                    Return 0 : Exit Function
+                ElseIf (PropertyValueIn2 >= Tmax And Pressure > P5max) Then
+                    ErrorFlag = True : ErrorNumber = 9100
+                    Return 0 : Exit Function
+                ElseIf (Pressure <= P5max And PropertyValueIn2 >= Tmax And PropertyValueIn2 <= T5max) Then
+                    Return 5 : Exit Function
+                ElseIf PropertyValueIn2 > Tmax Then 'case for 10<P<100 Mpa and Triple point<Temp<1073.15 
+                    ErrorFlag = True : ErrorNumber = 9110
+                    Return 0 : Exit Function
+                ElseIf PropertyValueIn2 <= T1max Then
+                    'Region 1 or Saturated Liquid in Region 4
+                    SubRegion = 1
+
+                    If Pressure < Pc And PropertyValueIn2 < Tc Then
+                        'We know it is saturated liquid in region 4
+
+                        PsatLocal = GetPsat(PropertyValueIn2)
+
+                        ' Below 0.01 MPa (RangeDensityValue × P5max) the band around Psat is
+                        ' relative; otherwise it is a fixed 0.001 MPa. Example: Psat = 0.004 MPa
+                        ' gives ±0.000004 MPa, while at 5 MPa the band is ±0.001 MPa.
+                        If Pressure < RangeDensityValue * P5max Then
+                            BoundaryHighVfoverV = PsatLocal * RangeDensityValue
+                        Else
+                            BoundaryHighVfoverV = RangeDensityValue
+                        End If
+
+                        ' Within the band the point counts as saturated (4). Below Psat it is
+                        ' vapor (2). Above Psat it stays region 1.
+                        If Math.Abs(Pressure - PsatLocal) <= BoundaryHighVfoverV Then
+                            SubRegion = 4 : Return SubRegion : Exit Function
+                        ElseIf Pressure < PsatLocal Then
+                            SubRegion = 2 : Return SubRegion : Exit Function
+                        End If
+                    End If
+
+                    Return SubRegion : Exit Function
+
+                Else 'case for 10<P<100 Mpa and 623.15<Temp<1073.15 
+                    If Pressure < Pc And PropertyValueIn2 < Tc Then
+                        PsatLocal = GetPsat(PropertyValueIn2)
+                        ' Only the fixed 0.001 MPa band is used on this branch.
+                        If Math.Abs(Pressure - PsatLocal) <= RangeDensityValue Then
+                            SubRegion = 4 : Return SubRegion : Exit Function
+                        End If
+                    End If
+                    If PropertyValueIn2 > T23max Then
+                        SubRegion = 2
+                    Else
+                        BoundaryLow = GetP23Boundary(PropertyValueIn2)
+                        ' A point exactly on the 2–3 boundary pressure counts as region 2.
+                        If Pressure > BoundaryLow Then
+                            SubRegion = 3
+                        Else
+                            SubRegion = 2
+                        End If
+                    End If
+                    Return SubRegion : Exit Function
+                End If
+
+            Case 3 'input Enthalpy
+
+CheckEnthalpyRegion:
+
+                ' At or below P5max, values above the region 5 enthalpy at T5max are refused, and
+                ' values above the one at Tmax are region 5. These tests must run before the
+                ' overall range check, whose top is the region 2 value at Tmax.
+                If Pressure <= P5max Then
+                    BoundaryLowEnthalpy = GetASME97PropertyResults(3, 0, 5, Pressure, Tmax, 1, 1)
+                    BoundaryHighEnthalpy = GetASME97PropertyResults(3, 0, 5, Pressure, T5max, 1, 1)
+                    If PropertyValueIn2 > BoundaryHighEnthalpy Then
+                        ErrorFlag = True : ErrorNumber = 9120
+                        Return 0 : Exit Function
+                    ElseIf PropertyValueIn2 > BoundaryLowEnthalpy Then
+                        SubRegion = 5 : Return SubRegion : Exit Function
+                    End If
+                End If
+
+                'Check smallest possible value
+                BoundaryLowEnthalpy = GetASME97PropertyResults(3, 0, 1, Pressure, Tmin, 1, 1)
+                BoundaryHighEnthalpy = GetASME97PropertyResults(3, 0, 2, Pressure, Tmax, 1, 1)
+                If PropertyValueIn2 < BoundaryLowEnthalpy Or PropertyValueIn2 > BoundaryHighEnthalpy Then
+                    ErrorFlag = True : ErrorNumber = 9120
+                    Return 0 : Exit Function
+                End If
+
+                'get Boundaries for more than 165.29 Pmin<P<10 MPa
+                If Pressure < Pc Then
+                    TemperatureBoundary = GetTsat(Pressure)
+                    ' Saturated liquid (0) and vapor (1) densities at Tsat are found first and
+                    ' handed to the region 4 calls below for hf and hg. The leading 1 pairs with
+                    ' the pressure given as the second argument.
+                    IterateToGetPsatTsat(1, Pressure, 0, 4, Pressure, TemperatureBoundary, Density1, 1)
+                    ' Any nonzero ErrorNumber stops the search with 0, including one set before
+                    ' this function was called.
+                    If ErrorNumber > 0 Then Return 0 : Exit Function
+                    IterateToGetPsatTsat(1, Pressure, 1, 4, Pressure, TemperatureBoundary, Density2, 1)
+                    If ErrorNumber > 0 Then Return 0 : Exit Function
+                    H1P = GetASME97PropertyResults(3, 0, 4, Pressure, TemperatureBoundary, Density1, 1)
+                    H2P = GetASME97PropertyResults(3, 1, 4, Pressure, TemperatureBoundary, Density2, 1)
+                    If PropertyValueIn2 >= H1P And PropertyValueIn2 <= H2P Then
+                        SubRegion = 4
+                        Return SubRegion : Exit Function
+                    End If
+
+                End If
+
+                'for Pmin<P<165.29 kPa
+                If Pressure <= P3Min Then
+                    'Continue for pressure ranges of 0 to 16.529 MPa
+                    If PropertyValueIn2 < H1P Then
+                        SubRegion = 1 : Return SubRegion : Exit Function
+                    ElseIf PropertyValueIn2 > H2P Then
+                        SubRegion = 2 : Return SubRegion : Exit Function
+                    Else
+                        ' Returns 0 without setting ErrorFlag.
+                        Exit Function
+                    End If
+                End If
+
+                'Check for ranges below or beyond M5 line
+                BoundaryLowEnthalpy = GetASME97PropertyResults(3, 0, 1, Pressure, T1max, 1, 1)
+                If PropertyValueIn2 <= BoundaryLowEnthalpy Then
+                    SubRegion = 1
+                    Return SubRegion : Exit Function
+                End If
+
+                TemperatureBoundary = GetT23Boundary(Pressure)
+                BoundaryHighEnthalpy = GetASME97PropertyResults(3, 0, 2, Pressure, TemperatureBoundary, 1, 1)
+                If PropertyValueIn2 >= BoundaryHighEnthalpy Then
+                    SubRegion = 2
+                    Return SubRegion : Exit Function
+                End If
+                SubRegion = 3
+                Return SubRegion : Exit Function
+
+            Case 4, 5 'input Density or Nu
+
+CheckDensityRegion:
+
+                ' Density is turned into specific volume, so every boundary in this branch is a
+                ' volume from property type 5. A density of 0 becomes infinity and is refused by
+                ' the range checks.
+                If PropertyType = 4 Then PropertyValueIn2 = 1 / PropertyValueIn2
+
+                'Check the largest value for pressures less than P5max
+                If Pressure <= P5max Then
+                    ' BoundaryHighVoverV holds the volume at Tmax and BoundaryLowVoverV the volume
+                    ' at T5max. The second is used as the upper limit.
+                    BoundaryHighVoverV = GetASME97PropertyResults(5, 0, 5, Pressure, Tmax, 1, 1)
+                    BoundaryLowVoverV = GetASME97PropertyResults(5, 0, 5, Pressure, T5max, 1, 1)
+                    If PropertyValueIn2 > BoundaryLowVoverV Then
+                        ErrorFlag = True
+                        If PropertyType = 5 Then ErrorNumber = 9130 Else ErrorNumber = 9140
+                        Return 0 : Exit Function
+                    ElseIf PropertyValueIn2 > BoundaryHighVoverV Then
+                        SubRegion = 5 : Return SubRegion : Exit Function
+                    End If
+                End If
+
+                'Check smallest possible value
+                BoundaryLowVoverV = GetASME97PropertyResults(5, 0, 1, Pressure, Tmin, 1, 1)
+                BoundaryHighVoverV = GetASME97PropertyResults(5, 0, 2, Pressure, Tmax, 1, 1)
+                If PropertyValueIn2 < BoundaryLowVoverV Or PropertyValueIn2 > BoundaryHighVoverV Then
+                    ErrorFlag = True
+                    If PropertyType = 5 Then ErrorNumber = 9130 Else ErrorNumber = 9140
+                    Return 0 : Exit Function
+                End If
+
+                'get Boundaries for Pmin<P<16.529 MPa
+                If Pressure < Pc Then
+                    ' PsatLocal holds the saturation temperature here, and H1T and H2T hold the
+                    ' liquid and vapor volumes.
+                    PsatLocal = GetTsat(Pressure)
+                    ' Above T1max the saturation volumes are 1/density from the iterated
+                    ' densities. At or below T1max they come straight from the region 4 property
+                    ' call.
+                    If PsatLocal > T1max Then 'if Tsat is less than 623.15 then use the point on the Hsat line at coordinate P,Tc
+                        IterateToGetPsatTsat(1, Pressure, 0, 4, Pressure, PsatLocal, Density1, 1)
+                        If ErrorNumber > 0 Then Return 0 : Exit Function
+                        IterateToGetPsatTsat(1, Pressure, 1, 4, Pressure, PsatLocal, Density2, 1)
+                        If ErrorNumber > 0 Then Return 0 : Exit Function
+                        H1T = 1 / Density1
+                        H2T = 1 / Density2
+                    Else
+                        H1T = GetASME97PropertyResults(5, 0, 4, Pressure, PsatLocal, 1, 1)
+                        H2T = GetASME97PropertyResults(5, 1, 4, Pressure, PsatLocal, 1, 1)
+                    End If
+                    If PropertyValueIn2 >= H1T And PropertyValueIn2 <= H2T Then
+                        SubRegion = 4 : Return SubRegion : Exit Function
+                    End If
+                End If
+
+                'Continue for pressure ranges of 0 to 16.529 MPa
+                If Pressure <= P3Min Then
+                    If PropertyValueIn2 < H1T Then
+                        SubRegion = 1 : Return SubRegion : Exit Function
+                    ElseIf PropertyValueIn2 > H2T Then
+                        SubRegion = 2 : Return SubRegion : Exit Function
+                    Else
+                        Exit Function
+                    End If
+                End If
+
+                ' BoundaryLowEnthalpy and BoundaryHighEnthalpy hold volumes in this branch.
+                BoundaryLowEnthalpy = GetASME97PropertyResults(5, 0, 1, Pressure, T1max, 1, 1)
+                If (PropertyValueIn2 <= BoundaryLowEnthalpy) Then
+                    SubRegion = 1
+                    Return SubRegion : Exit Function
+                End If
+
+                TemperatureBoundary = GetT23Boundary(Pressure)
+                BoundaryHighEnthalpy = GetASME97PropertyResults(5, 0, 2, Pressure, TemperatureBoundary, 1, 1)
+                If (PropertyValueIn2 >= BoundaryHighEnthalpy) Then
+                    SubRegion = 2
+                    Return SubRegion : Exit Function
+                Else
+                    SubRegion = 3
+                    Return SubRegion : Exit Function
+                End If
+
+
+            Case 6 'input Entropy
+
+CheckEntropyRegion:
+
+                If Pressure <= P5max Then
+                    BoundaryHighEntropy = GetASME97PropertyResults(6, 0, 5, Pressure, Tmax, 1, 1)
+                    BoundaryLowEntropy = GetASME97PropertyResults(6, 0, 5, Pressure, T5max, 1, 1)
+                    If (PropertyValueIn2 > BoundaryLowEntropy) Then
+                        ErrorFlag = True : ErrorNumber = 9150
+                        Return 0 : Exit Function
+                    ElseIf (PropertyValueIn2 >= BoundaryHighEntropy) Then
+                        SubRegion = 5 : Return SubRegion : Exit Function
+                    End If
+                End If
+
+                If (Pressure < Pc) Then
+                    'get Boundaries For more than 165.29 kPa
+                    BoundaryHighEntropy = GetASME97PropertyResults(6, 0, 1, Pressure, Tmin, 1, 1)
+                    BoundaryLowEntropy = GetASME97PropertyResults(6, 0, 2, Pressure, Tmax, 1, 1)
+                    If PropertyValueIn2 < BoundaryHighEntropy Or PropertyValueIn2 > BoundaryLowEntropy Then
+                        ErrorFlag = True : ErrorNumber = 9150
+                        Return 0 : Exit Function
+                    End If
+
+                    ' PsatLocal holds the saturation temperature, and S1T and S2T are the liquid
+                    ' and vapor entropies at it.
+                    PsatLocal = GetTsat(Pressure)
+                    IterateToGetPsatTsat(1, Pressure, 0, 4, Pressure, PsatLocal, Density1, 1)
+                    If ErrorNumber > 0 Then Return 0 : Exit Function
+                    IterateToGetPsatTsat(1, Pressure, 1, 4, Pressure, PsatLocal, Density2, 1)
+                    If ErrorNumber > 0 Then Return 0 : Exit Function
+
+                    S1T = GetASME97PropertyResults(6, 0, 4, Pressure, PsatLocal, Density1, 1)
+                    S2T = GetASME97PropertyResults(6, 1, 4, Pressure, PsatLocal, Density2, 1)
+                    If (PropertyValueIn2 >= S1T And PropertyValueIn2 <= S2T) Then
+                        SubRegion = 4 : Return SubRegion : Exit Function
+                    End If
+                End If
+
+                ' S1T and S2T are only set below Pc, which always holds here because P3Min is
+                ' below Pc.
+                If (Pressure <= P3Min) Then
+                    If PropertyValueIn2 < S1T Then
+                        SubRegion = 1 : Return SubRegion : Exit Function
+                    ElseIf PropertyValueIn2 > S2T Then
+                        SubRegion = 2 : Return SubRegion : Exit Function
+                    Else
+                        Exit Function
+                    End If
+                End If
+
+                'get Boundaries For less than 165.29 kPa
+                BoundaryLowEntropy = GetASME97PropertyResults(6, 0, 1, Pressure, T1max, 1, 1)
+                If (PropertyValueIn2 <= BoundaryLowEntropy) Then
+                    SubRegion = 1 : Return SubRegion : Exit Function
+                End If
+
+                TemperatureBoundary = GetT23Boundary(Pressure)
+                BoundaryHighEntropy = GetASME97PropertyResults(6, 0, 2, Pressure, TemperatureBoundary, 1, 1)
+                If (PropertyValueIn2 >= BoundaryHighEntropy) Then
+                    SubRegion = 2 : Return SubRegion : Exit Function
+                End If
+
+                SubRegion = 3 : Return SubRegion
+
+        End Select
+
+    End Function
+
+    ''' <summary>
+    ''' Returns the region (1 to 5) of a point, given temperature in K and one of: enthalpy (3),
+    ''' density (4), specific volume (5) or entropy (6). Returns 0 on error. Temperature (2) is not
+    ''' accepted as the second property and returns 0 without an error.
+    ''' </summary>
+    Private Function GetRegion97_Temperature(ByVal Temperature As Double, ByVal PropertyType As Integer, ByVal PropertyValueIn As Double) As Integer
+
+        If EXE_Mode Then On Error Resume Next
+
+        Dim BoundaryLow As Double
+        Dim SubRegion As Integer
+        Dim BoundaryHigh As Double
+        Dim RegionStartSearch As Integer
+        Dim DensityBoundary As Double
+        Dim DensityStart As Double, Density1 As Double, Density2 As Double, Density3 As Double, Density4 As Double
+        Dim RegionOf3 As Integer
+        Dim Enthalpy1 As Double, Enthalpy2 As Double, Enthalpy3 As Double, Enthalpy4 As Double
+        Dim EnthalpyBoundary As Double, EnthalpySaturation As Double
+        Dim TemperatureBoundary As Double
+        Dim FlagLiquidBounded As Boolean, FlagLiquidBounded2 As Boolean, FlagLiquidBounded3 As Boolean
+        Dim RangeDensityValue As Double, PsatLocal As Double
+        Dim PropertyValueIn2 As Double : PropertyValueIn2 = PropertyValueIn
+
+        RangeDensityValue = 0.001 'used for to use RangeDensityValue*P5max if pressure is close to zero or 0.00001 for other cases
+        SubRegion = 0
+        RegionOf3 = 0
+
+        If (Temperature < Tmin Or Temperature > T5max) Then
+            ErrorFlag = True : ErrorNumber = 9110
+            Return 0 : Exit Function
+        End If
+
+        Select Case PropertyType
+
+            Case 3 'input Enthalpy
+
+CheckEnthalpyRegion:
+
+                ' From Tmax to T5max every valid point is region 5. The value at P5max, held in
+                ' BoundaryHigh, is the lower limit, and the value at Pmin, held in BoundaryLow, is
+                ' the upper one.
+                If Temperature >= Tmax And Temperature <= T5max Then
+                    BoundaryHigh = GetASME97PropertyResults(3, 0, 5, P5max, Temperature, 1, 1)
+                    BoundaryLow = GetASME97PropertyResults(3, 0, 5, Pmin, Temperature, 1, 1)
+                    If (PropertyValueIn2 < BoundaryHigh Or PropertyValueIn2 > BoundaryLow) Then
+                        ErrorFlag = True : ErrorNumber = 9120
+                        Return 0 : Exit Function
+                    End If
+
+                    SubRegion = 5 : Return SubRegion : Exit Function
+                End If
+
+                DensityBoundary = 1 'initialize variable
+
+                ' Picks the region of the 100 MPa point at this temperature: 2 from T23max, 3 from
+                ' T1max, and 1 below that. Only region 3 needs a density, found by iteration from
+                ' InitialDensityGuessPT_Region3. The other regions keep DensityBoundary = 1.
+                If Temperature >= T23max Then
+                    RegionOf3 = 2
+                ElseIf Temperature >= T1max Then
+                    RegionOf3 = 3
+                    DensityBoundary = InitialDensityGuessPT_Region3(100, Temperature, False, 0)
+                    IterateToGetDasme(1, 100, 0, RegionOf3, 100, Temperature, DensityBoundary)
+                    If ErrorNumber > 0 Then Return 0 : Exit Function
+                Else
+                    RegionOf3 = 1
+                End If
+
+                ' The 100 MPa value bounds the input on the high-pressure side, and the region 2
+                ' value at Pmin bounds it on the low-pressure side.
+                BoundaryHigh = GetASME97PropertyResults(3, 0, RegionOf3, 100, Temperature, DensityBoundary, 1)
+                BoundaryLow = GetASME97PropertyResults(3, 0, 2, Pmin, Temperature, 1, 1)
+
+                'check if the results could lead to a point under saturation curve
+
+                FlagLiquidBounded = True
+
+                ' When the saturated-liquid enthalpy lies below the 100 MPa value, an input at or
+                ' below the 100 MPa value gets the saturated-liquid value as its lower limit, and
+                ' FlagLiquidBounded turns False. Such inputs then skip the two-phase test: above
+                ' hg they are region 2, and above hf they are region 1.
+                If Temperature < Tc And Temperature < T1max Then
+                    PsatLocal = GetPsat(Temperature)
+                    EnthalpySaturation = GetASME97PropertyResults(3, 0, 4, PsatLocal, Temperature, 1, 1)
+                    If EnthalpySaturation < BoundaryHigh Then
+                        If PropertyValueIn2 > BoundaryHigh Then
+                            FlagLiquidBounded = True
+                        Else
+                            BoundaryHigh = EnthalpySaturation
+                            FlagLiquidBounded = False
+                        End If
+                    End If
+                End If
+
+                If PropertyValueIn2 < BoundaryHigh Or PropertyValueIn2 > BoundaryLow Then
+                    ErrorFlag = True : ErrorNumber = 9120
+                    Return 0 : Exit Function
+                End If
+
+                If Temperature < Tc Then
+                    PsatLocal = GetPsat(Temperature)
+                    ' The leading 2 pairs with the temperature given as the second argument, just
+                    ' as 1 pairs with pressure in GetRegion97_Pressure.
+                    IterateToGetPsatTsat(2, Temperature, 0, 4, PsatLocal, Temperature, Density1, 1)
+                    If ErrorNumber > 0 Then Return 0 : Exit Function
+                    IterateToGetPsatTsat(2, Temperature, 1, 4, PsatLocal, Temperature, Density2, 1)
+                    If ErrorNumber > 0 Then Return 0 : Exit Function
+                    Enthalpy1 = GetASME97PropertyResults(3, 0, 4, PsatLocal, Temperature, Density1, 1)
+                    Enthalpy2 = GetASME97PropertyResults(3, 1, 4, PsatLocal, Temperature, Density2, 1)
+                    If FlagLiquidBounded Then
+                        If PropertyValueIn2 >= Enthalpy1 And PropertyValueIn2 <= Enthalpy2 Then
+                            SubRegion = 4 : Return SubRegion : Exit Function
+                        End If
+                    End If
+                End If
+
+                If Temperature <= T1max Then
+                    If FlagLiquidBounded Then
+                        If PropertyValueIn2 < Enthalpy1 Then
+                            SubRegion = 1 : Return SubRegion : Exit Function
+                        ElseIf PropertyValueIn2 > Enthalpy2 Then
+                            SubRegion = 2 : Return SubRegion : Exit Function
+                        End If
+                    Else
+                        If PropertyValueIn2 > Enthalpy2 Then
+                            SubRegion = 2 : Return SubRegion : Exit Function
+                        ElseIf PropertyValueIn2 > Enthalpy1 Then
+                            SubRegion = 1 : Return SubRegion : Exit Function
+                        End If
+                    End If
+                Else
+
+                    ' Between T1max and Tmax, points above T23max are region 2. Otherwise the
+                    ' region 2 enthalpy at the 2–3 boundary pressure splits region 2 (at or above
+                    ' it) from region 3.
+                    If Temperature > T23max Then
+                        SubRegion = 2 : Return SubRegion : Exit Function
+                    End If
+                    BoundaryLow = GetP23Boundary(Temperature)
+                    BoundaryHigh = GetASME97PropertyResults(3, 0, 2, BoundaryLow, Temperature, 1, 1)
+                    If PropertyValueIn2 >= BoundaryHigh Then
+                        SubRegion = 2 : Return SubRegion : Exit Function
+                    Else
+                        SubRegion = 3 : Return SubRegion : Exit Function
+                    End If
+                End If
+
+                ' Reached only from the T1max-and-below branch when no test returned, for example
+                ' FlagLiquidBounded False with an input exactly equal to hf.
+                If SubRegion = 0 Then ErrorFlag = True : ErrorNumber = 9400
+                Return SubRegion
+                Exit Function
+
+            Case 4, 5 'input Density or Nu
+
+CheckDensityRegion:
+
+                If PropertyType = 4 Then PropertyValueIn2 = 1 / PropertyValueIn2
+
+                ' The volume at P5max is the lower limit and the volume at Pmin the upper one.
+                If Temperature >= Tmax And Temperature <= T5max Then
+                    BoundaryLow = GetASME97PropertyResults(5, 0, 5, P5max, Temperature, 1, 1)
+                    BoundaryHigh = GetASME97PropertyResults(5, 0, 5, Pmin, Temperature, 1, 1)
+                    If (PropertyValueIn2 < BoundaryLow Or PropertyValueIn2 > BoundaryHigh) Then
+                        ErrorFlag = True
+                        If PropertyType = 5 Then ErrorNumber = 9130 Else ErrorNumber = 9140
+                        Return 0 : Exit Function
+                    End If
+
+                    SubRegion = 5 : Return SubRegion : Exit Function
+                End If
+
+                DensityBoundary = 1 'initialize variable
+
+                If Temperature >= T23max Then
+                    RegionOf3 = 2
+                ElseIf Temperature >= T1max Then
+                    RegionOf3 = 3
+                    DensityBoundary = InitialDensityGuessPT_Region3(100, Temperature, False, 0)
+                    IterateToGetDasme(1, 100, 0, RegionOf3, 100, Temperature, DensityBoundary)
+                    If ErrorNumber > 0 Then Return 0 : Exit Function
+                Else
+                    RegionOf3 = 1
+                End If
+
+                BoundaryLow = GetASME97PropertyResults(5, 0, RegionOf3, 100, Temperature, DensityBoundary, 1)
+                BoundaryHigh = GetASME97PropertyResults(5, 0, 2, Pmin, Temperature, 1, 1)
+
+
+                If PropertyValueIn2 < BoundaryLow Or PropertyValueIn2 > BoundaryHigh Then
+                    ErrorFlag = True
+                    If PropertyType = 5 Then ErrorNumber = 9130 Else ErrorNumber = 9140
+                    Return 0 : Exit Function
+                End If
+
+                If Temperature < Tc Then
+                    PsatLocal = GetPsat(Temperature)
+                    ' Above T1max the saturation volumes are 1/density from the iterated
+                    ' densities. At or below T1max they come from the region 4 property call.
+                    ' Enthalpy1 and Enthalpy2 hold volumes in this branch.
+                    If Temperature > T1max Then 'if Tsat is less than 623.15 then use the point on the Hsat line at coordinate P,Tc
+                        IterateToGetPsatTsat(2, Temperature, 0, 4, PsatLocal, Temperature, Density1, 1)
+                        If ErrorNumber > 0 Then Return 0 : Exit Function
+                        IterateToGetPsatTsat(2, Temperature, 1, 4, PsatLocal, Temperature, Density2, 1)
+                        If ErrorNumber > 0 Then Return 0 : Exit Function
+                        Enthalpy1 = 1 / Density1
+                        Enthalpy2 = 1 / Density2
+                    Else
+                        Enthalpy1 = GetASME97PropertyResults(5, 0, 4, PsatLocal, Temperature, 1, 1)
+                        Enthalpy2 = GetASME97PropertyResults(5, 1, 4, PsatLocal, Temperature, 1, 1)
+                    End If
+                    If (PropertyValueIn2 >= Enthalpy1 And PropertyValueIn2 <= Enthalpy2) Then
+                        SubRegion = 4 : Return SubRegion : Exit Function
+                    End If
+                End If
+
+                If Temperature < T1max Then
+                    If PropertyValueIn2 < Enthalpy1 Then
+                        SubRegion = 1 : Return SubRegion : Exit Function
+                    ElseIf PropertyValueIn2 > Enthalpy2 Then
+                        SubRegion = 2 : Return SubRegion : Exit Function
+                    End If
+                Else
+                    If Temperature > T23max Then
+                        SubRegion = 2 : Return SubRegion : Exit Function
+                    End If
+
+                    ' EnthalpyBoundary holds the 2–3 boundary pressure, and EnthalpySaturation
+                    ' holds the region 2 volume there. Inputs at or above that volume are region
+                    ' 2.
+                    EnthalpyBoundary = GetP23Boundary(Temperature)
+                    EnthalpySaturation = GetASME97PropertyResults(5, 0, 2, EnthalpyBoundary, Temperature, 1, 1)
+                    If PropertyValueIn2 >= EnthalpySaturation Then
+                        SubRegion = 2 : Return SubRegion : Exit Function
+                    Else
+                        SubRegion = 3 : Return SubRegion : Exit Function
+                    End If
+                End If
+
+
+                If SubRegion = 0 Then ErrorFlag = True : ErrorNumber = 9400
+                Return SubRegion
+                Exit Function
+
+            Case 6 'input Entropy
+
+CheckEntropyRegion:
+
+                If Temperature >= Tmax And Temperature <= T5max Then
+                    BoundaryHigh = GetASME97PropertyResults(6, 0, 5, P5max, Temperature, 1, 1)
+                    BoundaryLow = GetASME97PropertyResults(6, 0, 5, Pmin, Temperature, 1, 1)
+                    If (PropertyValueIn2 < BoundaryHigh Or PropertyValueIn2 > BoundaryLow) Then
+                        ErrorFlag = True : ErrorNumber = 9150
+                        Return 0 : Exit Function
+                    End If
+                    SubRegion = 5 : Return SubRegion : Exit Function
+                End If
+
+                DensityBoundary = 1 'initialize variable
+
+                If Temperature >= T23max Then
+                    RegionOf3 = 2
+                ElseIf Temperature >= T1max Then
+                    RegionOf3 = 3
+                    DensityBoundary = InitialDensityGuessPT_Region3(100, Temperature, False, 0)
+                    IterateToGetDasme(1, 100, 0, RegionOf3, 100, Temperature, DensityBoundary)
+                    If ErrorNumber > 0 Then Return 0 : Exit Function
+                Else
+                    RegionOf3 = 1
+                End If
+
+                BoundaryHigh = GetASME97PropertyResults(6, 0, RegionOf3, 100, Temperature, DensityBoundary, 1)
+                BoundaryLow = GetASME97PropertyResults(6, 0, 2, Pmin, Temperature, 1, 1)
+
+                If PropertyValueIn2 < BoundaryHigh Or PropertyValueIn2 > BoundaryLow Then
+                    ErrorFlag = True : ErrorNumber = 9150
+                    Return 0 : Exit Function
+                End If
+
+                If Temperature < Tc Then
+                    PsatLocal = GetPsat(Temperature)
+                    IterateToGetPsatTsat(2, Temperature, 0, 4, PsatLocal, Temperature, Density1, 1)
+                    If ErrorNumber > 0 Then Return 0 : Exit Function
+                    IterateToGetPsatTsat(2, Temperature, 1, 4, PsatLocal, Temperature, Density2, 1)
+                    If ErrorNumber > 0 Then Return 0 : Exit Function
+                    ' Enthalpy1 and Enthalpy2 hold the saturated liquid and vapor entropies here.
+                    Enthalpy1 = GetASME97PropertyResults(6, 0, 4, PsatLocal, Temperature, Density1, 1)
+                    Enthalpy2 = GetASME97PropertyResults(6, 1, 4, PsatLocal, Temperature, Density2, 1)
+                    If (PropertyValueIn2 >= Enthalpy1 And PropertyValueIn2 <= Enthalpy2) Then
+                        SubRegion = 4 : Return SubRegion : Exit Function
+                    End If
+                End If
+
+                If (Temperature <= T1max) Then
+                    If PropertyValueIn2 < Enthalpy1 Then
+                        SubRegion = 1 : Return SubRegion : Exit Function
+                    ElseIf PropertyValueIn2 > Enthalpy2 Then
+                        SubRegion = 2 : Return SubRegion : Exit Function
+                    End If
+                Else
+                    'get Boundaries For less than 165.29 kPa
+                    If Temperature > T23max Then
+                        SubRegion = 2 : Return SubRegion : Exit Function
+                    End If
+                    EnthalpyBoundary = GetP23Boundary(Temperature)
+                    EnthalpySaturation = GetASME97PropertyResults(6, 0, 2, EnthalpyBoundary, Temperature, 1, 1)
+                    If PropertyValueIn2 >= EnthalpySaturation Then
+                        SubRegion = 2 : Return SubRegion : Exit Function
+                    Else
+                        SubRegion = 3 : Return SubRegion : Exit Function
+                    End If
+                End If
+
+
+                If SubRegion = 0 Then ErrorFlag = True : ErrorNumber = 9400
+                Return SubRegion
+        End Select
+
+    End Function
+
+#End Region
+
+End Module
