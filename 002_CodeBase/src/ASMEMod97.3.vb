@@ -2,9 +2,7 @@ Imports System.Math
 
 Partial Module ASMEMod97
 #Region "Declarations"
-    Private Const P5max As Double = 10
 
-    Private Const SStar2_BWHS2a As Double = 12.0
 #End Region
 
 #Region "Subregion 2a/2b/2c Backwards Functions"

@@ -3,7 +3,6 @@ Partial Friend Module ASMEMod97
     '*****CONSTANTS********************************************
 
     Private Const Tmin As Double = 273.15               '  Minimum temperature (K) (= 0 deg Celsius)
-    Private Const P5max As Double = 10#                 ' max pressure for region 5 (Mpa)
     Private Const P3Min As Double = 16.529              ' min pressure for region 3  (Mpa)
     Private Const T_HvMax As Double = 508.15            ' temperature of maximum saturated vapor enthalpy (K)
     Private Const HvatTmin As Double = 2500.9           ' saturated vapor enthalpy at Tmin

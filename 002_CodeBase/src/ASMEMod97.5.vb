@@ -105,7 +105,7 @@ Partial Module ASMEMod97
 
                 SmallNIdeal(1) = -9.6927686500217
                 SmallNIdeal(2) = 10.086655968018
-                SmallNIdeal(3) = (-0.005608761128302)
+                SmallNIdeal(3) = (-0.005608791128302)
                 SmallNIdeal(4) = 0.071452738081455
                 SmallNIdeal(5) = (-0.40710498223928)
                 SmallNIdeal(6) = 1.4240819171444

@@ -9,11 +9,6 @@ Partial Module ASMEMod97
     'These are the 9 independent variables that we will use to define the coefficients for each constant value in the backward equations for table 5 
 
     'critical values added to reduce computation times
-    ''' <summary>
-    ''' Vc (about 0.0031056) splits liquid from vapor volumes in CheckSaturatedPropertyLimits, as Hc
-    ''' and Sc split enthalpy and entropy.
-    ''' </summary>
-    Private Const Vc As Double = 1 / 322
 
     Private Const Tmax As Double = 1073.15
     Private Const T5max As Double = 2273.15
@@ -22,10 +17,8 @@ Partial Module ASMEMod97
     Private Const Pmin As Double = 0.0006112
 
     Private Const HvMax As Double = 2803.3
-    Private Const HfMin As Double = -42 / 1000
 
     Private Const SvMax As Double = 9.1558
-    Private Const Sfmin As Double = -2 / 10000
 
     Private Const VvMax As Double = 206.14
     Private Const VfMin As Double = 0.0010002
@@ -36,12 +29,6 @@ Partial Module ASMEMod97
     ''' Reducing values for the backward equations. Each one divides h or s before the coefficient
     ''' sums; PStar3_BWHS3a and PStar3_BWHS3b instead multiply or divide the finished sum.
     ''' </summary>
-    Private Const HStar1_BWHS As Double = 3400
-    Private Const HStar2_BWHS2a As Double = 4200
-    Private Const SStar2_BWHS2a As Double = 12
-    Private Const HStar2_BWHS2b As Double = 4100
-    Private Const HStar2_BWHS2c As Double = 3500
-    Private Const PStar3_BWHS3a As Double = 99
 
 #Region "Table 5-4 Temperature given Pressure and Property, All calculations are in Si Units at the end, MPa for Pressure and kJ/kgC for property"
 
@@ -1016,6 +1003,142 @@ CheckEntropyRegion:
                 Return SubRegion
         End Select
 
+    End Function
+
+#End Region
+
+#Region " Region From Enthalpy and Entropy, Phase "
+    ''' <summary>
+    ''' Returns the region (1 to 4) of a point given enthalpy in kJ/kg and entropy in kJ/kg-K, from
+    ''' the boundary equations of the IAPWS-IF97 supplementary releases on p(h,s). Returns 0 with
+    ''' ErrorFlag set: 9170 out of range, 9160 in region 5, 9290 two-phase below s''(623.15 K),
+    ''' where the Tsat(h,s) equation the caller uses for region 4 is not valid.
+    ''' </summary>
+    Private Function GetRegion97_HandS(ByVal Enthalpy As Double, ByVal Entropy As Double) As Integer
+
+        If EXE_Mode Then On Error Resume Next
+
+        Const HfatTmin As Double = -0.041587826, SfatTmin As Double = -0.00015454959
+        Const S1at100MPaTmin As Double = -0.0085823
+        Const S1at100MPaT1max As Double = 3.397782955   'start of the B13 line
+        Const SfatT1max As Double = 3.77828134
+        Const SgatT1max As Double = 5.210887825
+        Const S2bc As Double = 5.85
+        Const SgatTmin As Double = 9.155759395
+        Const SB23Min As Double = 5.048096828, SB23Max As Double = 5.260578707
+        Const HB23Min As Double = 2563.592004, HB23Max As Double = 2812.942061
+        Dim SubRegion As Integer
+        Dim PBoundary As Double, TBoundary As Double
+
+        ' The triple line (the Tmin isotherm, slope Tmin) bounds every region from below, and the
+        ' liquid at Tmin and 100 MPa has the least entropy.
+        If Entropy < S1at100MPaTmin Or (Entropy <= SgatTmin And Enthalpy < HfatTmin + Tmin * (Entropy - SfatTmin)) Then
+            ErrorFlag = True : ErrorNumber = 9170
+            Return 0
+        End If
+
+        ' Below the saturated liquid (h'1, h'3a) or saturated vapour (h''2c3b, h''2ab) line the
+        ' point is two-phase. Liquid above h'1 is region 1 up to the B13 line, region 3 beyond it.
+        If Entropy <= SfatT1max Then
+            If Enthalpy < GetHffromS(Entropy) Then
+                SubRegion = 4
+            ElseIf Entropy <= S1at100MPaT1max Then
+                SubRegion = 1
+            ElseIf Enthalpy <= GetH13Boundary(Entropy) Then
+                SubRegion = 1
+            Else
+                SubRegion = 3
+            End If
+        ElseIf Entropy <= Sc Then
+            If Enthalpy < GetHffromS(Entropy) Then SubRegion = 4 Else SubRegion = 3
+        ElseIf Entropy <= SgatTmin Then
+            If Enthalpy < GetHgfromS(Entropy) Then
+                SubRegion = 4
+            ElseIf Entropy >= S2bc Or Entropy > SB23Max Or Enthalpy > HB23Max Then
+                SubRegion = 2
+            ElseIf Entropy < SB23Min Or Enthalpy < HB23Min Then
+                SubRegion = 3
+            Else
+                ' Within the range of TB23(h,s): region 3 when p2c(h,s) lies above pB23(TB23).
+                PBoundary = GetP23Boundary(GetT23_HSBoundary(Enthalpy, Entropy))
+                If GetPasmeFromBackwardEquations(Enthalpy, Entropy, 2) > PBoundary Then
+                    SubRegion = 3
+                Else
+                    SubRegion = 2
+                End If
+            End If
+        Else
+            SubRegion = 2
+        End If
+
+        If SubRegion = 4 Then
+            If Entropy < SgatT1max Then
+                ErrorFlag = True : ErrorNumber = 9290
+                Return 0
+            End If
+            Return SubRegion
+        End If
+
+        ' The outer edges are checked on the backward pressure (100 MPa; Pmin in region 2) and, in
+        ' region 2, the backward temperature (Tmax, with region 5 above it up to P5max). The small
+        ' bands allow for the error of the backward equations themselves.
+        PBoundary = GetPasmeFromBackwardEquations(Enthalpy, Entropy, SubRegion)
+        If PBoundary > Pmax * 1.001 Or (SubRegion = 2 And PBoundary < Pmin * 0.999) Then
+            ErrorFlag = True : ErrorNumber = 9170
+            Return 0
+        End If
+        If SubRegion = 2 Then
+            TBoundary = GetTasmeFromBackwardEquations(PBoundary, 3, Enthalpy, SubRegion)
+            If TBoundary > Tmax + 0.1 Then
+                ErrorFlag = True
+                If PBoundary <= P5max And TBoundary <= T5max Then ErrorNumber = 9160 Else ErrorNumber = 9170
+                Return 0
+            End If
+        End If
+
+        Return SubRegion
+
+    End Function
+
+    ''' <summary>
+    ''' Phase code of a point: -1 liquid, -2 vapour, -3 above the critical pressure (no saturation
+    ''' temperature), and in region 4 0 saturated liquid, 1 saturated vapour, 2 mixture.
+    ''' </summary>
+    Private Function GetPhase(ByVal Region As Integer, ByVal PVal As Double, ByVal TVal As Double, ByVal DVal As Double) As Integer
+
+        If EXE_Mode Then On Error Resume Next
+
+        Dim DensLiq As Double, DensVap As Double
+
+        If Region = 4 Then
+            ' DVal is compared with the saturated densities found the way CalcASME97Props finds
+            ' them; a density between the two is a mixture.
+            If TVal >= T1max Then
+                DensLiq = InitialDensityGuessPT_Region3(PVal, TVal, True, 0)
+                DensVap = InitialDensityGuessPT_Region3(PVal, TVal, True, 1)
+            Else
+                DensLiq = GetASME97PropertyResults(4, 0, 4, PVal, TVal, DVal, 0)
+                DensVap = GetASME97PropertyResults(4, 1, 4, PVal, TVal, DVal, 0)
+            End If
+            If Math.Abs(DVal - DensLiq) <= 0.001 * DensLiq Then
+                Return 0
+            ElseIf Math.Abs(DVal - DensVap) <= 0.001 * DensVap Then
+                Return 1
+            Else
+                Return 2
+            End If
+        ElseIf PVal > Pc Then
+            Return -3
+        ElseIf Region = 1 Or (Region = 3 And DVal > Dc) Then
+            Return -1
+        Else
+            Return -2
+        End If
+
+    End Function
+
+    Private Function Minimum(ByVal Value1 As Double, ByVal Value2 As Double) As Double
+        If Value1 < Value2 Then Return Value1 Else Return Value2
     End Function
 
 #End Region

@@ -149,28 +149,6 @@ Module AddInRoutines
 
     End Function
 
-    Friend Sub SetInitialFileNames()
-
-        If EXE_Mode Then
-            ' In EXE_Mode file errors here are ignored, so a failed create leaves no INI file.
-            On Error Resume Next
-        End If
-
-
-
-        ' be sure files initialize
-        INI_FileName = PathObj(1).FileNameAndPath
-
-        ' see if ini file exists, if not create
-        If Not FileExists(INI_FileName) Then
-            Dim intFileHandle As Integer = FreeFile()
-            FileOpen(intFileHandle, INI_FileName, OpenMode.Output)
-            PrintLine(intFileHandle, RENVEVIAAppNameVer.ToUpper & " INI FILE")
-            PrintLine(intFileHandle)
-            FileClose(intFileHandle)
-        End If
-
-    End Sub
 
     Private Sub SetPropertyDatabase()
 

@@ -1,0 +1,103 @@
+''' <summary>
+''' CalcASME97Props against the verification values printed in the IAPWS-IF97 release and its
+''' supplementary release on p(h,s), in SI preferred units.
+''' </summary>
+<Collection("ParameterData")>
+Public Class ASMEMod97Tests
+
+    Private Shared Sub UseSI()
+        SetUpOutputParamObjects()
+        SetUpUnitArray()
+        ParameterData.UnitSystem = Units.UNITSYSTEM_SI
+        LoadUnitPrefDefaults()
+    End Sub
+
+    Private Shared Function Calc(ByVal type1 As Integer, ByVal value1 As Double, ByVal units1 As String, ByVal type2 As Integer,
+                                 ByVal value2 As Double, ByVal units2 As String, ByVal target As propertyEnum) As Double
+        Dim cancel As Boolean
+        Dim result As Double = ASMEMod97.CalcASME97Props(type1, value1, units1, type2, value2, units2, target, cancel)
+        Assert.False(cancel)
+        Return result
+    End Function
+
+    ''' <summary>Equal to the printed value rounded to its significant digits.</summary>
+    Private Shared Sub Printed(ByVal expected As Double, ByVal actual As Double, Optional ByVal digits As Integer = 9)
+        Dim halfUnit As Double = 0.5 * 10 ^ (Math.Floor(Math.Log10(Math.Abs(expected))) - digits + 1)
+        Assert.InRange(actual, expected - halfUnit, expected + halfUnit)
+    End Sub
+
+    ' Regions 1, 2, 3 and 5 at the release's test points (region 3 at its own T-rho pair as well;
+    ' from p-T its density is iterated to 1e-6 in pressure, so 6 digits). Region 5 is IF97 as
+    ' released in 1997 (up to 10 MPa), whose coefficients the module carries.
+    <Theory>
+    <InlineData(1, 3.0, "MPa", 2, 300.0, "deg. K", 3.0, 0.00100215168, 115.331273, 0.392294792, 1507.73921, -1, 9)>
+    <InlineData(1, 30.0, "MPa", 2, 700.0, "deg. K", 30.0, 0.00542946619, 2631.49474, 5.17540298, 480.386523, -3, 9)>
+    <InlineData(2, 650.0, "deg. K", 4, 500.0, "kg/m3", 25.5837018, 0.002, 1863.43019, 4.05427273, 502.005554, -3, 9)>
+    <InlineData(1, 25.5837018, "MPa", 2, 650.0, "deg. K", 25.5837018, 0.002, 1863.43019, 4.05427273, 502.005554, -3, 6)>
+    <InlineData(1, 0.5, "MPa", 2, 1500.0, "deg. K", 0.5, 1.38455354, 5219.76332, 9.65408431, 917.071933, -2, 9)>
+    Public Sub SingleStatesMatchTheRelease(ByVal type1 As Integer, ByVal value1 As Double, ByVal units1 As String,
+                                           ByVal type2 As Integer, ByVal value2 As Double, ByVal units2 As String,
+                                           ByVal p As Double, ByVal v As Double, ByVal h As Double, ByVal s As Double,
+                                           ByVal w As Double, ByVal phase As Integer, ByVal digits As Integer)
+        UseSI()
+        Printed(p, Calc(type1, value1, units1, type2, value2, units2, propertyEnum.propertyPressure), digits)
+        Printed(v, Calc(type1, value1, units1, type2, value2, units2, propertyEnum.propertySpecificVolume), digits)
+        Printed(h, Calc(type1, value1, units1, type2, value2, units2, propertyEnum.propertyEnthalpy), digits)
+        Printed(s, Calc(type1, value1, units1, type2, value2, units2, propertyEnum.propertyEntropy), digits)
+        Printed(w, Calc(type1, value1, units1, type2, value2, units2, propertyEnum.propertySonicVelocity), digits)
+        Assert.Equal(phase, CInt(Calc(type1, value1, units1, type2, value2, units2, propertyEnum.propertyPhase)))
+        Assert.False(ASMEMod97.ErrorFlag)
+    End Sub
+
+    ' Tsat(1 MPa) = 453.035632 K and psat(500 K) = 2.63889776 MPa; temperatures come back in deg. C.
+    <Theory>
+    <InlineData(1, 1.0, "MPa", propertyEnum.propertySaturatedVapor, propertyEnum.propertyTemperature, 453.035632 - 273.15)>
+    <InlineData(2, 500.0, "deg. K", propertyEnum.propertySaturatedLiquid, propertyEnum.propertyPressure, 2.63889776)>
+    Public Sub SaturatedStatesMatchTheRelease(ByVal type1 As Integer, ByVal value1 As Double, ByVal units1 As String,
+                                              ByVal satType As Integer, ByVal target As Integer, ByVal expected As Double)
+        UseSI()
+        Printed(expected, Calc(type1, value1, units1, satType, 0, "", CType(target, propertyEnum)))
+    End Sub
+
+    <Fact>
+    Public Sub SaturatedLiquidAndVapourAreToldApart()
+        UseSI()
+        ' The compressibility factor is given for saturated vapour only.
+        Assert.Equal(GetSpecialOutputFlags(3, False),
+                     Calc(1, 1.0, "MPa", propertyEnum.propertySaturatedLiquid, 0, "", propertyEnum.propertyCompressibilityFactor))
+        Assert.InRange(Calc(1, 1.0, "MPa", propertyEnum.propertySaturatedVapor, 0, "", propertyEnum.propertyCompressibilityFactor), 0.9, 0.95)
+    End Sub
+
+    ' p1(h,s), p2a, p2c and Tsat(h,s) at the supplementary release's test points.
+    <Theory>
+    <InlineData(1500.0, 3.4, propertyEnum.propertyPressure, 58.68294423)>
+    <InlineData(2800.0, 6.5, propertyEnum.propertyPressure, 1.371012767)>
+    <InlineData(2800.0, 5.8, propertyEnum.propertyPressure, 8.414574124)>
+    <InlineData(2400.0, 6.0, propertyEnum.propertyTemperature, 425.1373305 - 273.15)>
+    Public Sub EnthalpyEntropyInputsMatchTheRelease(ByVal h As Double, ByVal s As Double, ByVal target As Integer, ByVal expected As Double)
+        UseSI()
+        Printed(expected, Calc(3, h, "kJ/kg", 6, s, "kJ/kg-K", CType(target, propertyEnum)), 10)
+        Assert.False(ASMEMod97.ErrorFlag)
+    End Sub
+
+    <Theory>
+    <InlineData(1, 1.0, "MPa", 2, 453.035632, "deg. K", 9260)>
+    <InlineData(3, 1500.0, "kJ/kg", 6, 4.0, "kJ/kg-K", 9290)>
+    <InlineData(3, 5219.76, "kJ/kg", 6, 9.654, "kJ/kg-K", 9160)>
+    <InlineData(3, -100.0, "kJ/kg", 6, 1.0, "kJ/kg-K", 9170)>
+    Public Sub InvalidCombinationsAreReported(ByVal type1 As Integer, ByVal value1 As Double, ByVal units1 As String,
+                                              ByVal type2 As Integer, ByVal value2 As Double, ByVal units2 As String,
+                                              ByVal errorNumber As Integer)
+        UseSI()
+        Dim texts As New Dictionary(Of Integer, String) From {
+            {9260, "The results are in the saturated region. Saturation properties cannot be determined using both pressure and temperature without knowing the quality. Use either pressure or temperature and select saturated liquid or vapor as the second property."},
+            {9290, "Enthalpy/Entropy Combination in the Two-Phase Region - Unable to Determine Properties"},
+            {9160, "Enthalpy/Entropy Combination in High Pressure Region 5 - Unable to Determine Properties"},
+            {9170, "Invalid Enthalpy/Entropy Combination - Out of Range"}}
+        Assert.Equal(GetSpecialOutputFlags(3, False), Calc(type1, value1, units1, type2, value2, units2, propertyEnum.propertyEnthalpy))
+        Assert.True(ASMEMod97.ErrorFlag)
+        Assert.Equal(errorNumber, ASMEMod97.ErrorNumber)
+        Assert.Equal(texts(errorNumber), ASMEMod97.ErrorMessage())
+    End Sub
+
+End Class

@@ -1,0 +1,42 @@
+<Collection("ParameterData")>
+Public Class NBSTests
+
+    Private Shared Sub UseUnitSystem(ByVal unitSystem As Integer)
+        SetUpOutputParamObjects()
+        SetUpUnitArray()
+        ParameterData.UnitSystem = unitSystem
+        LoadUnitPrefDefaults()
+    End Sub
+
+    <Fact>
+    Public Sub SteamPathGivesTheASMEResultsForAPressureTemperatureState()
+        UseUnitSystem(Units.UNITSYSTEM_ENGLISH)
+        Dim targets() As propertyEnum = {propertyEnum.propertyPressure, propertyEnum.propertyTemperature, propertyEnum.propertyEnthalpy,
+            propertyEnum.propertyDensity, propertyEnum.propertySpecificVolume, propertyEnum.propertyEntropy, propertyEnum.propertyInternalEnergy,
+            propertyEnum.propertyCp, propertyEnum.propertyCv, propertyEnum.propertySonicVelocity, propertyEnum.propertyThermalConductivity,
+            propertyEnum.propertyViscosity, propertyEnum.propertyPhase, propertyEnum.propertySuperheated}
+        For Each target As propertyEnum In targets
+            Dim cancel As Boolean, message As String = ""
+            SteamMod.CalcSteamProps(1, 100, "psia", 2, 500, "deg. F", cancel, message)
+            Assert.False(cancel, message)
+            Dim nbs As Double = SteamMod.CalcOutputProps(propertyEnum.propertyPressure, propertyEnum.propertyTemperature, target)
+            Dim asme As Double = ASMEMod97.CalcASME97Props(1, 100, "psia", 2, 500, "deg. F", target, cancel)
+            Assert.False(cancel)
+            Assert.InRange(nbs, asme - Math.Abs(asme) * 0.000000001 - 1.0E-12, asme + Math.Abs(asme) * 0.000000001 + 1.0E-12)
+            ' The preferred units the stand-in borrows for its own call are given back.
+            Assert.Equal("psia", ParameterData.PreferredUnits(0))
+        Next
+        ' 100 psia boils at 327.8 deg. F, so 500 deg. F is 172.2 deg. F of superheat.
+        Assert.InRange(SteamMod.CalcOutputProps(propertyEnum.propertyPressure, propertyEnum.propertyTemperature, propertyEnum.propertySuperheated), 172.1, 172.3)
+    End Sub
+
+    <Fact>
+    Public Sub PressureOutOfRangeAsSecondInputIsReported()
+        UseUnitSystem(Units.UNITSYSTEM_SI)
+        Dim cancel As Boolean, message As String = ""
+        SteamMod.CalcSteamProps(2, 300, "deg. C", 1, 150, "MPa", cancel, message)
+        Assert.True(cancel)
+        Assert.Equal("2nd Input Property Out Of Range", message)
+    End Sub
+
+End Class
