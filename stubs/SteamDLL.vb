@@ -38,8 +38,8 @@ Friend Module SteamDLL
         End If
         Dim firstType As Integer = type1
         If type1 > type2 Then Common.Swap(type1, type2)
-        ' The pairs ASMEMod97 can solve: P or T with any but U, H with S, or any but U and quality at
-        ' saturation.
+        ' The pairs ASMEMod97 can solve: P or T with any other but U, H with S, and P, T, H, D, V or
+        ' S at saturation.
         If type1 < 1 OrElse type1 >= type2 OrElse type1 = 7 OrElse type2 = 7 OrElse type1 >= 8 OrElse _
            Not (type1 <= 2 OrElse type2 >= 9 OrElse (type1 = 3 AndAlso type2 = 6)) Then
             ErrCode = -1

@@ -14,6 +14,7 @@ Friend Class StartForm
         SetRegionalSettings()
         SetupGlobalPaths()
         SetInitialFileNames()
+        HelpFilePath = BuildFilePath("StmCalc.chm", 1, 0)
         SetUpUnitArray()
         SetUpOutputParamObjects()
         Read_INI_INIControls()

@@ -292,7 +292,7 @@ Friend Class StmCalcMain
     End Sub
     Private Sub StmCalcMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' Closing goes ahead only when Quit returns True.
-        If Not Quit(False, True) Then e.Cancel = True
+        If CancelAction(True) OrElse Not Quit(False, True) Then e.Cancel = True
     End Sub
     Private Sub StmCalcMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The recent-file array is built here, so RecentFile and ShowRecentFile must not be used

@@ -321,7 +321,7 @@ Module StmCalcWork
         Dim RangeValue2, RangeIncr As Double
         Dim RangeSetting As inputmodeEnum
 
-        If Not RangeCheck() Then Exit Sub
+        If Not RangeCheck() Then cancelOp = True : Exit Sub
 
         GetRangeSettings(RangeSetting, RangeValue1, RangeValue2, RangeIncr)
         RangeNumValues = NumRangeCalcs()

@@ -1127,7 +1127,10 @@ CheckEntropyRegion:
             Else
                 Return 2
             End If
-        ElseIf PVal > Pc Then
+        End If
+        ' Region 3 is fixed by density and temperature; its pressure is taken from them.
+        If Region = 3 Then PVal = GetASME97PropertyResults(1, 0, 3, PVal, TVal, DVal, 0)
+        If PVal > Pc Then
             Return -3
         ElseIf Region = 1 Or (Region = 3 And DVal > Dc) Then
             Return -1

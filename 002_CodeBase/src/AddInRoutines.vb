@@ -188,13 +188,6 @@ Module AddInRoutines
 
 #Region "Show Method"
 
-    Friend Sub ShowAboutForm()
-
-        Dim AboutForm As New AboutForm
-        AboutForm.ShowDialog()
-
-    End Sub
-
     Friend Sub ShowHelp(Optional ByVal ContextID As Integer = -1)
 
         If AppDir Is Nothing Then
@@ -234,18 +227,14 @@ Module AddInRoutines
 
     End Sub
 
-    Friend Sub ShowOrderForm()
-
-        Dim orderForm As New OrderForm
-        orderForm.ShowDialog()
-
-    End Sub
-
     Friend Sub ShowUnitPrefs()
 
         Dim UnitPreferenceForm As New UnitPreferenceForm
         ' The sheet is recalculated only on OK. Cancel leaves cell results as they were.
         If UnitPreferenceForm.ShowDialog = DialogResult.OK Then
+            If Not ExcelApp.ActiveWorkbook Is Nothing AndAlso Not ExcelApp.ActiveWorkbook.ActiveSheet Is Nothing Then
+                SaveUnitPrefsToWorksheet(ExcelApp.ActiveWorkbook.ActiveSheet)
+            End If
             RecalculateAll()
         End If
 
@@ -384,14 +373,6 @@ Module AddInRoutines
         FindStandaloneDir = Not (AppDir Is Nothing)
 
     End Function
-
-    Friend Sub ShowLicenseManager()
-
-        Dim LManager As New eLManager
-        LManager.FormUsage = eLManager.FormUsageEnum.Display
-        LManager.ShowDialog()
-
-    End Sub
 
     Friend Sub SaveUnitPrefsToWorksheet(ByVal sheet As Object)
 

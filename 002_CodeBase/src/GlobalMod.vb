@@ -96,6 +96,8 @@ Partial Friend Module GlobalMod
 
     Friend Const RENVEVIAAppName As String = "SteamCalc"
     Friend Const StandaloneName As String = "SteamCalc"
+    Friend Const HomePageAddress As String = "https://www.example.com/"
+    Friend Const LatestReleaseAddress As String = "https://www.example.com/latest-release"
     Friend RENVEVIAAppNameVer As String
     Friend StandaloneNameVer As String
     Friend AppName As String

@@ -90,4 +90,18 @@ Friend Module SharedRoutines
         LogUsersToFile = False
     End Sub
 
+    Friend Sub ShowAboutForm()
+
+        Dim AboutForm As New AboutForm
+        AboutForm.ShowDialog()
+
+    End Sub
+
+    Friend Sub ShowOrderForm()
+
+        Dim orderForm As New OrderForm
+        orderForm.ShowDialog()
+
+    End Sub
+
 End Module

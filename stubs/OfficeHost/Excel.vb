@@ -26,6 +26,23 @@ Namespace Microsoft.Office.Interop.Excel
             LastHelpFile = HelpFile
             LastHelpContextID = HelpContextID
         End Sub
+
+        Public Event WorkbookOpen(Wb As Workbook)
+        Public Event WorkbookActivate(Wb As Workbook)
+        Public Event SheetActivate(Sh As Object)
+
+        ''' <summary>The host opens a workbook: it becomes active; WorkbookOpen, then WorkbookActivate.</summary>
+        Public Sub PerformWorkbookOpen(wb As Workbook)
+            ActiveWorkbook = wb
+            RaiseEvent WorkbookOpen(wb)
+            RaiseEvent WorkbookActivate(wb)
+        End Sub
+
+        ''' <summary>The user selects a sheet of the active workbook.</summary>
+        Public Sub PerformSheetActivate(sheet As Object)
+            ActiveWorkbook.ActiveSheet = sheet
+            RaiseEvent SheetActivate(sheet)
+        End Sub
     End Class
 
     Public Class AddIn

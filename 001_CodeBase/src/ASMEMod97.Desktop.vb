@@ -1,0 +1,68 @@
+Option Strict On
+Option Explicit On
+
+''' <summary>The desktop's piece of ASMEMod97: one state's shown properties into the output table.</summary>
+Partial Friend Module ASMEMod97
+
+    ''' <summary>
+    ''' Calculates every shown property of one state and stores it at set SetNumber of
+    ''' SteamMod.ResultsMatrix, in the units of its output row or column, laid out as
+    ''' SteamMod.CalcOutputProps lays the NBS results. An input error shows ErrorMessage and sets
+    ''' Cancel_Op; two saturation solutions (error 9295) show MultipleSolutionResultsForm.
+    ''' </summary>
+    Friend Sub CalcASME97Props(ByVal SetNumber As Integer, ByVal Property1Type As Integer, ByVal Property1Value As Double, _
+            ByVal Property1Units As String, ByVal Property2Type As Integer, ByVal Property2Value As Double, _
+            ByVal Property2Units As String, ByRef Cancel_Op As Boolean)
+
+        Dim prop, family, RowIndex, ColIndex As Integer
+        Dim result As Double
+        Dim tempRowColOrder As rowcolEnum
+
+        ' Single mode reads RowColOrder(0); two-point and range modes share RowColOrder(1).
+        If MainForm.InputMode = inputmodeEnum.inputmodeSingle Then
+            tempRowColOrder = OutputData.RowColOrder(0)
+        Else
+            tempRowColOrder = OutputData.RowColOrder(1)
+        End If
+
+        For ParamIndex As Integer = 1 To OutputData.ShownParameters.Length - 1
+            prop = OutputData.ShownParameters(ParamIndex).PropertyIndex
+
+            result = CalcASME97Props(Property1Type, Property1Value, Property1Units, Property2Type, _
+                                     Property2Value, Property2Units, CType(prop, propertyEnum), Cancel_Op)
+            If Cancel_Op Then Exit Sub
+
+            ' The state is the same for every property, so the first error ends the set.
+            If ErrorFlag Then
+                If ErrorNumber = 9295 Then
+                    Dim SolutionForm As New MultipleSolutionResultsForm
+                    SolutionForm.ShowDialog()
+                Else
+                    MsgBox(ErrorMessage(), MsgBoxStyle.Exclamation, RENVEVIAAppName)
+                End If
+                Cancel_Op = True
+                Exit Sub
+            End If
+
+            ' CalcASME97Props answers in the preferred units; the output may show others.
+            If Not PropOutputParams(prop).TextOnlyOutput AndAlso PropOutputParams(prop).UsesUnits AndAlso _
+                    result > GetSpecialOutputFlags(0, True) Then
+                family = PropOutputParams(prop).UnitType
+                result = ConvertUnitsInFamily(family, result, _
+                    ParameterData.PreferredUnits(If(family = CompData.UnitEnum.unitDiffT, 7, family)), _
+                    OutputData.ShownParameters(ParamIndex).Units)
+            End If
+
+            If tempRowColOrder = rowcolEnum.rowcolColData Then
+                RowIndex = ParamIndex
+                ColIndex = SetNumber
+            Else
+                RowIndex = SetNumber
+                ColIndex = ParamIndex
+            End If
+            SteamMod.ResultsMatrix(RowIndex, ColIndex) = result
+        Next
+
+    End Sub
+
+End Module

@@ -1,0 +1,69 @@
+Imports System.Runtime.InteropServices
+
+''' <summary>
+''' What the COM add-in hands the worksheet functions (SCExcelFunctions.CopyGlobals): the add-in's
+''' state, read through COMAddIn.Object.
+''' </summary>
+<ComVisible(True)> _
+<InterfaceType(ComInterfaceType.InterfaceIsDual)> _
+Public Interface ISharedObject
+    Function GetAppName() As String
+    Function GetEXEMode() As Boolean
+    Function GetInitializationState() As Boolean
+    Function GetAppDir() As String
+    Function GetAppVersion() As String
+    Function GetCalcASME() As Boolean
+    Function GetParameterData() As Object
+    Function GetPathObjObject() As Object
+    Function GetPropOutputParamsStr() As String
+    Function GetDemoType() As Integer
+End Interface
+
+''' <summary>ThisAddIn's automation object (RequestComAddInAutomationService).</summary>
+<ComVisible(True)> _
+<ClassInterface(ClassInterfaceType.None)> _
+Public Class AddInUtilities
+    Implements ISharedObject
+
+    Public Function GetAppName() As String Implements ISharedObject.GetAppName
+        Return AppName
+    End Function
+
+    Public Function GetEXEMode() As Boolean Implements ISharedObject.GetEXEMode
+        Return EXE_Mode
+    End Function
+
+    Public Function GetInitializationState() As Boolean Implements ISharedObject.GetInitializationState
+        Return InitializedAddIn
+    End Function
+
+    Public Function GetAppDir() As String Implements ISharedObject.GetAppDir
+        Return AppDir
+    End Function
+
+    Public Function GetAppVersion() As String Implements ISharedObject.GetAppVersion
+        Return AppVersion
+    End Function
+
+    Public Function GetCalcASME() As Boolean Implements ISharedObject.GetCalcASME
+        Return CalcASME
+    End Function
+
+    Public Function GetParameterData() As Object Implements ISharedObject.GetParameterData
+        Return ParameterData
+    End Function
+
+    Public Function GetPathObjObject() As Object Implements ISharedObject.GetPathObjObject
+        Return PathObjObject
+    End Function
+
+    ''' <summary>One GenerateCOutputParamString entry per propertyEnum value, joined by "|".</summary>
+    Public Function GetPropOutputParamsStr() As String Implements ISharedObject.GetPropOutputParamsStr
+        Return String.Join("|", PropOutputParams.Select(Function(p) GenerateCOutputParamString(p)))
+    End Function
+
+    Public Function GetDemoType() As Integer Implements ISharedObject.GetDemoType
+        Return DemoType
+    End Function
+
+End Class
