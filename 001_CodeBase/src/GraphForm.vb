@@ -42,7 +42,7 @@ Friend Class GraphForm
         GetRangeSettings(setting, value1, value2, incr)
         ReDim XValues(NumRangeCalcs() - 1)
         For i As Integer = 0 To XValues.Length - 1
-            XValues(i) = value1 + 1
+            XValues(i) = value1
             value1 += incr
         Next
         XLabel = AxisLabel(MainForm.Property2Name, MainForm.Property2Units)

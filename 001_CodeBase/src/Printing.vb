@@ -101,7 +101,7 @@ Friend Class OutputPrintDocument
     Friend Sub StartPrinting()
         Sections.Clear()
         For i As Integer = 0 To MainForm.PrintFormats.Length - 1
-            Sections.Add(i)
+            If MainForm.PrintFormats(i).Flag Then Sections.Add(i)
         Next
         SectionIndex = 0
         TableRow = 1

@@ -36,7 +36,7 @@ Friend Module MainWindowInput
             .WrapHeaders(0) = 0
             .WrapHeaders(1) = 0
         End With
-        'Read_INI_OutputPref()
+        Read_INI_OutputPref()
     End Sub
 
     ''' <summary>Forgets the results and the selection of the previous project.</summary>

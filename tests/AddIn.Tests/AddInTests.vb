@@ -48,11 +48,14 @@ Friend Class ExcelHost
         Dim seen As New HashSet(Of Form)
         Dim closer As New System.Windows.Forms.Timer With {.Interval = 50}
         AddHandler closer.Tick, Sub()
+                                    ' Handled from the window's own queue, so a window the reply opens gets ticks too.
                                     For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(AddressOf seen.Add).ToList()
-                                        Dim text = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                                        Messages.Add(If(text Is Nothing, f.Text, CStr(text.GetValue(f))))
-                                        If reply IsNot Nothing Then reply(f)
-                                        If f.DialogResult = DialogResult.None Then f.Close()
+                                        f.BeginInvoke(New Action(Sub()
+                                                                     Dim text = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                                                     Messages.Add(If(text Is Nothing, f.Text, CStr(text.GetValue(f))))
+                                                                     If reply IsNot Nothing Then reply(f)
+                                                                     If f.DialogResult = DialogResult.None Then f.Close()
+                                                                 End Sub))
                                     Next
                                 End Sub
         closer.Start()

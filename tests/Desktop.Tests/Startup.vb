@@ -10,6 +10,7 @@ Friend Module Startup
         SetRegionalSettings()
         SetupGlobalPaths()
         SetInitialFileNames()
+        HelpFilePath = BuildFilePath("StmCalc.chm", 1, 0)
         SetUpUnitArray()
         SetUpOutputParamObjects()
         Read_INI_INIControls()
