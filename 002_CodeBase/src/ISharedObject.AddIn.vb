@@ -1,11 +1,9 @@
-Imports System.Runtime.InteropServices
-
 ''' <summary>
 ''' What the COM add-in hands the worksheet functions (SCExcelFunctions.CopyGlobals): the add-in's
 ''' state, read through COMAddIn.Object.
 ''' </summary>
-<ComVisible(True)> _
-<InterfaceType(ComInterfaceType.InterfaceIsDual)> _
+<System.Runtime.InteropServices.ComVisible(True)> _
+<System.Runtime.InteropServices.InterfaceType(System.Runtime.InteropServices.ComInterfaceType.InterfaceIsDual)> _
 Public Interface ISharedObject
     Function GetAppName() As String
     Function GetEXEMode() As Boolean
@@ -20,8 +18,8 @@ Public Interface ISharedObject
 End Interface
 
 ''' <summary>ThisAddIn's automation object (RequestComAddInAutomationService).</summary>
-<ComVisible(True)> _
-<ClassInterface(ClassInterfaceType.None)> _
+<System.Runtime.InteropServices.ComVisible(True)> _
+<System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)> _
 Public Class AddInUtilities
     Implements ISharedObject
 

@@ -1,5 +1,3 @@
-Imports Microsoft.Office.Interop
-
 Public Class ThisAddIn
 
     Private utilities As AddInUtilities
@@ -32,11 +30,11 @@ Public Class ThisAddIn
         Return utilities
     End Function
 
-    Private Sub Application_WorkbookOpen(ByVal Wb As Excel.Workbook)
+    Private Sub Application_WorkbookOpen(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook)
         LoadDataFromOldVersion(Wb)
     End Sub
 
-    Private Sub Application_WorkbookActivate(ByVal Wb As Excel.Workbook)
+    Private Sub Application_WorkbookActivate(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook)
         If Not Wb.ActiveSheet Is Nothing Then LoadSheetSettings(Wb.ActiveSheet)
     End Sub
 

@@ -1,7 +1,3 @@
-Imports System.Windows.Forms
-Imports Microsoft.Office.Interop
-Imports Microsoft.Office.Tools.Ribbon
-
 ''' <summary>
 ''' Does Excel's part with the stand-in host: loads the add-in, clicks Initialize and calls a
 ''' worksheet function, printing what the add-in shows. Message windows are read and closed, as a

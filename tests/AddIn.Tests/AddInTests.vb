@@ -1,6 +1,3 @@
-Imports Microsoft.Office.Interop
-Imports ExcelDna.Integration
-
 ''' <summary>
 ''' Plays Excel's part: an application with a workbook and sheet, the add-in loaded as Excel loads
 ''' it (ThisAddIn start-up, its COM add-in entry, the ribbon and its Load), and the worksheet
@@ -31,7 +28,7 @@ Friend Class ExcelHost
                 Ribbon = New RENVEVIARibbon
                 Ribbon.PerformLoad()
             End Sub)
-        ExcelDnaUtil.Application = App
+        ExcelDna.Integration.ExcelDnaUtil.Application = App
         ' The installer's entry, in a registry of the tests' own.
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", IO.Path.Combine(IO.Path.GetTempPath(), "AddInTests.registry"))
         IO.Directory.CreateDirectory(InstallDir)
