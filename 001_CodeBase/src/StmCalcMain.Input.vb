@@ -37,6 +37,7 @@ Friend Module MainWindowInput
             .WrapHeaders(1) = 0
         End With
         Read_INI_OutputPref()
+        ReadRecentFiles()
     End Sub
 
     ''' <summary>Forgets the results and the selection of the previous project.</summary>
