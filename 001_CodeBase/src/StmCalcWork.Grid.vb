@@ -134,11 +134,9 @@ Partial Module StmCalcWork
     Private Function FormatResult(ByVal prop As Integer, ByVal value As Double) As String
         Dim numberFormat As String
 
-        If PropOutputParams(prop).TextOnlyOutput Then Return GridTextOnlyOutput(value, CType(prop, propertyEnum))
-        ' Markers: "N/A" where no value applies, blank where none is valid (as the add-in words them).
-        If value <= GetSpecialOutputFlags(0, True) Then
-            Return If(value > GetSpecialOutputFlags(3, True), "N/A", "")
-        End If
+        If PropOutputParams(prop).TextOnlyOutput Then Return GetTextOnlyOutput(value, CType(prop, propertyEnum))
+        ' Markers: "N/A" where no value applies, blank where none is valid.
+        If value <= GetSpecialOutputFlags(0, True) Then Return GetSpecialOutputText(value)
 
         numberFormat = GenerateNumberFormat(OutputData.Exponential, OutputData.DecAlign, OutputData.Digits)
         ' A fixed-point number beyond the magnitude limit is shown exponential.
@@ -147,24 +145,6 @@ Partial Module StmCalcWork
             numberFormat = GenerateNumberFormat(1, OutputData.DecAlign, OutputData.Digits)
         End If
         Return String.Format(numberFormat, value)
-    End Function
-
-    ''' <summary>A phase code as text, with the add-in's wording (AddInRoutines.GetTextOnlyOutput).</summary>
-    Private Function GridTextOnlyOutput(ByVal value As Double, ByVal prop As propertyEnum) As String
-        If value > GetSpecialOutputFlags(0, True) AndAlso prop = propertyEnum.propertyPhase Then
-            If value > 0.000001 And value < 0.99999 Then Return "Saturated"
-            Select Case CInt(value + 0.1)
-                Case 3, -1 : Return "Liquid"
-                Case 4, -2 : Return "Gas"
-                Case -3 : Return "Super Critical"
-                Case 5 : Return "Super Critical Liquid"
-                Case 6 : Return "Super Critical Vapor"
-                Case 2 : Return "Saturated"
-                Case 0 : Return "Saturated Liquid"
-                Case 1 : Return "Saturated Vapor"
-            End Select
-        End If
-        Return "N/A"
     End Function
 
     Friend Sub SizeOutputGrid()

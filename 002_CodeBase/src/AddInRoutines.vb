@@ -10,67 +10,6 @@ Module AddInRoutines
 
 #Region "Initialization Methods"
 
-    ''' <summary>
-    ''' Maps a phase code to text. Values at or below the flag from GetSpecialOutputFlags(0, True),
-    ''' non-phase properties and unmatched codes all give "N/A".
-    ''' </summary>
-    Friend Function GetTextOnlyOutput(ByVal PropertyValue As Double, ByVal PropertyType As GlobalMod.propertyEnum) As String
-        
-        If PropertyValue > GetSpecialOutputFlags(0, True) Then
-            If PropertyType = GlobalMod.propertyEnum.propertyPhase Then
-
-                ' Determine which phase applies and return the appropriate text
-                If PropertyValue > 0.000001 And PropertyValue < 0.99999 Then
-                    Return "Saturated"
-                Else
-                    ' Adding 0.1 before CInt rounds values that sit slightly off a whole code to
-                    ' that code. For example 0.99999 becomes 1.09999, which is 1 (Saturated
-                    ' Vapor), and -3.0 becomes -2.9, which is -3.
-                    Select Case CInt(PropertyValue + 0.1)
-                        Case 3
-                            Return "Liquid"
-                        Case 4
-                            Return "Gas"
-                        Case -3
-                            Return "Super Critical"
-                        Case 5
-                            Return "Super Critical Liquid"
-                        Case 6
-                            Return "Super Critical Vapor"
-                        Case -2
-                            Return "Gas"
-                        Case -1
-                            Return "Liquid"
-                        Case 2
-                            Return "Saturated"
-                        Case 0
-                            Return "Saturated Liquid"
-                        Case 1
-                            Return "Saturated Vapor"
-                    End Select
-                End If
-            End If
-        End If
-
-        Return "N/A"
-        
-    End Function
-
-    Friend Function GetSpecialOutputText(ByVal OutputValue As Double) As String
-        ' In EXE_Mode errors are suppressed. Values above the empty flag show "N/A", and
-        ' everything else shows an empty string.
-        If EXE_Mode Then
-            On Error Resume Next
-        End If
-        Dim EmptyValue As Double = GetSpecialOutputFlags(3, True)
-        If OutputValue > EmptyValue Then
-            Return "N/A"
-        Else
-            Return ""
-        End If
-        
-    End Function
-
     Friend Function InitializeAddIn() As Boolean
 
 
