@@ -1,8 +1,6 @@
 ' Stand-in for the Windows kernel32 calls the code declares: GetPrivateProfileString and
 ' WritePrivateProfileString really read and write INI files ([section] lines, key=value lines,
 ' names matched without regard to case); SetDllDirectory only records the folder.
-Option Strict On
-Option Explicit On
 
 Friend Module Kernel32
 

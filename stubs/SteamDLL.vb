@@ -1,8 +1,6 @@
 ' Stand-in for the NBS/NRC (1984) steam-table DLL (StmProp, StmCalc), a Windows DLL that cannot be
 ' had here. Every property is computed through the program's own IAPWS-IF97 module (ASMEMod97), so
 ' NBS results equal ASME ones. Values go in and come out in the DLL's base units.
-Option Strict On
-Option Explicit On
 
 Friend Module SteamDLL
 

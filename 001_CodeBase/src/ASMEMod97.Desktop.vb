@@ -1,6 +1,3 @@
-Option Strict On
-Option Explicit On
-
 ''' <summary>The desktop's piece of ASMEMod97: one state's shown properties into the output table.</summary>
 Partial Friend Module ASMEMod97
 

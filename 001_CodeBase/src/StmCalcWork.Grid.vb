@@ -1,6 +1,3 @@
-Option Strict On
-Option Explicit On
-
 ''' <summary>
 ''' The main window's output grid. Row 0 and column 0 hold the headers; every other cell (r, c)
 ''' shows SteamMod.ResultsMatrix(r, c). Shown property i sits in row i (rowcolColData) or column i

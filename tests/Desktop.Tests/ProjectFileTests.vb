@@ -1,6 +1,3 @@
-Imports System.IO
-Imports System.Windows.Forms
-
 Public Class ProjectFileTests
     Implements IDisposable
 
