@@ -78,7 +78,7 @@ Friend Module OutputFiles
             IO.File.WriteAllText(fileName, text)
             Return True
         Catch ex As Exception
-            AskUser("Could not write " & fileName & "." & vbCrLf & ex.Message, MsgBoxStyle.Exclamation)
+            MsgBox("Could not write " & fileName & "." & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, RENVEVIAAppName)
             Return False
         End Try
     End Function

@@ -11,9 +11,6 @@ Friend Module ProjectFiles
     ''' <summary>The open project's file; "" for a project never saved.</summary>
     Friend ProjectFileName As String = ""
 
-    ''' <summary>Every question and message of the project and output files (a test may replace it).</summary>
-    Friend AskUser As Func(Of String, MsgBoxStyle, MsgBoxResult) = Function(prompt, style) MsgBox(prompt, style, RENVEVIAAppName)
-
     ''' <summary>
     ''' Asks to save unsaved work: Yes saves, No discards, Cancel (offered when allowCancel) aborts.
     ''' Returns True to abort, also when the save did not happen.
@@ -21,7 +18,7 @@ Friend Module ProjectFiles
     Friend Function CancelAction(ByVal allowCancel As Boolean) As Boolean
         If ModelSavedFlag Then Return False
         Dim name As String = If(ProjectFileName = "", "the current project", IO.Path.GetFileName(ProjectFileName))
-        Select Case AskUser("Save changes to " & name & "?", If(allowCancel, MsgBoxStyle.YesNoCancel, MsgBoxStyle.YesNo) Or MsgBoxStyle.Question)
+        Select Case MsgBox("Save changes to " & name & "?", If(allowCancel, MsgBoxStyle.YesNoCancel, MsgBoxStyle.YesNo) Or MsgBoxStyle.Question, RENVEVIAAppName)
             Case MsgBoxResult.Yes
                 SaveProjectDialog(False)
                 Return Not ModelSavedFlag
@@ -56,7 +53,7 @@ Friend Module ProjectFiles
     Friend Sub OpenRecentFile(ByVal index As Integer)
         Dim name As String = MainForm.RecentFile(index).Substring(3)
         If Not FileExists(name) Then
-            AskUser("Could not find " & name & ".", MsgBoxStyle.Exclamation)
+            MsgBox("Could not find " & name & ".", MsgBoxStyle.Exclamation, RENVEVIAAppName)
             Return
         End If
         If CancelAction(True) Then Return
@@ -97,7 +94,7 @@ Friend Module ProjectFiles
             Next
             SaveOutputPrefs(ff)
         Catch ex As Exception
-            AskUser("Could not save " & fileName & "." & vbCrLf & ex.Message, MsgBoxStyle.Exclamation)
+            MsgBox("Could not save " & fileName & "." & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, RENVEVIAAppName)
             Return False
         Finally
             FileClose(ff)
@@ -139,7 +136,7 @@ Friend Module ProjectFiles
                 .BTN_Calculate.Enabled = CheckCalcButtonEnabled()
             End With
         Catch ex As Exception
-            AskUser("Could not open " & fileName & "." & vbCrLf & ex.Message, MsgBoxStyle.Exclamation)
+            MsgBox("Could not open " & fileName & "." & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, RENVEVIAAppName)
             Return False
         Finally
             FileClose(ff)

@@ -2,19 +2,15 @@ Public Class ProjectFileTests
     Implements IDisposable
 
     Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
-    Private ReadOnly Asked As New List(Of String)
+    Private ReadOnly Boxes As New MessageBoxes("Cancel")
     Private ReadOnly Windows As New List(Of Form)
 
     Public Sub New()
         Directory.CreateDirectory(Folder)
-        ProjectFiles.AskUser = Function(prompt, style)
-                                   Asked.Add(prompt)
-                                   Return MsgBoxResult.Cancel
-                               End Function
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        ProjectFiles.AskUser = Function(prompt, style) MsgBox(prompt, style, RENVEVIAAppName)
+        Boxes.Dispose()
         ModelSavedFlag = True
         For Each w As Form In Windows
             w.Dispose()
@@ -60,10 +56,10 @@ Public Class ProjectFileTests
         Assert.EndsWith("case.stm", b.Text)
         b.BTN_Calculate.PerformClick()
         Assert.Equal(results, Cells(b))
-        Assert.Empty(Asked)
+        Assert.Empty(Boxes.Texts)
         File.Delete(project)
         b.CM_MenuStrip_RecentFile1.PerformClick()
-        Assert.Single(Asked)
+        Assert.Single(Boxes.Texts)
         Assert.Equal("&1 " & project, b.RecentFile(0))
     End Sub
 
@@ -74,7 +70,7 @@ Public Class ProjectFileTests
         Dim results As List(Of String) = Cells(w)
         w.CM_MenuStrip_New.PerformClick()
         w.Close()
-        Assert.Equal(2, Asked.Count)
+        Assert.Equal(2, Boxes.Texts.Count)
         Assert.False(w.IsDisposed)
         Assert.False(ModelSavedFlag)
         Assert.Equal("1", w.TXT_Property1Value1.Text)
@@ -101,7 +97,7 @@ Public Class ProjectFileTests
         parser.Close()
         Assert.False(OutputFiles.SaveOutput(Path.Combine(Folder, "none", "x.txt")))
         Assert.False(ProjectFiles.SaveProject(Path.Combine(Folder, "none", "x.stm")))
-        Assert.Equal(2, Asked.Count)
+        Assert.Equal(2, Boxes.Texts.Count)
     End Sub
 
 End Class
