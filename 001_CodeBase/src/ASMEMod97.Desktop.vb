@@ -11,16 +11,9 @@ Partial Friend Module ASMEMod97
             ByVal Property1Units As String, ByVal Property2Type As Integer, ByVal Property2Value As Double, _
             ByVal Property2Units As String, ByRef Cancel_Op As Boolean)
 
-        Dim prop, family, RowIndex, ColIndex As Integer
+        Dim prop, RowIndex, ColIndex As Integer
         Dim result As Double
-        Dim tempRowColOrder As rowcolEnum
-
-        ' Single mode reads RowColOrder(0); two-point and range modes share RowColOrder(1).
-        If MainForm.InputMode = inputmodeEnum.inputmodeSingle Then
-            tempRowColOrder = OutputData.RowColOrder(0)
-        Else
-            tempRowColOrder = OutputData.RowColOrder(1)
-        End If
+        Dim tempRowColOrder As rowcolEnum = MainForm.RowColumnOrder
 
         For ParamIndex As Integer = 1 To OutputData.ShownParameters.Length - 1
             prop = OutputData.ShownParameters(ParamIndex).PropertyIndex
@@ -44,9 +37,7 @@ Partial Friend Module ASMEMod97
             ' CalcASME97Props answers in the preferred units; the output may show others.
             If Not PropOutputParams(prop).TextOnlyOutput AndAlso PropOutputParams(prop).UsesUnits AndAlso _
                     result > GetSpecialOutputFlags(0, True) Then
-                family = PropOutputParams(prop).UnitType
-                result = ConvertUnitsInFamily(family, result, _
-                    ParameterData.PreferredUnits(If(family = CompData.UnitEnum.unitDiffT, 7, family)), _
+                result = ConvertUnitsInFamily(PropOutputParams(prop).UnitType, result, DefaultOutputUnits(prop), _
                     OutputData.ShownParameters(ParamIndex).Units)
             End If
 

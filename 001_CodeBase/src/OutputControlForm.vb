@@ -243,7 +243,6 @@ Friend Module OutputControl
         Dim idx As Long
         Dim buffer As String = ""
         Dim errLocation As String = ""
-        Dim order(), units() As String
 
         If Not FileExists(INI_FileName) Then Return False
         ff = FreeFile()
@@ -254,16 +253,9 @@ Friend Module OutputControl
 
         GetInputLine("Property Order", idx, buffer, errLocation)
         If idx > 0 Then
-            order = buffer.Split(","c)
+            Dim order As String = buffer
             GetInputLine("Property Units", idx, buffer, errLocation)
-            units = buffer.Split(","c)
-            ReDim OutputData.ShownParameters(order.Length)
-            For i As Integer = 1 To order.Length
-                OutputData.ShownParameters(i).PropertyIndex = CInteger(order(i - 1))
-                OutputData.ShownParameters(i).Units = If(i <= units.Length, Trim(units(i - 1)), "")
-                ' SaveOutputPrefs writes EMPTY_VALUE for no units.
-                If OutputData.ShownParameters(i).Units = EMPTY_VALUE Then OutputData.ShownParameters(i).Units = ""
-            Next
+            ReadShownParameters(order, buffer)
         End If
         GetInputLine("Digits", idx, buffer, errLocation)
         If idx > 0 Then OutputData.Digits = CInteger(buffer)
@@ -287,5 +279,18 @@ Friend Module OutputControl
         Next
         Return True
     End Function
+
+    ''' <summary>The shown properties from the "Property Order" and "Property Units" values SaveOutputPrefs writes.</summary>
+    Friend Sub ReadShownParameters(ByVal orderText As String, ByVal unitsText As String)
+        Dim order() As String = orderText.Split(","c)
+        Dim units() As String = unitsText.Split(","c)
+        ReDim OutputData.ShownParameters(order.Length)
+        For i As Integer = 1 To order.Length
+            OutputData.ShownParameters(i).PropertyIndex = CInteger(order(i - 1))
+            OutputData.ShownParameters(i).Units = If(i <= units.Length, Trim(units(i - 1)), "")
+            ' SaveOutputPrefs writes EMPTY_VALUE for no units.
+            If OutputData.ShownParameters(i).Units = EMPTY_VALUE Then OutputData.ShownParameters(i).Units = ""
+        Next
+    End Sub
 
 End Module

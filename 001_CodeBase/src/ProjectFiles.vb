@@ -124,13 +124,7 @@ Friend Module ProjectFiles
                 For Each box As TextBox In ValueBoxes()
                     box.Text = ProjectValue(box.Name.Substring(4))
                 Next
-                Dim order() As String = Split(ProjectValue("Property Order"), ",")
-                Dim units() As String = Split(ProjectValue("Property Units"), ",")
-                ReDim OutputData.ShownParameters(order.Length)
-                For i As Integer = 1 To order.Length
-                    OutputData.ShownParameters(i).PropertyIndex = CInteger(order(i - 1))
-                    If i <= units.Length AndAlso units(i - 1) <> EMPTY_VALUE Then OutputData.ShownParameters(i).Units = units(i - 1)
-                Next
+                ReadShownParameters(ProjectValue("Property Order"), ProjectValue("Property Units"))
                 SetInputControls()
                 ClearOutput()
                 .BTN_Calculate.Enabled = CheckCalcButtonEnabled()

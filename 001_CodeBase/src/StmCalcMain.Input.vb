@@ -19,7 +19,7 @@ Friend Module MainWindowInput
             If PropOutputParams(i).AppDefault = 1 Then
                 Dim param As New CompData.ShownParameterType
                 param.PropertyIndex = i
-                param.Units = PreferredUnitsFor(i)
+                param.Units = DefaultOutputUnits(i)
                 shown.Add(param)
             End If
         Next
@@ -73,12 +73,6 @@ Friend Module MainWindowInput
 #End Region
 
 #Region " Input Editing "
-
-    Private Function PreferredUnitsFor(ByVal prop As Integer) As String
-        If Not PropOutputParams(prop).UsesUnits Then Return ""
-        If PropOutputParams(prop).UnitType = CompData.UnitEnum.unitDiffT Then Return ParameterData.PreferredUnits(7)
-        Return ParameterData.PreferredUnits(PropOutputParams(prop).UnitType)
-    End Function
 
     Private Function IsSaturatedChoice(ByVal prop As propertyEnum) As Boolean
         Return prop = propertyEnum.propertySaturatedLiquid OrElse prop = propertyEnum.propertySaturatedVapor
@@ -150,7 +144,7 @@ Friend Module MainWindowInput
             For Each unitName As String In Units.UnitFamily(PropOutputParams(prop).UnitType)
                 unitsCombo.Items.Add(unitName)
             Next
-            unitsCombo.RENVEVIAListSetSelectedItem(PreferredUnitsFor(prop))
+            unitsCombo.RENVEVIAListSetSelectedItem(DefaultOutputUnits(prop))
             If unitsCombo.SelectedIndex < 0 AndAlso unitsCombo.Items.Count > 0 Then unitsCombo.SelectedIndex = 0
         End If
         unitsCombo.Enabled = unitsCombo.Items.Count > 0
