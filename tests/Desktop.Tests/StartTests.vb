@@ -11,8 +11,8 @@ Public Class StartTests
         Using program As Process = Process.Start(New ProcessStartInfo("mono", """" & exe & """") With {.UseShellExecute = False})
             Dim deadline As Date = Now.AddSeconds(60)
             Do Until program.WaitForExit(500) OrElse Now > deadline
-                ' The refusal is the message window titled with the program's name alone.
-                Dim search As Process = Process.Start(New ProcessStartInfo("xdotool", "search --name ^" & RENVEVIAAppName & "$") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                ' The refusal is this program's shown message window, titled with the program's name alone.
+                Dim search As Process = Process.Start(New ProcessStartInfo("xdotool", "search --pid " & program.Id & " --onlyvisible --name ^" & RENVEVIAAppName & "$") With {.UseShellExecute = False, .RedirectStandardOutput = True})
                 Dim window As String = search.StandardOutput.ReadLine()
                 search.WaitForExit()
                 If window IsNot Nothing Then
