@@ -27,15 +27,7 @@ Friend Module HelpMenu
 
         ' The file's existence is checked first, so a missing help file gives a message.
         If Not FileExists(HelpFilePath) Then
-            Beep()
-            Dim Msg As String
-            Msg = "Could not find a StmCalc.chm file in the "
-            Msg = Msg & RENVEVIAAppNameVer
-            Msg = Msg & " installation directory."
-            Msg = Msg & " You may need to reinstall "
-            Msg = Msg & RENVEVIAAppNameVer
-            Msg = Msg & "."
-            MsgBox(Msg, MsgBoxStyle.Exclamation, RENVEVIAAppName)
+            ShowHelpFileMissing("StmCalc.chm")
             Return
         End If
 

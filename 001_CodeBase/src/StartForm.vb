@@ -8,16 +8,8 @@ Friend Class StartForm
 
         SetFonts(Me)
 
-        EXE_Mode = True
-        EMPTY_VALUE = "None"
-        SetVersionInfo()
-        SetRegionalSettings()
-        SetupGlobalPaths()
-        SetInitialFileNames()
+        RunStartupRoutines()
         HelpFilePath = BuildFilePath("StmCalc.chm", 1, 0)
-        SetUpUnitArray()
-        SetUpOutputParamObjects()
-        Read_INI_INIControls()
 
         LoadingForm = New CancelForm
         If DemoType = DemoTypes.demo_NotDemo Then LoadingForm.ShowStartupMessage(True)

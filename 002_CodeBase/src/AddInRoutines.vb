@@ -144,15 +144,7 @@ Module AddInRoutines
         ' The file's existence is checked first, so a missing help file gives a message instead of
         ' an Excel error.
         If Not FileExists(AppDir & "\StmCalcAdd.chm") Then
-            Beep()
-            Dim Msg As String
-            Msg = "Could not find a StmCalcAdd.chm file in the "
-            Msg = Msg & RENVEVIAAppNameVer
-            Msg = Msg & " installation directory."
-            Msg = Msg & " You may need to reinstall "
-            Msg = Msg & RENVEVIAAppNameVer
-            Msg = Msg & "."
-            MsgBox(Msg, MsgBoxStyle.Exclamation, RENVEVIAAppName)
+            ShowHelpFileMissing("StmCalcAdd.chm")
             Return
         End If
 

@@ -4,6 +4,35 @@
 ''' </summary>
 Friend Module SharedRoutines
 
+    ''' <summary>
+    ''' The start-up both parts run before the licence is checked: version, regional settings,
+    ''' paths, the INI file, the unit table, the output properties and the INI controls.
+    ''' </summary>
+    Friend Sub RunStartupRoutines()
+        EXE_Mode = True
+        EMPTY_VALUE = "None"
+        SetVersionInfo()
+        SetRegionalSettings()
+        SetupGlobalPaths()
+        SetInitialFileNames()
+        SetUpUnitArray()
+        SetUpOutputParamObjects()
+        Read_INI_INIControls()
+    End Sub
+
+    ''' <summary>Tells the user that a help file is not in the installation directory.</summary>
+    Friend Sub ShowHelpFileMissing(ByVal HelpFileName As String)
+        Beep()
+        Dim Msg As String
+        Msg = "Could not find a " & HelpFileName & " file in the "
+        Msg = Msg & RENVEVIAAppNameVer
+        Msg = Msg & " installation directory."
+        Msg = Msg & " You may need to reinstall "
+        Msg = Msg & RENVEVIAAppNameVer
+        Msg = Msg & "."
+        MsgBox(Msg, MsgBoxStyle.Exclamation, RENVEVIAAppName)
+    End Sub
+
     Friend Sub SetInitialFileNames()
 
         If EXE_Mode Then

@@ -6,16 +6,8 @@ Public Class ThisAddIn
 
         ExcelApp = Me.Application
 
-        ' The same start-up the desktop's StartForm runs; the licence is checked by Initialize.
-        EXE_Mode = True
-        EMPTY_VALUE = "None"
-        SetVersionInfo()
-        SetRegionalSettings()
-        SetupGlobalPaths()
-        SetInitialFileNames()
-        SetUpUnitArray()
-        SetUpOutputParamObjects()
-        Read_INI_INIControls()
+        ' The start-up the desktop's StartForm runs too; the licence is checked by Initialize.
+        RunStartupRoutines()
         Read_INI_File(0)
 
         AddHandler ExcelApp.WorkbookOpen, AddressOf Application_WorkbookOpen

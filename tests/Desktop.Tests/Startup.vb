@@ -4,16 +4,8 @@
 ''' </summary>
 Friend Module Startup
     Friend Function OpenMainWindow() As StmCalcMain
-        EXE_Mode = True
-        EMPTY_VALUE = "None"
-        SetVersionInfo()
-        SetRegionalSettings()
-        SetupGlobalPaths()
-        SetInitialFileNames()
+        RunStartupRoutines()
         HelpFilePath = BuildFilePath("StmCalc.chm", 1, 0)
-        SetUpUnitArray()
-        SetUpOutputParamObjects()
-        Read_INI_INIControls()
         MainForm = New StmCalcMain
         MainForm.Show()
         Return MainForm
