@@ -59,21 +59,18 @@ Module AddInRoutines
             End Try
         End If
 
-        If EXE_Mode Then
-            If Not FoundLicFile And DemoType = 0 Then
-                Dim Msg As String = GetUserInfoFromLicense(0, False)
-                ' FoundLicFile is read again after GetUserInfoFromLicense. The message is shown
-                ' only if it is still false.
-                If Not FoundLicFile Then
-                    MsgBox(Msg, MsgBoxStyle.Critical, RENVEVIAAppName)
-                    Return False
-                End If
-            End If
-
-            If Not CheckProtection() Then
+        If Not FoundLicFile And DemoType = 0 Then
+            Dim Msg As String = GetUserInfoFromLicense(0, False)
+            ' FoundLicFile is read again after GetUserInfoFromLicense. The message is shown
+            ' only if it is still false.
+            If Not FoundLicFile Then
+                MsgBox(Msg, MsgBoxStyle.Critical, RENVEVIAAppName)
                 Return False
             End If
+        End If
 
+        If Not CheckProtection() Then
+            Return False
         End If
 
 
