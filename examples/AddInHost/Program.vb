@@ -1,11 +1,16 @@
 ''' <summary>
 ''' Does Excel's part with the stand-in host: loads the add-in, clicks Initialize and calls a
-''' worksheet function, printing what the add-in shows. Message windows are read and closed, as a
-''' user would, so nothing waits for a click.
+''' worksheet function, printing what the add-in shows and the add-ins Excel has registered.
+''' Message windows are read and closed, as a user would, so nothing waits for a click.
 ''' </summary>
 Module Program
 
+    ''' <summary>Excel runs an add-in in an application domain of its own, with no entry assembly.</summary>
     Sub Main()
+        AppDomain.CreateDomain("StmCalcAdd", Nothing, AppDomain.CurrentDomain.SetupInformation).DoCallBack(AddressOf AsExcel)
+    End Sub
+
+    Private Sub AsExcel()
         ' The installer's registry entry (InstallFolder), in a registry of the example's own.
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", IO.Path.Combine(IO.Path.GetTempPath(), "AddInHost.registry"))
         Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\SOFTWARE\BrimeRia\SteamCalc 1.2", "InstallFolder", AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c))
@@ -30,6 +35,7 @@ Module Program
 
         Console.WriteLine("Clicking Initialize")
         AsUser(Sub() DirectCast(Control(ribbon, "BTN_Initialize"), RibbonButton).PerformClick())
+        Console.WriteLine("Excel's add-ins: " & String.Join(", ", app.AddIns.Cast(Of Excel.AddIn)().Select(Function(a) a.Name)))
         PrintRibbon(ribbon)
 
         ' Excel-DNA calls the worksheet function with Excel's Application set.
