@@ -149,7 +149,7 @@ Friend Class OutputPrintDocument
     Private Function InputLine(ByVal name As String, ByVal units As String, ByVal ParamArray labelsAndBoxes() As Control) As String
         Dim text As String = name & If(units = "", ":", " (" & units & "):")
         For i As Integer = 0 To labelsAndBoxes.Length - 1 Step 2
-            If labelsAndBoxes(i + 1).Visible AndAlso labelsAndBoxes(i + 1).Enabled Then
+            If labelsAndBoxes(i + 1).Visible Then
                 text &= "  " & labelsAndBoxes(i).Text & " " & labelsAndBoxes(i + 1).Text
             End If
         Next

@@ -72,6 +72,32 @@ Public Class PrintGraphTests
         Assert.InRange(together.Count, tableOnly, tableOnly + 1)
     End Sub
 
+    ''' <summary>The title page's input lines, below the title and date, as PNG bytes.</summary>
+    Private Shared Function InputLines(ByVal page As Bitmap) As Byte()
+        Using lines As Bitmap = page.Clone(New Rectangle(0, 125, page.Width, 125), page.PixelFormat), png As New MemoryStream
+            lines.Save(png, Imaging.ImageFormat.Png)
+            Return png.ToArray()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub PreviewTitleShowsTheValuesWhileItsDialogDisablesTheMainWindow()
+        ' The preview is a dialog owned by the main window; its document draws while that window is disabled.
+        Dim disabled As Boolean, titles As New List(Of Byte())
+        Using preview As New Form
+            AddHandler preview.Shown, Sub()
+                                          disabled = Not Main.TXT_Property2Inc.Enabled
+                                          titles.Add(InputLines(PrintPages(True, False, False)(0)))
+                                          Main.TXT_Property2Inc.Text = "60"
+                                          titles.Add(InputLines(PrintPages(True, False, False)(0)))
+                                          preview.Close()
+                                      End Sub
+            preview.ShowDialog(Main)
+        End Using
+        Assert.True(disabled)
+        Assert.NotEqual(titles(0), titles(1))
+    End Sub
+
     ''' <summary>The grid's value of shown property k at range set n.</summary>
     Private Function Shown(ByVal k As Integer, ByVal n As Integer) As Double
         If Main.RowColumnOrder = rowcolEnum.rowcolColData Then Return CDbl(Main.GRD_Output(n, k).Value)
