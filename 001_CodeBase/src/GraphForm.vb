@@ -37,14 +37,7 @@ Friend Class GraphForm
     Friend Function LoadRangeResults() As Boolean
         If MainForm.InputMode <> inputmodeEnum.inputmode2ndRange OrElse MainForm.GRD_Output.RowCount = 0 Then Return False
         ' The x values are the ones CalculateOutput_Range stepped property 2 through.
-        Dim setting As inputmodeEnum
-        Dim value1, value2, incr As Double
-        GetRangeSettings(setting, value1, value2, incr)
-        ReDim XValues(NumRangeCalcs() - 1)
-        For i As Integer = 0 To XValues.Length - 1
-            XValues(i) = value1
-            value1 += incr
-        Next
+        XValues = RangeXValues
         XLabel = AxisLabel(MainForm.Property2Name, MainForm.Property2Units)
         For k As Integer = 1 To OutputData.ShownParameters.Length - 1
             Dim prop As Integer = OutputData.ShownParameters(k).PropertyIndex

@@ -11,6 +11,9 @@ Partial Module StmCalcWork
     ''' <summary>The input mode the shown output was calculated in.</summary>
     Private OutputMode As inputmodeEnum
 
+    ''' <summary>The values property 2 took in the last range calculation, one per set.</summary>
+    Friend RangeXValues() As Double
+
 #Region " Output Grid "
 
     Private Function OutputOrder(ByVal mode As inputmodeEnum) As rowcolEnum

@@ -325,10 +325,12 @@ Module StmCalcWork
 
         GetRangeSettings(RangeSetting, RangeValue1, RangeValue2, RangeIncr)
         RangeNumValues = NumRangeCalcs()
+        ReDim RangeXValues(RangeNumValues - 1)
 
         If CalcASME Then
             'Calculate ASME properites for each state
             For RangeLoopIndex As Integer = 1 To RangeNumValues
+                RangeXValues(RangeLoopIndex - 1) = RangeValue1
                 ASMEMod97.CalcASME97Props(RangeLoopIndex, CType(prop1Type, Integer), prop1Val, prop1Units, _
                         CType(prop2Type, Integer), RangeValue1, prop2Units, cancelOp)
 
@@ -341,6 +343,7 @@ Module StmCalcWork
         Else
             'Calculate state & output properties for each state
             For RangeLoopIndex As Integer = 1 To RangeNumValues
+                RangeXValues(RangeLoopIndex - 1) = RangeValue1
 
                 'Calculate state properties
                 SteamMod.CalcSteamProps(CType(prop1Type, propertyEnum), prop1Val, prop1Units, _

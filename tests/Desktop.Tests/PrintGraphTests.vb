@@ -109,6 +109,8 @@ Public Class PrintGraphTests
         Dim enthalpy As Integer = PropOutputParams(propertyEnum.propertyEnthalpy).DisplayOrder
         Dim temperature As Integer = PropOutputParams(propertyEnum.propertyTemperature).DisplayOrder
         Main.SelectedProperty = propertyEnum.propertyEnthalpy
+        ' Edited after the calculation: the graph keeps the calculated points.
+        Main.TXT_Property2Value1.Text = "30"
         Main.BTN_Graph.PerformClick()
         Dim graph As GraphForm = Application.OpenForms.OfType(Of GraphForm)().Single()
         Assert.Equal(30, graph.XValues.Length)
