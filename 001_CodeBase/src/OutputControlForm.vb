@@ -235,21 +235,24 @@ Friend Module OutputControl
     End Function
 
     ''' <summary>
-    ''' Reads what SaveOutputPrefs wrote under [Output Preferences]. Without the file or the section
-    ''' it returns False and OutputData stays as it was; a missing key leaves its value.
+    ''' Reads what SaveOutputPrefs wrote under [Output Preferences], or, when sectionLoaded, in the
+    ''' section LoadHeadingData kept last (a project file's). Without the file or the section it
+    ''' returns False and OutputData stays as it was; a missing key leaves its value.
     ''' </summary>
-    Friend Function Read_INI_OutputPref() As Boolean
+    Friend Function Read_INI_OutputPref(Optional ByVal sectionLoaded As Boolean = False) As Boolean
         Dim ff As Integer
         Dim idx As Long
         Dim buffer As String = ""
         Dim errLocation As String = ""
 
-        If Not FileExists(INI_FileName) Then Return False
-        ff = FreeFile()
-        FileOpen(ff, INI_FileName, OpenMode.Input)
-        LoadHeadingData(ff, "[Output Preferences]", idx, False)
-        FileClose(ff)
-        If idx = 0 Then Return False
+        If Not sectionLoaded Then
+            If Not FileExists(INI_FileName) Then Return False
+            ff = FreeFile()
+            FileOpen(ff, INI_FileName, OpenMode.Input)
+            LoadHeadingData(ff, "[Output Preferences]", idx, False)
+            FileClose(ff)
+            If idx = 0 Then Return False
+        End If
 
         GetInputLine("Property Order", idx, buffer, errLocation)
         If idx > 0 Then

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Project files: the inputs, mode, database and shown properties of one calculation as
+''' Project files: the inputs, mode, database and output preferences of one calculation as
 ''' "Key= value" lines under [SteamCalc Project]; and the four recent files, kept in the INI file.
 ''' </summary>
 Friend Module ProjectFiles
@@ -124,7 +124,7 @@ Friend Module ProjectFiles
                 For Each box As TextBox In ValueBoxes()
                     box.Text = ProjectValue(box.Name.Substring(4))
                 Next
-                ReadShownParameters(ProjectValue("Property Order"), ProjectValue("Property Units"))
+                Read_INI_OutputPref(sectionLoaded:=True)
                 SetInputControls()
                 ClearOutput()
                 .BTN_Calculate.Enabled = CheckCalcButtonEnabled()

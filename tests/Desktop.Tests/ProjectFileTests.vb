@@ -38,6 +38,9 @@ Public Class ProjectFileTests
     Public Sub SavedProjectOpensIntoFreshWindowWithSameInputsAndResults()
         Dim a As StmCalcMain = CalculatedWindow()
         a.CM_MenuStrip_NBS.PerformClick()
+        ' Output preferences the project saves and the fresh window's start does not share.
+        OutputData.Digits = 3
+        OutputData.RowColOrder(0) = rowcolEnum.rowcolRowData
         a.BTN_Calculate.PerformClick()
         Dim results As List(Of String) = Cells(a)
         Dim project As String = Path.Combine(Folder, "case.stm")
