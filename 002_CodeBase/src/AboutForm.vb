@@ -26,6 +26,7 @@ Friend Class AboutForm
         LBL_AppTitle.Text = StandaloneName & " " & AppVersion(3) & "." & AppVersion(4) & "." & AppVersion.Substring(5) & " Addin " & VersionDate
         LBL_Copyright.Text = GetCopyrightInfo(False)
         LBL_Warning.Text = GetWarningText()
+        LBL_LicenseHeader.Text = "License Information:"
         ' When no installation folder is found, the error replaces the license text and no license
         ' lookup runs.
         If AppDir Is Nothing Then

@@ -8,6 +8,7 @@ Public Class HelpTests
         Dim about As New AboutForm
         about.Show()
         Assert.Contains(AppVersion(3) & "." & AppVersion(4) & "." & AppVersion.Substring(5), about.LBL_AppTitle.Text)
+        Assert.Equal("License Information:", about.LBL_LicenseHeader.Text)
         Assert.Equal("No license found for " & RENVEVIAAppNameVer & ".", about.LBL_LicenseInfo.Text)
         about.Close()
         main.Close()
