@@ -48,20 +48,17 @@ Friend Module SteamDLL
         Dim v1 As Double = values(type1)
         Dim t1 As Integer = If(type1 = 5, 4, type1)
         Dim st() As Double = Nothing, liq(StateTargets.Length - 1) As Double
-        ' Saturated liquid asked for: the plain fields still hold the vapour.
-        Dim errNo As Integer = CalcState(t1, v1, InUnits(type1), If(type2 = 9, 10, If(type2 = 5, 4, type2)), values(type2), If(type2 > 8, "", InUnits(type2)), st)
-        If errNo = 0 AndAlso st(2) >= 0 AndAlso st(2) <= 1 Then
-            If type2 >= 8 Then
-                errNo = CalcState(t1, v1, InUnits(type1), 9, 0, "", liq)
-            Else
-                errNo = CalcState(1, st(0), "MPa", 9, 0, "", liq)
-            End If
-        End If
+        Dim errNo As Integer = CalcState(t1, v1, InUnits(type1), If(type2 = 5, 4, type2), values(type2), If(type2 > 8, "", InUnits(type2)), st)
+        ' The given side first; then the vapour and the liquid at its pressure.
+        If errNo = 0 AndAlso type2 = 9 Then errNo = CalcState(1, st(0), "MPa", 10, 0, "", st)
+        If errNo = 0 AndAlso st(2) >= 0 AndAlso st(2) <= 1 Then errNo = CalcState(1, st(0), "MPa", 9, 0, "", liq)
         If errNo <> 0 Then
             ErrCode = NBSErrorCode(errNo, firstType)
             Exit Sub
         End If
 
+        ' ASMEMod97's 5 and 6, above one critical value only, are the DLL's -3 and -2.
+        If st(2) = 5 Then st(2) = -3 Else If st(2) = 6 Then st(2) = -2
         Pres = st(0) : Temp = st(1) : Qual = If(type2 = 9, 0, st(2))
         Enth = st(3) : Rho = st(4) : Entrop = st(5) : Energy = st(6) : Cp = st(7) : Cv = st(8)
         Sound = st(9) : TCond = st(10) : DVisc = st(11)

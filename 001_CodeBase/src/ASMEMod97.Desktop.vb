@@ -5,7 +5,8 @@ Partial Friend Module ASMEMod97
     ''' Calculates every shown property of one state and stores it at set SetNumber of
     ''' SteamMod.ResultsMatrix, in the units of its output row or column, laid out as
     ''' SteamMod.CalcOutputProps lays the NBS results. An input error shows ErrorMessage and sets
-    ''' Cancel_Op; two saturation solutions (error 9295) show MultipleSolutionResultsForm.
+    ''' Cancel_Op; two saturation solutions (error 9295) show MultipleSolutionResultsForm, and the
+    ''' one chosen is calculated.
     ''' </summary>
     Friend Sub CalcASME97Props(ByVal SetNumber As Integer, ByVal Property1Type As Integer, ByVal Property1Value As Double, _
             ByVal Property1Units As String, ByVal Property2Type As Integer, ByVal Property2Value As Double, _
@@ -26,7 +27,13 @@ Partial Friend Module ASMEMod97
             If ErrorFlag Then
                 If ErrorNumber = 9295 Then
                     Dim SolutionForm As New MultipleSolutionResultsForm
-                    SolutionForm.ShowDialog()
+                    ' The chosen solution's state fills the set; the choice serves this state only.
+                    If SolutionForm.ShowDialog() = DialogResult.OK Then
+                        CalcASME97Props(SetNumber, Property1Type, Property1Value, Property1Units, Property2Type, _
+                                        Property2Value, Property2Units, Cancel_Op)
+                        EnthalpyRange = 0
+                        Exit Sub
+                    End If
                 Else
                     MsgBox(ErrorMessage(), MsgBoxStyle.Exclamation, RENVEVIAAppName)
                 End If

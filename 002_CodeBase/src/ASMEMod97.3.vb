@@ -438,8 +438,8 @@ Partial Module ASMEMod97
         ' 0.00309, bq ^ 0.6 ≈ 0.0312, Expo ≈ 4.64 and Fac ≈ 324.
         bq = Abs(TBAR - 1.0) + Q(4)
         Expo = 2.0 + Q(5) / bq ^ 0.6
-        ' Far from TBAR = 1 the factor is 1 / bq; close to it the factor is Q(6) / bq ^ 0.6.
-        If bq >= 1.0 Then
+        ' At and above TBAR = 1 the factor is 1 / bq; below it the factor is Q(6) / bq ^ 0.6.
+        If TBAR >= 1.0 Then
             Fac = 1.0 / bq
         Else
             Fac = Q(6) / bq ^ 0.6
@@ -458,9 +458,9 @@ Partial Module ASMEMod97
     End Function
 
     ''' <summary>
-    ''' IFlag picks the quantity: 1 pressure to MPa, 2 temperature to K, 3 enthalpy to kJ/kg, 4
-    ''' density to kg/m3, 5 specific volume to m3/kg, 6 entropy to kJ/kg-K and 8 through
-    ''' Convert_To_Decimal. Any other flag returns the value unchanged.
+    ''' IFlag picks the quantity: 1 pressure to MPa, 2 temperature to K, 3 enthalpy and 7 internal
+    ''' energy to kJ/kg, 4 density to kg/m3, 5 specific volume to m3/kg, 6 entropy to kJ/kg-K and 8
+    ''' through Convert_To_Decimal. Any other flag returns the value unchanged.
     ''' </summary>
     Private Function SetASME97InProp(ByVal IFlag As Integer, ByVal InValue As Double, ByVal InUnits As String) As Double
         If EXE_Mode Then On Error Resume Next
@@ -470,7 +470,7 @@ Partial Module ASMEMod97
                 SetASME97InProp = Units.ConvertPressure(InValue, InUnits, "MPa")
             Case 2
                 SetASME97InProp = Units.ConvertTemperature(InValue, InUnits, "deg. K", False)
-            Case 3
+            Case 3, 7
                 ' Enthalpy, density, volume and entropy are converted in two steps through the
                 ' English unit, so each unit only needs a factor to and from that unit.
                 SetASME97InProp = InValue * Units.Convert_To_Btu_p_lbm(InUnits) * Units.Convert_From_Btu_p_lbm("kJ/kg")

@@ -257,10 +257,10 @@ Partial Friend Module ASMEMod97
                             Select Case Property2Type
                                 Case 4
                                     Dasme = InProp2
-                                    IterateToGetPasme(4, InProp2, SatState, Region, Pasme, Tasme, Dasme)
+                                    Pasme = GetASME97PropertyResults(1, SatState, Region, Pasme, Tasme, Dasme, Quality)
                                 Case 5
                                     Dasme = 1 / InProp2
-                                    IterateToGetPasme(4, InProp2, SatState, Region, Pasme, Tasme, Dasme)
+                                    Pasme = GetASME97PropertyResults(1, SatState, Region, Pasme, Tasme, Dasme, Quality)
                                 Case 3
                                     IterateToGetPamseDasmeRegion3(3, InProp2, Pasme, Tasme, Dasme)
                                 Case 6
@@ -305,7 +305,7 @@ Partial Friend Module ASMEMod97
                                     Case 4
                                         PropLiq = GetASME97PropertyResults(4, 0, Region, Pasme, Tasme, Dasme, Quality)
                                         PropVap = GetASME97PropertyResults(4, 1, Region, Pasme, Tasme, Dasme, Quality)
-                                        Quality = (InProp2 - PropLiq) / (PropVap - PropLiq)
+                                        Quality = (1 / InProp2 - 1 / PropLiq) / (1 / PropVap - 1 / PropLiq)
                                     Case 5
                                         PropLiq = GetASME97PropertyResults(5, 0, Region, Pasme, Tasme, Dasme, Quality)
                                         PropVap = GetASME97PropertyResults(5, 1, Region, Pasme, Tasme, Dasme, Quality)
@@ -329,7 +329,7 @@ Partial Friend Module ASMEMod97
                                     Case 4
                                         PropLiq = GetASME97PropertyResults(4, 0, Region, Pasme, Tasme, Dasme, Quality)
                                         PropVap = GetASME97PropertyResults(4, 1, Region, Pasme, Tasme, Dasme, Quality)
-                                        Quality = (InProp2 - PropLiq) / (PropVap - PropLiq)
+                                        Quality = (1 / InProp2 - 1 / PropLiq) / (1 / PropVap - 1 / PropLiq)
                                     Case 5
                                         PropLiq = GetASME97PropertyResults(5, 0, Region, Pasme, Tasme, Dasme, Quality)
                                         PropVap = GetASME97PropertyResults(5, 1, Region, Pasme, Tasme, Dasme, Quality)
@@ -725,7 +725,7 @@ Partial Friend Module ASMEMod97
                 Tasme = Tasme * 1.01
             End If
         Loop While Iter < 100
-        If Iter > 100 Then
+        If Iter >= 100 Then
             ErrorFlag = True
             ErrorNumber = 9510
         End If
@@ -764,11 +764,8 @@ Partial Friend Module ASMEMod97
         Index = 1
         Dim Direction, Tguess, D2 As Double
         ' Saturated vapor enthalpy peaks at T_HvMax, so a value above HvatTmin can match two
-        ' saturation temperatures. Such input gets error 9295 and is not solved.
-        If HvRange = 2 Then
-            ErrorNumber = 9295
-            ErrorFlag = True
-        Else
+        ' saturation temperatures: each bracket is solved into its own slot.
+        For Index = 1 To HvRange
             Dim P2, T2, Prop2, PropCalc, RelError As Double
             Select Case UserPropType
                 Case 3
@@ -848,7 +845,7 @@ Partial Friend Module ASMEMod97
                 Else
                     Dguess = GetASME97PropertyResults(4, stateSaturation, Region, Pguess, Tguess, Dguess, 0)
                 End If
-                PropCalc = GetASME97PropertyResults(UserPropType, stateSaturation, Region, Pguess, Tguess, Dguess, 0)
+                PropCalc = GetASME97PropertyResults(UserPropType, stateSaturation, Region, Pguess, Tguess, Dguess, Qual)
                 ' Relative error is used for a nonzero target; absolute error for a zero target
                 ' avoids dividing by zero.
                 If PropValue <> 0 Then
@@ -878,23 +875,36 @@ Partial Friend Module ASMEMod97
             TsatArr(Index) = Tguess
             PsatArr(Index) = Pguess
             DsatArr(Index) = Dguess
+        Next
+        ' Two solutions are shown in the preferred units by MultipleSolutionResultsForm, which puts
+        ' the user's choice in EnthalpyRange; without a choice the input gets error 9295.
+        Index = 1
+        If HvRange = 2 Then
+            For Index = 1 To 2
+                MultTemperature(Index) = SteamMod.GetASME97ResultsInUserUnits(TsatArr(Index), GlobalMod.propertyEnum.propertyTemperature)
+                MultPressure(Index) = SteamMod.GetASME97ResultsInUserUnits(PsatArr(Index), GlobalMod.propertyEnum.propertyPressure)
+            Next
+            If EnthalpyRange <> 1 And EnthalpyRange <> 2 Then
+                ErrorNumber = 9295
+                ErrorFlag = True
+                Exit Sub
+            End If
+            Index = EnthalpyRange
         End If
-        ' Only slot 1 of the saturation arrays is filled and read, so EnthalpyRange is 1 here.
-        EnthalpyRange = 1
         ' The input itself is returned for the matching output (type 1 pressure, 2 temperature, 4
         ' density). The caller gets the exact given value, not the iterated one.
         If UserPropType <> 2 Then
-            Tasme = TsatArr(EnthalpyRange)
+            Tasme = TsatArr(Index)
         Else
             Tasme = PropValue
         End If
         If UserPropType <> 1 Then
-            Pasme = PsatArr(EnthalpyRange)
+            Pasme = PsatArr(Index)
         Else
             Pasme = PropValue
         End If
         If UserPropType <> 4 Then
-            Dasme = DsatArr(EnthalpyRange)
+            Dasme = DsatArr(Index)
         Else
             Dasme = PropValue
         End If
@@ -953,14 +963,17 @@ Partial Friend Module ASMEMod97
             Pdelta = Pasme * 1.005
             Dim PropDelta As Double = GetASME97PropertyResults(UserPropType, stateSaturation, Region, Pdelta, Tasme, Dasme, 0)
             Slope = (PropCalc - PropDelta) / (Pasme - Pdelta)
-            ' A flat slope would divide by zero, so pressure is nudged up 1% instead.
-            If Slope <> 0 Then
+            ' A flat slope would divide by zero, so pressure is nudged up 1%; a step to zero or below
+            ' halves the pressure instead.
+            If Slope = 0 Then
+                Pasme = Pasme * 1.01
+            ElseIf Pasme + (PropInASMEUnits - PropCalc) / Slope > 0 Then
                 Pasme = Pasme + (PropInASMEUnits - PropCalc) / Slope
             Else
-                Pasme = Pasme * 1.01
+                Pasme = Pasme / 2
             End If
         Loop While Iter < 100
-        If Iter > 100 Then
+        If Iter >= 100 Then
             ErrorFlag = True
             ErrorNumber = 9500
         End If

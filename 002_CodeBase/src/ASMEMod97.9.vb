@@ -1101,8 +1101,10 @@ CheckEntropyRegion:
     End Function
 
     ''' <summary>
-    ''' Phase code of a point: -1 liquid, -2 vapour, -3 above the critical pressure (no saturation
-    ''' temperature), and in region 4 0 saturated liquid, 1 saturated vapour, 2 mixture.
+    ''' Phase code of a point: -1 liquid, -2 vapour, -3 above the critical pressure and temperature,
+    ''' 5 above the critical pressure only (super critical liquid), 6 above the critical temperature
+    ''' only (super critical vapour), and in region 4 0 saturated liquid, 1 saturated vapour, 2
+    ''' mixture.
     ''' </summary>
     Private Function GetPhase(ByVal Region As Integer, ByVal PVal As Double, ByVal TVal As Double, ByVal DVal As Double) As Integer
 
@@ -1130,8 +1132,12 @@ CheckEntropyRegion:
         End If
         ' Region 3 is fixed by density and temperature; its pressure is taken from them.
         If Region = 3 Then PVal = GetASME97PropertyResults(1, 0, 3, PVal, TVal, DVal, 0)
-        If PVal > Pc Then
+        If PVal > Pc And TVal > Tc Then
             Return -3
+        ElseIf PVal > Pc Then
+            Return 5
+        ElseIf TVal > Tc Then
+            Return 6
         ElseIf Region = 1 Or (Region = 3 And DVal > Dc) Then
             Return -1
         Else

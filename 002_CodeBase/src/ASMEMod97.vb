@@ -539,7 +539,7 @@ Partial Module ASMEMod97
                 Select Case stateSaturation
                     Case -1, 0, 2
                         GetASME97PropertyResults = GetSpecialOutputFlags(3, False)
-                    Case -3, -2, 1
+                    Case -3, -2, 1, 5, 6
                         GetASME97PropertyResults = 1 / (CurrentDensity / PVal * Rgas * TVal / 1000.0#)
                 End Select
 
@@ -564,20 +564,20 @@ Partial Module ASMEMod97
             Case 22
                 stateSaturation = GetPhase(Region, PVal, TVal, DVal)
                 Select Case stateSaturation
-                    Case -2, -1, 0, 1, 2
+                    Case -2, -1, 0, 1, 2, 6
                         GetASME97PropertyResults = GetTsat(PVal)
-                    ' Phase -3 returns the special output flag for both saturation temperature and
-                    ' saturation pressure.
-                    Case -3
+                    ' Phases -3 and 5 (above the critical pressure) return the special output flag for
+                    ' both saturation temperature and saturation pressure.
+                    Case -3, 5
                         GetASME97PropertyResults = GetSpecialOutputFlags(3, False)
                 End Select
 
             Case 23
                 stateSaturation = GetPhase(Region, PVal, TVal, DVal)
                 Select Case stateSaturation
-                    Case -2, -1, 0, 1, 2
+                    Case -2, -1, 0, 1, 2, 6
                         GetASME97PropertyResults = GetPsat(TVal)
-                    Case -3
+                    Case -3, 5
                         GetASME97PropertyResults = GetSpecialOutputFlags(3, False)
                 End Select
 
@@ -600,10 +600,10 @@ Partial Module ASMEMod97
             Case 25
                 stateSaturation = GetPhase(Region, PVal, TVal, DVal)
                 Select Case Region
-                    ' Superheat, T - Tsat(P), is given only in regions 2, 3 and 5 with phase -2.
+                    ' Superheat, T - Tsat(P), is given only in regions 2, 3 and 5 with phase -2 or 6.
                     Case 2, 3, 5
                         Select Case stateSaturation
-                            Case -2
+                            Case -2, 6
                                 GetASME97PropertyResults = TVal - GetTsat(PVal)
                             Case Else
                                 GetASME97PropertyResults = GetSpecialOutputFlags(3, False)
@@ -636,9 +636,9 @@ Partial Module ASMEMod97
         If Region = 3 Then
             CurrentDensity = DVal
         Else
-            ' Outside region 3 the density is computed from P and T. The zero passed as DVal is
-            ' read only where density comes from DVal.
-            CurrentDensity = GetASME97PropertyResults(4, Phase, Region, Pressure, Temperature, CurrentDensity, 1.0#)
+            ' Outside region 3 the density is computed from P and T, but on the saturation line at
+            ' or above T1max it is DVal.
+            CurrentDensity = GetASME97PropertyResults(4, Phase, Region, Pressure, Temperature, DVal, 1.0#)
         End If
 
         SatP = GetASME97PropertyResults(23, Phase, Region, PVal, TVal, DVal, 1)
@@ -727,7 +727,7 @@ Partial Module ASMEMod97
         If pmin_rho - pmax_rho <> 0 Then
             If (Phase = -1 Or _
             Phase = 0 Or _
-            Phase = -3) Then
+            Phase = -3 Or Phase = 5) Then
                 ' The Pressure factors cancel, leaving rho * dP / drho with dP in MPa.
                 BulkModulus = (CurrentDensity / Pressure) * (PressMax - PressMin) / (pmin_rho - pmax_rho) * Pressure
             Else

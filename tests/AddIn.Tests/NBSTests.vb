@@ -39,4 +39,21 @@ Public Class NBSTests
         Assert.Equal("2nd Input Property Out Of Range", message)
     End Sub
 
+    ' A saturated enthalpy belongs to one side: 762.68 kJ/kg is the liquid at 1 MPa, 2400 kJ/kg the
+    ' vapour at 20.18 MPa; NBS gives the state the ASME path gives.
+    <Theory>
+    <InlineData(762.68, propertyEnum.propertySaturatedLiquid)>
+    <InlineData(2400.0, propertyEnum.propertySaturatedVapor)>
+    Public Sub SaturatedEnthalpyGivesItsOwnSide(ByVal enthalpy As Double, ByVal sideType As Integer)
+        Dim side As propertyEnum = CType(sideType, propertyEnum)
+        UseUnitSystem(Units.UNITSYSTEM_SI)
+        Dim cancel As Boolean, message As String = ""
+        SteamMod.CalcSteamProps(propertyEnum.propertyEnthalpy, enthalpy, "kJ/kg", side, 0, "", cancel, message)
+        Assert.False(cancel, message)
+        For Each target As propertyEnum In New propertyEnum() {propertyEnum.propertyPressure, propertyEnum.propertyEnthalpy, propertyEnum.propertyPhase}
+            Dim asme As Double = ASMEMod97.CalcASME97Props(3, enthalpy, "kJ/kg", side, 0, "", target, cancel)
+            Assert.Equal(asme, SteamMod.CalcOutputProps(propertyEnum.propertyEnthalpy, side, target), 6)
+        Next
+    End Sub
+
 End Class

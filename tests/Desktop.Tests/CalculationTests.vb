@@ -173,4 +173,38 @@ Public Class CalculationTests
         Assert.Equal("Density (lbm/ft3)" & vbTab & Main.GRD_Output(1, Row("Density")).Value & vbCrLf, Clipboard.GetText())
     End Sub
 
+    ' A saturated-vapour enthalpy of two states (2777.12 kJ/kg: 453.04 K and 1.0000 MPa, or 555.44 K
+    ' and 6.6406 MPa) asks which; 2400 kJ/kg has one state and asks nothing. Values in deg. F and
+    ' psia, to the saturation search's 1e-4 in enthalpy.
+    <Theory>
+    <InlineData(2777.12, 1, 355.80, 145.04)>
+    <InlineData(2777.12, 2, 540.12, 963.14)>
+    <InlineData(2400.0, 0, 691.71, 2927.2)>
+    Public Sub SaturatedVapourEnthalpyGivesTheChosenState(ByVal enthalpy As Double, ByVal solution As Integer, ByVal t As Double, ByVal p As Double)
+        MainWindowTests.Commit(Main.CMB_Property1, propertyEnum.propertyEnthalpy)
+        MainWindowTests.Commit(Main.CMB_Property2, propertyEnum.propertySaturatedVapor)
+        Main.Property1Units = "kJ/kg"
+        Main.TXT_Property1Value1.Text = enthalpy.ToString(Globalization.CultureInfo.InvariantCulture)
+        Dim shown As New List(Of String)
+        Dim answer As New Timer With {.Interval = 50}
+        AddHandler answer.Tick, Sub()
+                                    For Each f As MultipleSolutionResultsForm In Application.OpenForms.OfType(Of MultipleSolutionResultsForm)().ToArray()
+                                        shown.Add(f.LBL_TSat1.Text)
+                                        shown.Add(f.LBL_TSat2.Text)
+                                        f.OPT_Solution1.Checked = (solution = 2)
+                                        f.BTN_OK.PerformClick()
+                                    Next
+                                End Sub
+        answer.Start()
+        Main.BTN_Calculate.PerformClick()
+        answer.Dispose()
+
+        Assert.Equal(If(solution = 0, 0, 2), shown.Count)
+        If solution > 0 Then Assert.NotEqual(shown(0), shown(1))
+        Assert.InRange(Value("Temperature", 1), t - 1, t + 1)
+        Assert.InRange(Value("Pressure", 1), p * 0.99, p * 1.01)
+        Assert.Equal(0, ASMEMod97.EnthalpyRange)
+        Assert.Empty(Boxes.Texts)
+    End Sub
+
 End Class
