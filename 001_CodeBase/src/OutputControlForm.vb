@@ -19,7 +19,7 @@ Friend Class OutputControlForm
     Friend CHK_WrapHeaders(1) As CheckBox
     Friend CMB_RowColOrder(1) As ComboBox          ' index = rowcolEnum
     Friend WithEvents BTN_OK As New Button
-    Friend WithEvents BTN_Cancel As New Button
+    Friend BTN_Cancel As New Button
     Private PropUnits(25) As String                ' the units chosen so far, by property
 
     Public Sub New()
@@ -27,11 +27,7 @@ Friend Class OutputControlForm
         Dim modeNames() As String = {"Single Point", "Two Points and Range"}
 
         Text = "Output Control"
-        FormBorderStyle = FormBorderStyle.FixedDialog
-        MaximizeBox = False
-        MinimizeBox = False
-        ShowInTaskbar = False
-        StartPosition = FormStartPosition.CenterParent
+        SetDialogStyle(Me)
         SetFonts(Me)
 
         Controls.Add(New Label With {.Text = "Properties shown (check), in order:", .Location = New Point(12, 8), .AutoSize = True})
@@ -70,6 +66,7 @@ Friend Class OutputControlForm
         BTN_OK.Text = "OK"
         BTN_OK.SetBounds(314, 410, 75, 25)
         BTN_Cancel.Text = "Cancel"
+        BTN_Cancel.DialogResult = DialogResult.Cancel
         BTN_Cancel.SetBounds(395, 410, 75, 25)
         Controls.AddRange(New Control() {BTN_OK, BTN_Cancel})
         AcceptButton = BTN_OK
@@ -188,11 +185,6 @@ Friend Class OutputControlForm
         Else
             ClearOutput()
         End If
-    End Sub
-
-    Private Sub BTN_Cancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BTN_Cancel.Click
-        DialogResult = DialogResult.Cancel
-        Close()
     End Sub
 
 End Class

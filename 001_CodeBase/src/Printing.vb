@@ -50,11 +50,7 @@ Friend Class PrintContentForm
 
     Public Sub New()
         Text = "Print Content"
-        FormBorderStyle = FormBorderStyle.FixedDialog
-        MaximizeBox = False
-        MinimizeBox = False
-        ShowInTaskbar = False
-        StartPosition = FormStartPosition.CenterParent
+        SetDialogStyle(Me)
         ClientSize = New Size(260, 148)
         Controls.AddRange(New Control() {LST_Sections, CHK_NewPages, BTN_OK, BTN_Cancel})
         AcceptButton = BTN_OK

@@ -71,13 +71,6 @@ Friend Module ProjectFiles
         Return dialog.FileName
     End Function
 
-    Private Function ValueBoxes() As TextBox()
-        With MainForm
-            Return New TextBox() {.TXT_Property1Value1, .TXT_Property1Value2, .TXT_Property1Inc, _
-                                  .TXT_Property2Value1, .TXT_Property2Value2, .TXT_Property2Inc}
-        End With
-    End Function
-
     Friend Function SaveProject(ByVal fileName As String) As Boolean
         Dim ff As Integer = FreeFile()
         Try

@@ -150,7 +150,7 @@ Friend Module MainWindowInput
         unitsCombo.Enabled = unitsCombo.Items.Count > 0
     End Sub
 
-    Private Function ValueBoxes() As TextBox()
+    Friend Function ValueBoxes() As TextBox()
         Return New TextBox() {MainForm.TXT_Property1Value1, MainForm.TXT_Property1Value2, MainForm.TXT_Property1Inc, _
                               MainForm.TXT_Property2Value1, MainForm.TXT_Property2Value2, MainForm.TXT_Property2Inc}
     End Function

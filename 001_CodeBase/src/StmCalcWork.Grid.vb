@@ -8,17 +8,14 @@ Partial Module StmCalcWork
     ''' <summary>The unit choices ChangeCellUnits offers for a double-clicked value.</summary>
     Friend UnitsMenu As ContextMenuStrip
 
-    ''' <summary>The input mode the shown output was calculated in.</summary>
+    ''' <summary>The input mode and the row/column order the shown output was calculated in.</summary>
     Private OutputMode As inputmodeEnum
+    Private OutputOrder As rowcolEnum
 
     ''' <summary>The values property 2 took in the last range calculation, one per set.</summary>
     Friend RangeXValues() As Double
 
 #Region " Output Grid "
-
-    Private Function OutputOrder(ByVal mode As inputmodeEnum) As rowcolEnum
-        Return OutputData.RowColOrder(If(mode = inputmodeEnum.inputmodeSingle, 0, 1))
-    End Function
 
     ''' <summary>The number of sets the mode calculates: 1, 3 (two points and their difference) or the range's count.</summary>
     Private Function NumSetsFor(ByVal mode As inputmodeEnum) As Integer
@@ -38,7 +35,8 @@ Partial Module StmCalcWork
         Dim numSets As Integer = NumSetsFor(mode)
 
         OutputMode = mode
-        If OutputOrder(mode) = rowcolEnum.rowcolColData Then
+        OutputOrder = MainForm.RowColumnOrder
+        If OutputOrder = rowcolEnum.rowcolColData Then
             ReDim SteamMod.ResultsMatrix(numParams, numSets)
         Else
             ReDim SteamMod.ResultsMatrix(numSets, numParams)
@@ -72,7 +70,6 @@ Partial Module StmCalcWork
     ''' <summary>Property names with their units, and the set titles.</summary>
     Private Sub WriteGridHeaders()
         Dim GRD As DataGridView = MainForm.GRD_Output
-        Dim order As rowcolEnum = OutputOrder(OutputMode)
         Dim index As Integer = If(OutputMode = inputmodeEnum.inputmodeSingle, 0, 1)
         Dim separator As String = If(OutputData.WrapHeaders(index) <> 0, vbCrLf, " ")
         Dim header, setTitle As String
@@ -81,7 +78,7 @@ Partial Module StmCalcWork
             Dim param As COutputParam = PropOutputParams(OutputData.ShownParameters(ParamIndex).PropertyIndex)
             header = If(OutputData.ShortNames(index) <> 0, param.VRText, param.OutputCtrlName)
             If param.UsesUnits Then header &= separator & "(" & OutputData.ShownParameters(ParamIndex).Units & ")"
-            If order = rowcolEnum.rowcolColData Then
+            If OutputOrder = rowcolEnum.rowcolColData Then
                 GRD(0, ParamIndex).Value = header
             Else
                 GRD(ParamIndex, 0).Value = header
@@ -97,7 +94,7 @@ Partial Module StmCalcWork
                 Case Else
                     setTitle = "Point " & SetIndex
             End Select
-            If order = rowcolEnum.rowcolColData Then
+            If OutputOrder = rowcolEnum.rowcolColData Then
                 GRD(SetIndex, 0).Value = setTitle
             Else
                 GRD(0, SetIndex).Value = setTitle
@@ -107,14 +104,13 @@ Partial Module StmCalcWork
 
     Private Function NumSetsShown() As Integer
         If SteamMod.ResultsMatrix Is Nothing Then Return 0
-        If OutputOrder(OutputMode) = rowcolEnum.rowcolColData Then Return SteamMod.ResultsMatrix.GetUpperBound(1)
+        If OutputOrder = rowcolEnum.rowcolColData Then Return SteamMod.ResultsMatrix.GetUpperBound(1)
         Return SteamMod.ResultsMatrix.GetUpperBound(0)
     End Function
 
     ''' <summary>Shows ResultsMatrix in the grid: numbers in the output format, markers and phases as text.</summary>
     Friend Sub LoadOutputGrid(ByVal mode As inputmodeEnum)
         Dim GRD As DataGridView = MainForm.GRD_Output
-        Dim order As rowcolEnum = OutputOrder(mode)
         Dim prop As Integer
 
         OutputMode = mode
@@ -122,7 +118,7 @@ Partial Module StmCalcWork
         For ParamIndex As Integer = 1 To OutputData.ShownParameters.Length - 1
             prop = OutputData.ShownParameters(ParamIndex).PropertyIndex
             For SetIndex As Integer = 1 To NumSetsShown()
-                If order = rowcolEnum.rowcolColData Then
+                If OutputOrder = rowcolEnum.rowcolColData Then
                     GRD(SetIndex, ParamIndex).Value = FormatResult(prop, SteamMod.ResultsMatrix(ParamIndex, SetIndex))
                 Else
                     GRD(ParamIndex, SetIndex).Value = FormatResult(prop, SteamMod.ResultsMatrix(SetIndex, ParamIndex))
@@ -257,7 +253,7 @@ Partial Module StmCalcWork
     ''' </summary>
     Friend Sub ChangeCellUnits(ByVal row As Integer, ByVal col As Integer)
         If SteamMod.ResultsMatrix Is Nothing OrElse row < 0 OrElse col < 0 Then Return
-        Dim ParamIndex As Integer = If(OutputOrder(OutputMode) = rowcolEnum.rowcolColData, row, col)
+        Dim ParamIndex As Integer = If(OutputOrder = rowcolEnum.rowcolColData, row, col)
         If ParamIndex < 1 OrElse ParamIndex > OutputData.ShownParameters.Length - 1 Then Return
         Dim param As COutputParam = PropOutputParams(OutputData.ShownParameters(ParamIndex).PropertyIndex)
         If Not param.UsesUnits Then
@@ -281,7 +277,7 @@ Partial Module StmCalcWork
         Dim oldUnits As String = OutputData.ShownParameters(ParamIndex).Units
         Dim param As COutputParam = PropOutputParams(OutputData.ShownParameters(ParamIndex).PropertyIndex)
         Dim family As Integer = param.UnitType
-        Dim colData As Boolean = OutputOrder(OutputMode) = rowcolEnum.rowcolColData
+        Dim colData As Boolean = OutputOrder = rowcolEnum.rowcolColData
         Dim value As Double
 
         If String.Equals(oldUnits, newUnits, StringComparison.OrdinalIgnoreCase) Then Return

@@ -184,6 +184,15 @@ Friend Module Common
         frm.Font = New Font(SystemFonts.DefaultFont.FontFamily, 8.25F)
     End Sub
 
+    ''' <summary>A fixed dialog, centred on its owner, without minimize, maximize or taskbar button.</summary>
+    Friend Sub SetDialogStyle(ByVal frm As Form)
+        frm.FormBorderStyle = FormBorderStyle.FixedDialog
+        frm.MaximizeBox = False
+        frm.MinimizeBox = False
+        frm.ShowInTaskbar = False
+        frm.StartPosition = FormStartPosition.CenterParent
+    End Sub
+
     ''' <summary>Waits for the given seconds while the windows keep painting.</summary>
     Friend Sub Delay(ByVal seconds As Double)
         Dim endTime As Date = Now.AddSeconds(seconds)

@@ -6,11 +6,7 @@ Friend Class SupportForm
     Friend WithEvents BTN_OK As New Button
 
     Friend Sub New()
-        FormBorderStyle = FormBorderStyle.FixedDialog
-        MaximizeBox = False
-        MinimizeBox = False
-        ShowInTaskbar = False
-        StartPosition = FormStartPosition.CenterParent
+        SetDialogStyle(Me)
         ClientSize = New Size(380, 190)
         TXT_Support.Multiline = True
         TXT_Support.ReadOnly = True

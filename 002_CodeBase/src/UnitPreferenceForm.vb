@@ -17,7 +17,7 @@ Friend Class UnitPreferenceForm
     Friend TXT_AtmPressure As New TextBox
     Friend CMB_AtmPressureUnits As New ComboBox
     Friend WithEvents BTN_OK As New Button
-    Friend WithEvents BTN_Cancel As New Button
+    Friend BTN_Cancel As New Button
     Private PrefUnits() As String               ' the choices so far, all 38 families
     Private Loading As Boolean
 
@@ -27,11 +27,7 @@ Friend Class UnitPreferenceForm
         Dim grp As New GroupBox With {.Text = "Unit System", .Location = New Point(12, 8), .Size = New Size(336, 46)}
 
         Text = "Unit Preferences"
-        FormBorderStyle = FormBorderStyle.FixedDialog
-        MaximizeBox = False
-        MinimizeBox = False
-        ShowInTaskbar = False
-        StartPosition = FormStartPosition.CenterParent
+        SetDialogStyle(Me)
         SetFonts(Me)
 
         For i As Integer = 0 To 2
@@ -58,6 +54,7 @@ Friend Class UnitPreferenceForm
         BTN_OK.Text = "OK"
         BTN_OK.SetBounds(192, y + 38, 75, 25)
         BTN_Cancel.Text = "Cancel"
+        BTN_Cancel.DialogResult = DialogResult.Cancel
         BTN_Cancel.SetBounds(273, y + 38, 75, 25)
         Controls.AddRange(New Control() {BTN_OK, BTN_Cancel})
         AcceptButton = BTN_OK
@@ -126,11 +123,6 @@ Friend Class UnitPreferenceForm
         ParameterData.PAtmPSIA = ConvertPressure(pressure, ParameterData.AtmosphericPressureUnits, "psia")
 
         DialogResult = DialogResult.OK
-        Close()
-    End Sub
-
-    Private Sub BTN_Cancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BTN_Cancel.Click
-        DialogResult = DialogResult.Cancel
         Close()
     End Sub
 
