@@ -23,8 +23,8 @@ Friend Class OutputControlForm
     Private PropUnits(25) As String                ' the units chosen so far, by property
 
     Public Sub New()
-        Dim shown As New List(Of Integer)
-        Dim modeNames() As String = {"Single Point", "Two Points and Range"}
+        Dim Listed As New List(Of Integer)
+        Dim ModeNames() As String = {"Single Point", "Two Points and Range"}
 
         Text = "Output Control"
         SetDialogStyle(Me)
@@ -51,13 +51,13 @@ Friend Class OutputControlForm
         CHK_DecAlign.SetBounds(230, 100, 240, 21)
         Controls.Add(CHK_DecAlign)
         For i As Integer = 0 To 1
-            Dim grp As New GroupBox With {.Text = modeNames(i), .Location = New Point(230, 130 + 110 * i), .Size = New Size(240, 100)}
+            Dim Grp As New GroupBox With {.Text = ModeNames(i), .Location = New Point(230, 130 + 110 * i), .Size = New Size(240, 100)}
             CHK_ShortNames(i) = New CheckBox With {.Text = "Short property names", .Location = New Point(10, 18), .AutoSize = True}
             CHK_WrapHeaders(i) = New CheckBox With {.Text = "Wrap headers", .Location = New Point(10, 42), .AutoSize = True}
             CMB_RowColOrder(i) = New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Location = New Point(10, 68), .Width = 220}
             CMB_RowColOrder(i).Items.AddRange(New String() {"Properties in rows", "Properties in columns"})
-            grp.Controls.AddRange(New Control() {CHK_ShortNames(i), CHK_WrapHeaders(i), CMB_RowColOrder(i)})
-            Controls.Add(grp)
+            Grp.Controls.AddRange(New Control() {CHK_ShortNames(i), CHK_WrapHeaders(i), CMB_RowColOrder(i)})
+            Controls.Add(Grp)
             CHK_ShortNames(i).Checked = OutputData.ShortNames(i) <> 0
             CHK_WrapHeaders(i).Checked = OutputData.WrapHeaders(i) <> 0
             CMB_RowColOrder(i).SelectedIndex = OutputData.RowColOrder(i)
@@ -78,16 +78,16 @@ Friend Class OutputControlForm
             PropUnits(p) = DefaultOutputUnits(p)
         Next
         For i As Integer = 1 To OutputData.ShownParameters.Length - 1
-            shown.Add(OutputData.ShownParameters(i).PropertyIndex)
+            Listed.Add(OutputData.ShownParameters(i).PropertyIndex)
             PropUnits(OutputData.ShownParameters(i).PropertyIndex) = OutputData.ShownParameters(i).Units
         Next
         For p As Integer = 1 To 25
             ' Saturated liquid and vapour are input choices only.
-            If Not shown.Contains(p) AndAlso p <> propertyEnum.propertySaturatedLiquid AndAlso _
-                    p <> propertyEnum.propertySaturatedVapor Then shown.Add(p)
+            If Not Listed.Contains(p) AndAlso p <> propertyEnum.propertySaturatedLiquid AndAlso _
+                    p <> propertyEnum.propertySaturatedVapor Then Listed.Add(p)
         Next
-        For i As Integer = 0 To shown.Count - 1
-            LST_Properties.Items.Add(New RENVEVIAComboBox.ListItem(PropOutputParams(shown(i)).OutputCtrlName, shown(i)), _
+        For i As Integer = 0 To Listed.Count - 1
+            LST_Properties.Items.Add(New RENVEVIAComboBox.ListItem(PropOutputParams(Listed(i)).OutputCtrlName, Listed(i)), _
                                      i < OutputData.ShownParameters.Length - 1)
         Next
         AddHandler LST_Properties.SelectedIndexChanged, AddressOf LST_Properties_SelectedIndexChanged

@@ -56,8 +56,8 @@ Friend Class PrintContentForm
         AcceptButton = BTN_OK
         CancelButton = BTN_Cancel
         SetFonts(Me)
-        For Each section As FlagNameType In MainForm.PrintFormats
-            LST_Sections.Items.Add(section.Name, section.Flag)
+        For Each Section As FlagNameType In MainForm.PrintFormats
+            LST_Sections.Items.Add(Section.Name, Section.Flag)
         Next
         CHK_NewPages.Checked = MainForm.PrintSectionsOnNewPages
     End Sub
@@ -154,52 +154,58 @@ Friend Class OutputPrintDocument
 
     ''' <summary>Draws what fits of the grid from TableRow/TableCol on; True when all is drawn.</summary>
     Private Function DrawTable(ByVal g As Graphics, ByVal area As Rectangle, ByRef y As Single) As Boolean
-        Dim grid As DataGridView = MainForm.GRD_Output
-        If grid.RowCount = 0 OrElse grid.ColumnCount < 2 Then Return True
-        Dim nRows As Integer = grid.RowCount, nCols As Integer = grid.ColumnCount
-        Dim cells(nRows - 1, nCols - 1) As String
-        Dim widths(nCols - 1), heights(nRows - 1) As Single
-        For r As Integer = 0 To nRows - 1
-            For c As Integer = 0 To nCols - 1
-                cells(r, c) = If(grid(c, r).FormattedValue, "").ToString()
-                Dim sz As SizeF = g.MeasureString(cells(r, c), TextFont)
-                widths(c) = Math.Max(widths(c), sz.Width + 8)
-                heights(r) = Math.Max(heights(r), sz.Height + 4)
+        Dim Grid As DataGridView = MainForm.GRD_Output
+        If Grid.RowCount = 0 OrElse Grid.ColumnCount < 2 Then Return True
+        Dim NRows As Integer = Grid.RowCount, NCols As Integer = Grid.ColumnCount
+        Dim Cells(NRows - 1, NCols - 1) As String
+        Dim Widths(NCols - 1), Heights(NRows - 1) As Single
+        For r As Integer = 0 To NRows - 1
+            For c As Integer = 0 To NCols - 1
+                Cells(r, c) = If(Grid(c, r).FormattedValue, "").ToString()
+                Dim Sz As SizeF = g.MeasureString(Cells(r, c), TextFont)
+                Widths(c) = Math.Max(Widths(c), Sz.Width + 8)
+                Heights(r) = Math.Max(Heights(r), Sz.Height + 4)
             Next
         Next
         ' This page's columns: column 0, then as many from TableCol as fit the width.
-        Dim lastCol As Integer = TableCol
-        Dim width As Single = widths(0) + widths(TableCol)
-        Do While lastCol + 1 < nCols AndAlso width + widths(lastCol + 1) <= area.Width
-            lastCol += 1
-            width += widths(lastCol)
+        Dim LastCol As Integer = TableCol
+        Dim Width As Single = Widths(0) + Widths(TableCol)
+        Do While LastCol + 1 < NCols AndAlso Width + Widths(LastCol + 1) <= area.Width
+            LastCol += 1
+            Width += Widths(LastCol)
         Loop
         ' Row 0 heads every page; at least one further row goes on a page that starts empty.
-        If y > area.Top AndAlso TableRow < nRows AndAlso y + heights(0) + heights(TableRow) > area.Bottom Then Return False
-        Dim rowsOnPage As New List(Of Integer) From {0}
-        Dim bottom As Single = y + heights(0)
-        Do While TableRow < nRows AndAlso (rowsOnPage.Count = 1 OrElse bottom + heights(TableRow) <= area.Bottom)
-            rowsOnPage.Add(TableRow)
-            bottom += heights(TableRow)
+        If y > area.Top AndAlso TableRow < NRows AndAlso y + Heights(0) + Heights(TableRow) > area.Bottom Then Return False
+        Dim RowsOnPage As New List(Of Integer)
+        RowsOnPage.Add(0)
+        Dim Bottom As Single = y + Heights(0)
+        Do While TableRow < NRows AndAlso (RowsOnPage.Count = 1 OrElse Bottom + Heights(TableRow) <= area.Bottom)
+            RowsOnPage.Add(TableRow)
+            Bottom += Heights(TableRow)
             TableRow += 1
         Loop
-        Dim right As New StringFormat With {.Alignment = StringAlignment.Far, .LineAlignment = StringAlignment.Center}
-        Dim left As New StringFormat With {.LineAlignment = StringAlignment.Center}
-        For Each r As Integer In rowsOnPage
-            Dim x As Single = area.Left
-            For Each c As Integer In {0}.Concat(Enumerable.Range(TableCol, lastCol - TableCol + 1))
-                Dim box As New RectangleF(x, y, widths(c), heights(r))
-                g.DrawRectangle(Pens.Black, box.X, box.Y, box.Width, box.Height)
-                box.Inflate(-4, 0)
-                g.DrawString(cells(r, c), TextFont, Brushes.Black, box, If(c = 0 Or r = 0, left, right))
-                x += widths(c)
-            Next
-            y += heights(r)
+        ' Column 0, then TableCol to LastCol.
+        Dim Cols(LastCol - TableCol + 1) As Integer
+        For i As Integer = 1 To Cols.Length - 1
+            Cols(i) = TableCol + i - 1
         Next
-        If TableRow < nRows Then Return False
-        If lastCol + 1 >= nCols Then Return True
+        Dim Right As New StringFormat With {.Alignment = StringAlignment.Far, .LineAlignment = StringAlignment.Center}
+        Dim Left As New StringFormat With {.LineAlignment = StringAlignment.Center}
+        For Each r As Integer In RowsOnPage
+            Dim X As Single = area.Left
+            For Each c As Integer In Cols
+                Dim Box As New RectangleF(X, y, Widths(c), Heights(r))
+                g.DrawRectangle(Pens.Black, Box.X, Box.Y, Box.Width, Box.Height)
+                Box.Inflate(-4, 0)
+                g.DrawString(Cells(r, c), TextFont, Brushes.Black, Box, If(c = 0 Or r = 0, Left, Right))
+                X += Widths(c)
+            Next
+            y += Heights(r)
+        Next
+        If TableRow < NRows Then Return False
+        If LastCol + 1 >= NCols Then Return True
         ' The next block of columns starts on a new page from the first row.
-        TableCol = lastCol + 1
+        TableCol = LastCol + 1
         TableRow = 1
         Return False
     End Function

@@ -165,14 +165,15 @@ Friend Module ProjectFiles
 
     ''' <summary>Puts fileName at the top of the recent files (once) and writes the list to the INI file.</summary>
     Private Sub AddRecentFile(ByVal fileName As String)
-        Dim names As New List(Of String) From {fileName}
+        Dim Names As New List(Of String)
+        Names.Add(fileName)
         For i As Integer = 0 To 3
-            Dim name As String = MainForm.RecentFile(i).Substring(3)
-            If name <> "" AndAlso String.Compare(name, fileName, True) <> 0 Then names.Add(name)
+            Dim Name As String = MainForm.RecentFile(i).Substring(3)
+            If Name <> "" AndAlso String.Compare(Name, fileName, True) <> 0 Then Names.Add(Name)
         Next
-        For i As Integer = 0 To Math.Min(names.Count, 4) - 1
-            ShowRecent(i, names(i))
-            WritePrivateProfileString(RECENT_SECTION, "File" & (i + 1), names(i), INI_FileName)
+        For i As Integer = 0 To Math.Min(Names.Count, 4) - 1
+            ShowRecent(i, Names(i))
+            WritePrivateProfileString(RECENT_SECTION, "File" & (i + 1), Names(i), INI_FileName)
         Next
     End Sub
 

@@ -31,21 +31,21 @@ Partial Module StmCalcWork
 
     ''' <summary>Sizes ResultsMatrix and the grid for the shown properties and the mode's sets, and writes the headers.</summary>
     Friend Sub SetupGridHeaders(ByVal mode As inputmodeEnum)
-        Dim numParams As Integer = OutputData.ShownParameters.Length - 1
-        Dim numSets As Integer = NumSetsFor(mode)
+        Dim NumParams As Integer = OutputData.ShownParameters.Length - 1
+        Dim NumSets As Integer = NumSetsFor(mode)
 
         OutputMode = mode
         OutputOrder = MainForm.RowColumnOrder
         If OutputOrder = rowcolEnum.rowcolColData Then
-            ReDim SteamMod.ResultsMatrix(numParams, numSets)
+            ReDim SteamMod.ResultsMatrix(NumParams, NumSets)
         Else
-            ReDim SteamMod.ResultsMatrix(numSets, numParams)
+            ReDim SteamMod.ResultsMatrix(NumSets, NumParams)
         End If
 
-        For Each param As COutputParam In PropOutputParams
-            param.DisplayOrder = -1
+        For Each Param As COutputParam In PropOutputParams
+            Param.DisplayOrder = -1
         Next
-        For ParamIndex As Integer = 1 To numParams
+        For ParamIndex As Integer = 1 To NumParams
             PropOutputParams(OutputData.ShownParameters(ParamIndex).PropertyIndex).DisplayOrder = ParamIndex
         Next
 
@@ -54,8 +54,8 @@ Partial Module StmCalcWork
             .Columns.Clear()
             .ColumnCount = SteamMod.ResultsMatrix.GetUpperBound(1) + 1
             .RowCount = SteamMod.ResultsMatrix.GetUpperBound(0) + 1
-            For Each column As DataGridViewColumn In .Columns
-                column.SortMode = DataGridViewColumnSortMode.NotSortable
+            For Each Column As DataGridViewColumn In .Columns
+                Column.SortMode = DataGridViewColumnSortMode.NotSortable
             Next
             .Rows(0).DefaultCellStyle.Font = New Font(.DefaultCellStyle.Font, FontStyle.Bold)
             .Rows(0).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
@@ -70,34 +70,34 @@ Partial Module StmCalcWork
     ''' <summary>Property names with their units, and the set titles.</summary>
     Private Sub WriteGridHeaders()
         Dim GRD As DataGridView = MainForm.GRD_Output
-        Dim index As Integer = If(OutputMode = inputmodeEnum.inputmodeSingle, 0, 1)
-        Dim separator As String = If(OutputData.WrapHeaders(index) <> 0, vbCrLf, " ")
-        Dim header, setTitle As String
+        Dim Index As Integer = If(OutputMode = inputmodeEnum.inputmodeSingle, 0, 1)
+        Dim Separator As String = If(OutputData.WrapHeaders(Index) <> 0, vbCrLf, " ")
+        Dim Header, SetTitle As String
 
         For ParamIndex As Integer = 1 To OutputData.ShownParameters.Length - 1
-            Dim param As COutputParam = PropOutputParams(OutputData.ShownParameters(ParamIndex).PropertyIndex)
-            header = If(OutputData.ShortNames(index) <> 0, param.VRText, param.OutputCtrlName)
-            If param.UsesUnits Then header &= separator & "(" & OutputData.ShownParameters(ParamIndex).Units & ")"
+            Dim Param As COutputParam = PropOutputParams(OutputData.ShownParameters(ParamIndex).PropertyIndex)
+            Header = If(OutputData.ShortNames(Index) <> 0, Param.VRText, Param.OutputCtrlName)
+            If Param.UsesUnits Then Header &= Separator & "(" & OutputData.ShownParameters(ParamIndex).Units & ")"
             If OutputOrder = rowcolEnum.rowcolColData Then
-                GRD(0, ParamIndex).Value = header
+                GRD(0, ParamIndex).Value = Header
             Else
-                GRD(ParamIndex, 0).Value = header
+                GRD(ParamIndex, 0).Value = Header
             End If
         Next
 
         For SetIndex As Integer = 1 To NumSetsShown()
             Select Case OutputMode
                 Case inputmodeEnum.inputmodeSingle
-                    setTitle = "Value"
+                    SetTitle = "Value"
                 Case inputmodeEnum.inputmodeTwoPoints
-                    setTitle = If(SetIndex = 3, "Difference", "Point " & SetIndex)
+                    SetTitle = If(SetIndex = 3, "Difference", "Point " & SetIndex)
                 Case Else
-                    setTitle = "Point " & SetIndex
+                    SetTitle = "Point " & SetIndex
             End Select
             If OutputOrder = rowcolEnum.rowcolColData Then
-                GRD(SetIndex, 0).Value = setTitle
+                GRD(SetIndex, 0).Value = SetTitle
             Else
-                GRD(0, SetIndex).Value = setTitle
+                GRD(0, SetIndex).Value = SetTitle
             End If
         Next
     End Sub
@@ -111,17 +111,17 @@ Partial Module StmCalcWork
     ''' <summary>Shows ResultsMatrix in the grid: numbers in the output format, markers and phases as text.</summary>
     Friend Sub LoadOutputGrid(ByVal mode As inputmodeEnum)
         Dim GRD As DataGridView = MainForm.GRD_Output
-        Dim prop As Integer
+        Dim Prop As Integer
 
         OutputMode = mode
         WriteGridHeaders()
         For ParamIndex As Integer = 1 To OutputData.ShownParameters.Length - 1
-            prop = OutputData.ShownParameters(ParamIndex).PropertyIndex
+            Prop = OutputData.ShownParameters(ParamIndex).PropertyIndex
             For SetIndex As Integer = 1 To NumSetsShown()
                 If OutputOrder = rowcolEnum.rowcolColData Then
-                    GRD(SetIndex, ParamIndex).Value = FormatResult(prop, SteamMod.ResultsMatrix(ParamIndex, SetIndex))
+                    GRD(SetIndex, ParamIndex).Value = FormatResult(Prop, SteamMod.ResultsMatrix(ParamIndex, SetIndex))
                 Else
-                    GRD(ParamIndex, SetIndex).Value = FormatResult(prop, SteamMod.ResultsMatrix(SetIndex, ParamIndex))
+                    GRD(ParamIndex, SetIndex).Value = FormatResult(Prop, SteamMod.ResultsMatrix(SetIndex, ParamIndex))
                 End If
             Next
         Next
@@ -255,45 +255,51 @@ Partial Module StmCalcWork
         If SteamMod.ResultsMatrix Is Nothing OrElse row < 0 OrElse col < 0 Then Return
         Dim ParamIndex As Integer = If(OutputOrder = rowcolEnum.rowcolColData, row, col)
         If ParamIndex < 1 OrElse ParamIndex > OutputData.ShownParameters.Length - 1 Then Return
-        Dim param As COutputParam = PropOutputParams(OutputData.ShownParameters(ParamIndex).PropertyIndex)
-        If Not param.UsesUnits Then
+        Dim Param As COutputParam = PropOutputParams(OutputData.ShownParameters(ParamIndex).PropertyIndex)
+        If Not Param.UsesUnits Then
             Beep()
             Return
         End If
 
         UnitsMenu = New ContextMenuStrip
-        For Each unitName As String In Units.UnitFamily(param.UnitType)
-            Dim item As ToolStripMenuItem = New ToolStripMenuItem(unitName)
-            item.Checked = String.Equals(unitName, OutputData.ShownParameters(ParamIndex).Units, StringComparison.OrdinalIgnoreCase)
-            AddHandler item.Click, Sub(sender As Object, e As EventArgs) SetShownUnits(ParamIndex, CType(sender, ToolStripItem).Text)
-            UnitsMenu.Items.Add(item)
+        For Each UnitName As String In Units.UnitFamily(Param.UnitType)
+            Dim Item As ToolStripMenuItem = New ToolStripMenuItem(UnitName)
+            Item.Checked = String.Equals(UnitName, OutputData.ShownParameters(ParamIndex).Units, StringComparison.OrdinalIgnoreCase)
+            Item.Tag = ParamIndex
+            AddHandler Item.Click, AddressOf UnitsMenu_Click
+            UnitsMenu.Items.Add(Item)
         Next
-        Dim cell As Rectangle = MainForm.GRD_Output.GetCellDisplayRectangle(col, row, False)
-        UnitsMenu.Show(MainForm.GRD_Output, cell.Left, cell.Bottom)
+        Dim Cell As Rectangle = MainForm.GRD_Output.GetCellDisplayRectangle(col, row, False)
+        UnitsMenu.Show(MainForm.GRD_Output, Cell.Left, Cell.Bottom)
+    End Sub
+
+    Private Sub UnitsMenu_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim Item As ToolStripItem = CType(sender, ToolStripItem)
+        SetShownUnits(CInt(Item.Tag), Item.Text)
     End Sub
 
     ''' <summary>Shows shown property ParamIndex in newUnits: its results are converted and the grid reloaded.</summary>
     Friend Sub SetShownUnits(ByVal ParamIndex As Integer, ByVal newUnits As String)
-        Dim oldUnits As String = OutputData.ShownParameters(ParamIndex).Units
-        Dim param As COutputParam = PropOutputParams(OutputData.ShownParameters(ParamIndex).PropertyIndex)
-        Dim family As Integer = param.UnitType
-        Dim colData As Boolean = OutputOrder = rowcolEnum.rowcolColData
-        Dim value As Double
+        Dim OldUnits As String = OutputData.ShownParameters(ParamIndex).Units
+        Dim Param As COutputParam = PropOutputParams(OutputData.ShownParameters(ParamIndex).PropertyIndex)
+        Dim Family As Integer = Param.UnitType
+        Dim ColData As Boolean = OutputOrder = rowcolEnum.rowcolColData
+        Dim Value As Double
 
-        If String.Equals(oldUnits, newUnits, StringComparison.OrdinalIgnoreCase) Then Return
+        If String.Equals(OldUnits, newUnits, StringComparison.OrdinalIgnoreCase) Then Return
         For SetIndex As Integer = 1 To NumSetsShown()
-            value = If(colData, SteamMod.ResultsMatrix(ParamIndex, SetIndex), SteamMod.ResultsMatrix(SetIndex, ParamIndex))
-            If value > GetSpecialOutputFlags(0, True) Then
+            Value = If(ColData, SteamMod.ResultsMatrix(ParamIndex, SetIndex), SteamMod.ResultsMatrix(SetIndex, ParamIndex))
+            If Value > GetSpecialOutputFlags(0, True) Then
                 ' The two-point difference converts as a difference: by the factor alone.
                 If OutputMode = inputmodeEnum.inputmodeTwoPoints AndAlso SetIndex = 3 Then
-                    value *= Units.GetConversionFactor(family, oldUnits, newUnits)
+                    Value *= Units.GetConversionFactor(Family, OldUnits, newUnits)
                 Else
-                    value = ConvertUnitsInFamily(family, value, oldUnits, newUnits)
+                    Value = ConvertUnitsInFamily(Family, Value, OldUnits, newUnits)
                 End If
-                If colData Then
-                    SteamMod.ResultsMatrix(ParamIndex, SetIndex) = value
+                If ColData Then
+                    SteamMod.ResultsMatrix(ParamIndex, SetIndex) = Value
                 Else
-                    SteamMod.ResultsMatrix(SetIndex, ParamIndex) = value
+                    SteamMod.ResultsMatrix(SetIndex, ParamIndex) = Value
                 End If
             End If
         Next

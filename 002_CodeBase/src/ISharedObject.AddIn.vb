@@ -57,7 +57,11 @@ Public Class AddInUtilities
 
     ''' <summary>One GenerateCOutputParamString entry per propertyEnum value, joined by "|".</summary>
     Public Function GetPropOutputParamsStr() As String Implements ISharedObject.GetPropOutputParamsStr
-        Return String.Join("|", PropOutputParams.Select(Function(p) GenerateCOutputParamString(p)))
+        Dim Params(PropOutputParams.Length - 1) As String
+        For i As Integer = 0 To Params.Length - 1
+            Params(i) = GenerateCOutputParamString(PropOutputParams(i))
+        Next
+        Return String.Join("|", Params)
     End Function
 
     Public Function GetDemoType() As Integer Implements ISharedObject.GetDemoType

@@ -101,12 +101,15 @@ Friend Module LicenseMod
 
     ''' <summary>Takes this user's lines out of the product's usage log.</summary>
     Friend Sub RemoveCurrentUser(ByVal logType As logfileTypeEnum)
-        Dim logFile As String = System.IO.Path.Combine(PathObj(LOG_PATH).FullPathString, _
+        Dim LogFile As String = System.IO.Path.Combine(PathObj(LOG_PATH).FullPathString, _
                                                        logType.ToString().Substring(7) & "Users.log")
-        If Not FileExists(logFile) Then Exit Sub
-        Dim user As String = Environment.UserName & "@" & Environment.MachineName
-        Dim lines() As String = System.IO.File.ReadAllLines(logFile)
-        System.IO.File.WriteAllLines(logFile, lines.Where(Function(l) Not l.StartsWith(user)).ToArray())
+        If Not FileExists(LogFile) Then Exit Sub
+        Dim User As String = Environment.UserName & "@" & Environment.MachineName
+        Dim Kept As New List(Of String)
+        For Each Line As String In System.IO.File.ReadAllLines(LogFile)
+            If Not Line.StartsWith(User) Then Kept.Add(Line)
+        Next
+        System.IO.File.WriteAllLines(LogFile, Kept.ToArray())
     End Sub
 
     Friend Sub EndCrypKey()

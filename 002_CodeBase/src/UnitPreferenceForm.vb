@@ -22,44 +22,48 @@ Friend Class UnitPreferenceForm
     Private Loading As Boolean
 
     Public Sub New()
-        Dim y As Integer
-        Dim systemNames() As String = {"English", "SI", "Metric"}
-        Dim grp As New GroupBox With {.Text = "Unit System", .Location = New Point(12, 8), .Size = New Size(336, 46)}
+        Dim Y As Integer
+        Dim SystemNames() As String = {"English", "SI", "Metric"}
+        Dim Grp As New GroupBox With {.Text = "Unit System", .Location = New Point(12, 8), .Size = New Size(336, 46)}
 
         Text = "Unit Preferences"
         SetDialogStyle(Me)
         SetFonts(Me)
 
         For i As Integer = 0 To 2
-            OPT_UnitSystem(i) = New RadioButton With {.Text = systemNames(i), .Location = New Point(12 + 105 * i, 17), .AutoSize = True}
+            OPT_UnitSystem(i) = New RadioButton With {.Text = SystemNames(i), .Location = New Point(12 + 105 * i, 17), .AutoSize = True}
             AddHandler OPT_UnitSystem(i).CheckedChanged, AddressOf UnitSystem_CheckedChanged
-            grp.Controls.Add(OPT_UnitSystem(i))
+            Grp.Controls.Add(OPT_UnitSystem(i))
         Next
-        Controls.Add(grp)
+        Controls.Add(Grp)
 
-        y = 64
+        Y = 64
         For i As Integer = 0 To FamilyNames.Length - 1
             If UnitFamily(i).Length = 1 AndAlso UnitFamily(i)(0) = EMPTY_VALUE Then Continue For
-            CMB_Units(i) = NewList(UnitFamily(i), 190, y, 158)
-            Controls.Add(New Label With {.Text = FamilyNames(i), .Location = New Point(12, y + 3), .AutoSize = True})
-            y += 27
+            CMB_Units(i) = NewList(UnitFamily(i), 190, Y, 158)
+            Controls.Add(New Label With {.Text = FamilyNames(i), .Location = New Point(12, Y + 3), .AutoSize = True})
+            Y += 27
         Next
 
-        Controls.Add(New Label With {.Text = "Atmospheric Pressure", .Location = New Point(12, y + 3), .AutoSize = True})
-        TXT_AtmPressure.SetBounds(190, y, 70, 21)
+        Controls.Add(New Label With {.Text = "Atmospheric Pressure", .Location = New Point(12, Y + 3), .AutoSize = True})
+        TXT_AtmPressure.SetBounds(190, Y, 70, 21)
         Controls.Add(TXT_AtmPressure)
         ' psig is measured from the atmospheric pressure, so it cannot express it.
-        CMB_AtmPressureUnits = NewList(UnitFamily(0).Where(Function(u) String.Compare(u, "psig", True) <> 0).ToArray(), 266, y, 82)
+        Dim PressureUnits As New List(Of String)
+        For Each UnitName As String In UnitFamily(0)
+            If String.Compare(UnitName, "psig", True) <> 0 Then PressureUnits.Add(UnitName)
+        Next
+        CMB_AtmPressureUnits = NewList(PressureUnits.ToArray(), 266, Y, 82)
 
         BTN_OK.Text = "OK"
-        BTN_OK.SetBounds(192, y + 38, 75, 25)
+        BTN_OK.SetBounds(192, Y + 38, 75, 25)
         BTN_Cancel.Text = "Cancel"
         BTN_Cancel.DialogResult = DialogResult.Cancel
-        BTN_Cancel.SetBounds(273, y + 38, 75, 25)
+        BTN_Cancel.SetBounds(273, Y + 38, 75, 25)
         Controls.AddRange(New Control() {BTN_OK, BTN_Cancel})
         AcceptButton = BTN_OK
         CancelButton = BTN_Cancel
-        ClientSize = New Size(360, y + 75)
+        ClientSize = New Size(360, Y + 75)
 
         ' The lists open on the preferences in force.
         Loading = True
