@@ -1,14 +1,10 @@
 ' Stand-in for the Windows kernel32 calls the code declares: GetPrivateProfileString and
 ' WritePrivateProfileString really read and write INI files ([section] lines, key=value lines,
-' names matched without regard to case); SetDllDirectory only records the folder.
+' names matched without regard to case); SetDllDirectory loads nothing and answers success.
 
 Friend Module Kernel32
 
-    ''' <summary>The folder last given to SetDllDirectory.</summary>
-    Friend DllDirectory As String
-
     Friend Function SetDllDirectory(ByVal lpPathName As String) As Boolean
-        DllDirectory = lpPathName
         Return True
     End Function
 

@@ -11,7 +11,7 @@ Namespace Microsoft.Office.Core
         Public Property [Object] As Object
     End Class
 
-    ''' <summary>The host fills it with Add; Item is 1-based as in Office.</summary>
+    ''' <summary>The host fills it with Add.</summary>
     Public Class COMAddIns
         Implements IEnumerable
         Private ReadOnly list As New List(Of COMAddIn)
@@ -19,18 +19,6 @@ Namespace Microsoft.Office.Core
         Public Sub Add(addIn As COMAddIn)
             list.Add(addIn)
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return list.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(index As Integer) As COMAddIn
-            Get
-                Return list(index - 1)
-            End Get
-        End Property
 
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return list.GetEnumerator()

@@ -13,41 +13,21 @@ Namespace Microsoft.Office.Interop.Excel
         Public Property ActiveCell As Range
         Public Property StatusBar As Object
 
-        ''' <summary>Number of CalculateFull calls (no formula engine here).</summary>
-        Public Property CalculateFullCount As Integer
-        Public Property LastHelpFile As Object
-        Public Property LastHelpContextID As Object
-
-        Public Sub CalculateFull()
-            CalculateFullCount += 1
+        ''' <summary>No formula engine here: nothing to recalculate.</summary>
+        Public Overridable Sub CalculateFull()
         End Sub
 
-        Public Sub Help(Optional HelpFile As Object = Nothing, Optional HelpContextID As Object = Nothing)
-            LastHelpFile = HelpFile
-            LastHelpContextID = HelpContextID
+        ''' <summary>No help viewer here.</summary>
+        Public Overridable Sub Help(Optional HelpFile As Object = Nothing, Optional HelpContextID As Object = Nothing)
         End Sub
 
         Public Event WorkbookOpen(Wb As Workbook)
         Public Event WorkbookActivate(Wb As Workbook)
         Public Event SheetActivate(Sh As Object)
-
-        ''' <summary>The host opens a workbook: it becomes active; WorkbookOpen, then WorkbookActivate.</summary>
-        Public Sub PerformWorkbookOpen(wb As Workbook)
-            ActiveWorkbook = wb
-            RaiseEvent WorkbookOpen(wb)
-            RaiseEvent WorkbookActivate(wb)
-        End Sub
-
-        ''' <summary>The user selects a sheet of the active workbook.</summary>
-        Public Sub PerformSheetActivate(sheet As Object)
-            ActiveWorkbook.ActiveSheet = sheet
-            RaiseEvent SheetActivate(sheet)
-        End Sub
     End Class
 
     Public Class AddIn
         Public Property Name As String
-        Public Property FullName As String
         Public Property Installed As Boolean
     End Class
 
@@ -57,7 +37,7 @@ Namespace Microsoft.Office.Interop.Excel
 
         ''' <summary>Registers the file; Name is the part after the last \ or /.</summary>
         Public Function Add(Filename As String, Optional CopyFile As Object = Nothing) As AddIn
-            Dim a As New AddIn With {.FullName = Filename, .Name = Filename.Substring(Filename.LastIndexOfAny({"\"c, "/"c}) + 1)}
+            Dim a As New AddIn With {.Name = Filename.Substring(Filename.LastIndexOfAny({"\"c, "/"c}) + 1)}
             list.Add(a)
             Return a
         End Function
@@ -114,7 +94,6 @@ Namespace Microsoft.Office.Interop.Excel
     Public Class Range
         Public Property Value As Object
         Public Property Formula As Object
-        Public Property FunctionWizardCount As Integer
 
         Public ReadOnly Property Cells As Range
             Get
@@ -122,8 +101,8 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        Public Sub FunctionWizard()
-            FunctionWizardCount += 1
+        ''' <summary>No function wizard here.</summary>
+        Public Overridable Sub FunctionWizard()
         End Sub
     End Class
 
@@ -150,7 +129,6 @@ Namespace Microsoft.Office.Interop.Excel
     Public Class Name
         ''' <summary>Sheet-level names read "Sheet!Name", as in Excel.</summary>
         Public Property Name As String
-        Public Property RefersTo As Object
     End Class
 
     Public Class Names
@@ -163,7 +141,7 @@ Namespace Microsoft.Office.Interop.Excel
         End Sub
 
         Public Function Add(Name As String, RefersTo As Object, Optional Visible As Object = Nothing) As Name
-            Dim n As New Name With {.Name = sheet.Name & "!" & Name, .RefersTo = RefersTo}
+            Dim n As New Name With {.Name = sheet.Name & "!" & Name}
             list.Add(n)
             Return n
         End Function

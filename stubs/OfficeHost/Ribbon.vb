@@ -3,7 +3,6 @@
 Namespace Microsoft.Office.Tools.Ribbon
 
     Public Enum RibbonControlIdType
-        Custom = 0
         Office = 1
     End Enum
 
@@ -129,16 +128,10 @@ Namespace Microsoft.Office.Tools.Ribbon
         Public ReadOnly Property Items As IList(Of RibbonControl) = New List(Of RibbonControl)
     End Class
 
-    ''' <summary>PerformClick toggles Checked, then raises Click, as a user's click does.</summary>
     Public Class RibbonCheckBox
         Inherits RibbonControl
         Public Event Click(sender As Object, e As RibbonControlEventArgs)
         Public Property Checked As Boolean
-
-        Public Sub PerformClick()
-            Checked = Not Checked
-            RaiseEvent Click(Me, New RibbonControlEventArgs)
-        End Sub
     End Class
 
 End Namespace

@@ -11,12 +11,11 @@ Namespace Microsoft.Office.Tools
     End Class
 
     ''' <summary>
-    ''' Base of the add-in's ThisAddIn. The host sets Application, then calls OnStartup / OnShutdown,
+    ''' Base of the add-in's ThisAddIn. The host sets Application, then calls OnStartup,
     ''' and reads the COM automation object with GetAutomationObject.
     ''' </summary>
     Public Class AddInBase
         Public Event Startup As EventHandler
-        Public Event Shutdown As EventHandler
 
         Public Property Application As Object
 
@@ -30,10 +29,6 @@ Namespace Microsoft.Office.Tools
 
         Public Sub OnStartup()
             RaiseEvent Startup(Me, EventArgs.Empty)
-        End Sub
-
-        Public Sub OnShutdown()
-            RaiseEvent Shutdown(Me, EventArgs.Empty)
         End Sub
     End Class
 

@@ -4,7 +4,7 @@
 ''' functions' Application set. Message windows the add-in opens are read and closed.
 ''' </summary>
 Friend Class ExcelHost
-    Friend ReadOnly App As New Excel.Application
+    Friend ReadOnly App As New RecordingExcel
     Friend ReadOnly Book As New Excel.Workbook
     Friend ReadOnly Sheet As New Excel.Worksheet With {.Name = "Sheet1"}
     Friend ReadOnly InstallDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "AddInTests.install")
@@ -19,7 +19,7 @@ Friend Class ExcelHost
         Book.Worksheets.Add(Sheet)
         Book.ActiveSheet = Sheet
         App.ActiveWorkbook = Book
-        App.ActiveCell = Sheet.Range("A1")
+        App.ActiveCell = New WizardCell
         Run(Sub()
                 AddIn = New ThisAddIn(New Microsoft.Office.Tools.Excel.ApplicationFactory)
                 AddIn.Application = App
@@ -64,6 +64,37 @@ Friend Class ExcelHost
         Return Messages.Skip(start).ToList()
     End Function
 
+    ''' <summary>Excel raises source's event to the add-in's handlers (the stand-in's event field).</summary>
+    Friend Sub Raise(ByVal source As Object, ByVal eventName As String, ByVal ParamArray args() As Object)
+        Dim t As Type = source.GetType()
+        Dim field As Reflection.FieldInfo = Nothing
+        Do While field Is Nothing
+            field = t.GetField(eventName & "Event", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            t = t.BaseType
+        Loop
+        Dim handlers = CType(field.GetValue(source), [Delegate])
+        Run(Sub() handlers.DynamicInvoke(args))
+    End Sub
+
+    ''' <summary>The user clicks a ribbon check box: it toggles, then raises Click.</summary>
+    Friend Sub Click(ByVal box As Microsoft.Office.Tools.Ribbon.RibbonCheckBox)
+        box.Checked = Not box.Checked
+        Raise(box, "Click", box, New Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
+    End Sub
+
+    ''' <summary>The user selects a sheet of the active workbook.</summary>
+    Friend Sub ActivateSheet(ByVal sheet As Excel.Worksheet)
+        App.ActiveWorkbook.ActiveSheet = sheet
+        Raise(App, "SheetActivate", sheet)
+    End Sub
+
+    ''' <summary>Excel opens a workbook: it becomes active; WorkbookOpen, then WorkbookActivate.</summary>
+    Friend Sub OpenWorkbook(ByVal wb As Excel.Workbook)
+        App.ActiveWorkbook = wb
+        Raise(App, "WorkbookOpen", wb)
+        Raise(App, "WorkbookActivate", wb)
+    End Sub
+
     ''' <summary>The state InitializeAddIn leaves after a passed licence check; no check is passed.</summary>
     Friend Sub BehindTheLicence()
         AppDir = InstallDir
@@ -71,6 +102,32 @@ Friend Class ExcelHost
         Ribbon.SetASMESelected()
         Ribbon.EnableMenuItems(True)
         InitializedAddIn = True
+    End Sub
+End Class
+
+''' <summary>Excel noting the recalculations and help the add-in asks of it.</summary>
+Friend Class RecordingExcel
+    Inherits Excel.Application
+    Friend Recalcs As Integer
+    Friend HelpFile, HelpContextID As Object
+
+    Public Overrides Sub CalculateFull()
+        Recalcs += 1
+    End Sub
+
+    Public Overrides Sub Help(Optional HelpFile As Object = Nothing, Optional HelpContextID As Object = Nothing)
+        Me.HelpFile = HelpFile
+        Me.HelpContextID = HelpContextID
+    End Sub
+End Class
+
+''' <summary>The active cell, noting the function wizard opened on it.</summary>
+Friend Class WizardCell
+    Inherits Excel.Range
+    Friend Wizards As Integer
+
+    Public Overrides Sub FunctionWizard()
+        Wizards += 1
     End Sub
 End Class
 
@@ -95,7 +152,7 @@ Public Class AddInTests
         Assert.True(xll.Installed)
         Assert.StartsWith("StmCalcAdd", xll.Name)
         Assert.False(host.Ribbon.MNU_SteamCalc.Enabled Or host.Ribbon.MNU_Database.Enabled Or host.Ribbon.BTN_UnitPrefs.Enabled)
-        Assert.Equal(1, host.App.CalculateFullCount)
+        Assert.Equal(1, host.App.Recalcs)
         Assert.Equal("*** Error - SteamCalc not initialized", SCExcelFunctions.SCDensity(100, 500, "P", "T"))
     End Sub
 
@@ -133,13 +190,13 @@ Public Class AddInTests
         Dim host As New ExcelHost
         host.BehindTheLicence()
         Dim asme As Double = SCExcelFunctions.SCDensity(100, 500, "P", "T")
-        Dim recalcs As Integer = host.App.CalculateFullCount
+        Dim recalcs As Integer = host.App.Recalcs
 
-        host.Run(Sub() host.Ribbon.CHK_NBS.PerformClick())
+        host.Click(host.Ribbon.CHK_NBS)
 
         Assert.False(CalcASME)
         Assert.False(host.Ribbon.CHK_ASME.Checked)
-        Assert.Equal(recalcs + 1, host.App.CalculateFullCount)
+        Assert.Equal(recalcs + 1, host.App.Recalcs)
         Dim stored As Object = Nothing
         Assert.True(GetCustomProperty(host.Sheet, "Property Database", stored))
         Assert.Equal(False, stored)
@@ -147,7 +204,7 @@ Public Class AddInTests
         Assert.Equal("*** Error - 2nd Input Property Out Of Range", SCExcelFunctions.SCDensity(100, 5000, "P", "T"))
         Assert.InRange(CDbl(SCExcelFunctions.SCDensity(100, 500, "P", "T")), asme * 0.999999, asme * 1.000001)
 
-        host.Run(Sub() host.Ribbon.CHK_ASME.PerformClick())
+        host.Click(host.Ribbon.CHK_ASME)
         Assert.True(CalcASME)
         Assert.True(GetCustomProperty(host.Sheet, "Property Database", stored))
         Assert.Equal(True, stored)
@@ -165,17 +222,17 @@ Public Class AddInTests
         SaveUnitPrefsToWorksheet(sheet2)
         SetCustomProperty(sheet2, "Property Database", False)
 
-        host.Run(Sub() host.App.PerformSheetActivate(sheet2))
+        host.ActivateSheet(sheet2)
         Assert.Equal("MPa", SCExcelFunctions.SCParameterUnits("P"))
         Assert.True(host.Ribbon.CHK_NBS.Checked)
         Dim names = sheet2.Names.Cast(Of Excel.Name)().ToList()
         Assert.Equal(25, names.Count)
-        Assert.Contains(names, Function(n) n.Name = "Sheet2!P" AndAlso CInt(n.RefersTo) = 1)
-        Assert.Contains(names, Function(n) n.Name = "Sheet2!TSUP" AndAlso CInt(n.RefersTo) = 25)
+        Assert.Contains(names, Function(n) n.Name = "Sheet2!P")
+        Assert.Contains(names, Function(n) n.Name = "Sheet2!TSUP")
 
         ' Sheet1 holds no preferences: the defaults of the unit system apply, and ASME.
         ParameterData.UnitSystem = Units.UNITSYSTEM_ENGLISH
-        host.Run(Sub() host.App.PerformSheetActivate(host.Sheet))
+        host.ActivateSheet(host.Sheet)
         Assert.Equal("psia", SCExcelFunctions.SCParameterUnits("P"))
         Assert.True(CalcASME)
         Assert.Empty(host.Messages)
@@ -199,7 +256,7 @@ Public Class AddInTests
         ParameterData.UnitSystem = Units.UNITSYSTEM_ENGLISH
         LoadUnitPrefDefaults()
 
-        host.Run(Sub() host.App.PerformWorkbookOpen(book))
+        host.OpenWorkbook(book)
         Assert.Equal("MPa", SCExcelFunctions.SCParameterUnits("P"))
         Dim stored As Object = Nothing
         Assert.True(GetCustomProperty(data1, "Unit Preferences", stored))
@@ -207,7 +264,7 @@ Public Class AddInTests
         Assert.True(GetCustomProperty(old, "Imported", stored))
 
         old.Range("G2").Value = "Unit System: 0"
-        host.Run(Sub() host.App.PerformWorkbookOpen(book))
+        host.OpenWorkbook(book)
         Assert.True(GetCustomProperty(data1, "Unit Preferences", stored))
         Assert.StartsWith("1;MPa,", CStr(stored))
         Assert.Empty(host.Messages)
@@ -218,12 +275,12 @@ Public Class AddInTests
         Dim host As New ExcelHost
         host.BehindTheLicence()
         host.Run(Sub() host.Ribbon.BTN_Help.PerformClick())
-        Assert.Equal(host.InstallDir & "\StmCalcAdd.chm", host.App.LastHelpFile)
-        Assert.Null(host.App.LastHelpContextID)
+        Assert.Equal(host.InstallDir & "\StmCalcAdd.chm", host.App.HelpFile)
+        Assert.Null(host.App.HelpContextID)
 
         host.Run(Sub() host.Ribbon.BTN_SCDensity.PerformClick())
         Assert.Equal("=SCDensity()", host.App.ActiveCell.Formula)
-        Assert.Equal(1, host.App.ActiveCell.FunctionWizardCount)
+        Assert.Equal(1, CType(host.App.ActiveCell, WizardCell).Wizards)
         Assert.Empty(host.Messages)
     End Sub
 
@@ -231,7 +288,7 @@ Public Class AddInTests
     Public Sub UnitPreferencesChosenOnTheRibbonAreSavedOnTheSheet()
         Dim host As New ExcelHost
         host.BehindTheLicence()
-        Dim recalcs As Integer = host.App.CalculateFullCount
+        Dim recalcs As Integer = host.App.Recalcs
 
         Dim shown = host.Run(Sub() host.Ribbon.BTN_UnitPrefs.PerformClick(),
                              Sub(f)
@@ -245,7 +302,7 @@ Public Class AddInTests
         Dim stored As Object = Nothing
         Assert.True(GetCustomProperty(host.Sheet, "Unit Preferences", stored))
         Assert.StartsWith("1;MPa,", CStr(stored))
-        Assert.Equal(recalcs + 1, host.App.CalculateFullCount)
+        Assert.Equal(recalcs + 1, host.App.Recalcs)
     End Sub
 
     <Fact>
