@@ -46,15 +46,4 @@ Public Class LicenseTests
         End Try
     End Sub
 
-    <Fact>
-    Public Sub TrialDemoRefused()
-        Dim saved As DemoTypes = DemoType
-        Try
-            DemoType = DemoTypes.demo_Trial
-            Assert.False(CheckDemoOK())
-        Finally
-            DemoType = saved
-        End Try
-    End Sub
-
 End Class

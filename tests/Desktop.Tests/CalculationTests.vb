@@ -137,16 +137,20 @@ Public Class CalculationTests
     End Sub
 
     <Fact>
-    Public Sub DemoTrialIsRefusedAndOtherDemosSayTheirInputsChanged()
+    Public Sub DemoTrialIsRefusedAndOtherDemosChangeTheResultsAndSaySo()
         Main.TXT_Property1Value1.Text = "100"
         Main.TXT_Property2Value1.Text = "500"
         Try
             DemoType = DemoTypes.demo_Trial
             Main.BTN_Calculate.PerformClick()
             Assert.Equal(0, Main.GRD_Output.RowCount)
+            DemoType = DemoTypes.demo_NotDemo
+            Main.BTN_Calculate.PerformClick()
+            Dim plain() As Double = {Value("Density", 1), Value("Enthalpy", 1), Value("Entropy", 1)}
+            Assert.False(Main.LBL_DemoInfo.Visible)
             DemoType = CType(1, DemoTypes)
             Main.BTN_Calculate.PerformClick()
-            Assert.True(Main.GRD_Output.RowCount > 1)
+            Assert.NotEqual(plain, {Value("Density", 1), Value("Enthalpy", 1), Value("Entropy", 1)})
             Assert.True(Main.LBL_DemoInfo.Visible)
         Finally
             DemoType = DemoTypes.demo_NotDemo
