@@ -72,65 +72,67 @@ Friend Module ProjectFiles
     End Function
 
     Friend Function SaveProject(ByVal fileName As String) As Boolean
-        Dim ff As Integer = FreeFile()
+        Return UseProjectFile(fileName, OpenMode.Output)
+    End Function
+
+    Friend Function OpenProject(ByVal fileName As String) As Boolean
+        Return UseProjectFile(fileName, OpenMode.Input)
+    End Function
+
+    ''' <summary>Writes (OpenMode.Output) or reads the project file; a failure is reported and returns False.</summary>
+    Private Function UseProjectFile(ByVal fileName As String, ByVal mode As OpenMode) As Boolean
+        Dim FF As Integer = FreeFile()
         Try
-            FileOpen(ff, fileName, OpenMode.Output)
-            PrintLine(ff, PROJECT_HEADING)
-            PrintLine(ff, "Input Mode= " & CInt(MainForm.InputMode))
-            PrintLine(ff, "Property Database= " & If(CalcASME, 0, 1))
-            PrintLine(ff, "Property1= " & CInt(MainForm.Property1Type))
-            PrintLine(ff, "Property1Units= " & MainForm.Property1Units)
-            PrintLine(ff, "Property2= " & CInt(MainForm.Property2Type))
-            PrintLine(ff, "Property2Units= " & MainForm.Property2Units)
-            For Each box As TextBox In ValueBoxes()
-                PrintLine(ff, box.Name.Substring(4) & "= " & box.Text)
-            Next
-            SaveOutputPrefs(ff)
+            FileOpen(FF, fileName, mode)
+            If mode = OpenMode.Output Then WriteProject(FF) Else ReadProject(FF)
         Catch ex As Exception
-            MsgBox("Could not save " & fileName & "." & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, RENVEVIAAppName)
+            MsgBox("Could not " & If(mode = OpenMode.Output, "save ", "open ") & fileName & "." & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, RENVEVIAAppName)
             Return False
         Finally
-            FileClose(ff)
+            FileClose(FF)
         End Try
         ProjectOpened(fileName)
         Return True
     End Function
 
-    Friend Function OpenProject(ByVal fileName As String) As Boolean
-        Dim ff As Integer = FreeFile()
-        Dim lineCount As Long
-        Try
-            FileOpen(ff, fileName, OpenMode.Input)
-            LoadHeadingData(ff, PROJECT_HEADING, lineCount, False)
-            If lineCount = 0 Then Throw New IO.InvalidDataException(PROJECT_HEADING & " is missing.")
-            With MainForm
-                If CInteger(ProjectValue("Property Database")) = 0 Then .CM_MenuStrip_ASME.PerformClick() Else .CM_MenuStrip_NBS.PerformClick()
-                .InputMode = CType(CInteger(ProjectValue("Input Mode")), inputmodeEnum)
-                ' Property 2's choices and both unit lists depend on property 1, as when the user picks it.
-                .Property1Type = CType(CInteger(ProjectValue("Property1")), propertyEnum)
-                LoadInputStateSelections(2, False)
-                LoadStateUnits(.CMB_Property1, .CMB_Property1Units)
-                .Property2Type = CType(CInteger(ProjectValue("Property2")), propertyEnum)
-                LoadStateUnits(.CMB_Property2, .CMB_Property2Units)
-                .Property1Units = ProjectValue("Property1Units")
-                .Property2Units = ProjectValue("Property2Units")
-                For Each box As TextBox In ValueBoxes()
-                    box.Text = ProjectValue(box.Name.Substring(4))
-                Next
-                Read_INI_OutputPref(sectionLoaded:=True)
-                SetInputControls()
-                ClearOutput()
-                .BTN_Calculate.Enabled = CheckCalcButtonEnabled()
-            End With
-        Catch ex As Exception
-            MsgBox("Could not open " & fileName & "." & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, RENVEVIAAppName)
-            Return False
-        Finally
-            FileClose(ff)
-        End Try
-        ProjectOpened(fileName)
-        Return True
-    End Function
+    Private Sub WriteProject(ByVal ff As Integer)
+        PrintLine(ff, PROJECT_HEADING)
+        PrintLine(ff, "Input Mode= " & CInt(MainForm.InputMode))
+        PrintLine(ff, "Property Database= " & If(CalcASME, 0, 1))
+        PrintLine(ff, "Property1= " & CInt(MainForm.Property1Type))
+        PrintLine(ff, "Property1Units= " & MainForm.Property1Units)
+        PrintLine(ff, "Property2= " & CInt(MainForm.Property2Type))
+        PrintLine(ff, "Property2Units= " & MainForm.Property2Units)
+        For Each Box As TextBox In ValueBoxes()
+            PrintLine(ff, Box.Name.Substring(4) & "= " & Box.Text)
+        Next
+        SaveOutputPrefs(ff)
+    End Sub
+
+    Private Sub ReadProject(ByVal ff As Integer)
+        Dim LineCount As Long
+        LoadHeadingData(ff, PROJECT_HEADING, LineCount, False)
+        If LineCount = 0 Then Throw New IO.InvalidDataException(PROJECT_HEADING & " is missing.")
+        With MainForm
+            If CInteger(ProjectValue("Property Database")) = 0 Then .CM_MenuStrip_ASME.PerformClick() Else .CM_MenuStrip_NBS.PerformClick()
+            .InputMode = CType(CInteger(ProjectValue("Input Mode")), inputmodeEnum)
+            ' Property 2's choices and both unit lists depend on property 1, as when the user picks it.
+            .Property1Type = CType(CInteger(ProjectValue("Property1")), propertyEnum)
+            LoadInputStateSelections(2, False)
+            LoadStateUnits(.CMB_Property1, .CMB_Property1Units)
+            .Property2Type = CType(CInteger(ProjectValue("Property2")), propertyEnum)
+            LoadStateUnits(.CMB_Property2, .CMB_Property2Units)
+            .Property1Units = ProjectValue("Property1Units")
+            .Property2Units = ProjectValue("Property2Units")
+            For Each Box As TextBox In ValueBoxes()
+                Box.Text = ProjectValue(Box.Name.Substring(4))
+            Next
+            Read_INI_OutputPref(sectionLoaded:=True)
+            SetInputControls()
+            ClearOutput()
+            .BTN_Calculate.Enabled = CheckCalcButtonEnabled()
+        End With
+    End Sub
 
     Private Function ProjectValue(ByVal key As String) As String
         Dim length As Long
