@@ -49,9 +49,7 @@ Public Class CalculationTests
     Public Sub SinglePointMatchesIF97InBothDatabases(ByVal asme As Boolean)
         If asme Then Main.CM_MenuStrip_ASME.PerformClick() Else Main.CM_MenuStrip_NBS.PerformClick()
         Assert.Equal(asme, Main.LBL_PropertySourceName.Text.StartsWith("ASME"))
-        Main.TXT_Property1Value1.Text = "100"
-        Main.TXT_Property2Value1.Text = "500"
-        Main.BTN_Calculate.PerformClick()
+        Calculate("100", "500")
 
         Assert.Equal("Value", Main.GRD_Output(1, 0).Value)
         Assert.Equal("Density (lbm/ft3)", Main.GRD_Output(0, Row("Density")).Value)
@@ -109,9 +107,7 @@ Public Class CalculationTests
 
     <Fact>
     Public Sub ErrorsShowTheirMessageAndLeaveNoResults()
-        Main.TXT_Property1Value1.Text = "100"
-        Main.TXT_Property2Value1.Text = "500"
-        Main.BTN_Calculate.PerformClick()
+        Calculate("100", "500")
         Assert.True(Main.GRD_Output.RowCount > 1)
 
         Main.TXT_Property1Value1.Text = "-5"
@@ -159,9 +155,7 @@ Public Class CalculationTests
 
     <Fact>
     Public Sub DoubleClickedCellChangesUnitsAndCopyPutsSelectionOnClipboard()
-        Main.TXT_Property1Value1.Text = "100"
-        Main.TXT_Property2Value1.Text = "500"
-        Main.BTN_Calculate.PerformClick()
+        Calculate("100", "500")
 
         StmCalcWork.ChangeCellUnits(Row("Temperature"), 1)
         StmCalcWork.UnitsMenu.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = "deg. C").PerformClick()

@@ -28,12 +28,6 @@ Public Class DialogTests
         Return Enumerable.Range(1, Main.GRD_Output.RowCount - 1).Select(Function(r) CStr(Main.GRD_Output(0, r).Value)).ToArray()
     End Function
 
-    Private Sub Calculate(ByVal p As String, ByVal t As String)
-        Main.TXT_Property1Value1.Text = p
-        Main.TXT_Property2Value1.Text = t
-        Main.BTN_Calculate.PerformClick()
-    End Sub
-
     <Fact>
     Public Sub OutputControlHidesAndMovesPropertiesRecalculatesAndKeepsTheChoice()
         Calculate("100", "500")

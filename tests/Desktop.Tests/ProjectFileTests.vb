@@ -22,9 +22,7 @@ Public Class ProjectFileTests
         Dim w As StmCalcMain = Startup.OpenMainWindow()
         Windows.Add(w)
         w.Property1Units = "MPa"
-        w.TXT_Property1Value1.Text = "1"
-        w.TXT_Property2Value1.Text = "400"
-        w.BTN_Calculate.PerformClick()
+        Calculate("1", "400")
         Assert.True(w.GRD_Output.RowCount > 1)
         Return w
     End Function

@@ -10,4 +10,11 @@ Friend Module Startup
         MainForm.Show()
         Return MainForm
     End Function
+
+    ''' <summary>A single-point calculation at pressure p and temperature t, as the user asks for it.</summary>
+    Friend Sub Calculate(ByVal p As String, ByVal t As String)
+        MainForm.TXT_Property1Value1.Text = p
+        MainForm.TXT_Property2Value1.Text = t
+        MainForm.BTN_Calculate.PerformClick()
+    End Sub
 End Module
