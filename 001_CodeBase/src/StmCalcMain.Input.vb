@@ -47,16 +47,9 @@ Friend Module MainWindowInput
         SetProjectFileName("")
     End Sub
 
-    ''' <summary>The property database in use, in the menu and the label.</summary>
+    ''' <summary>The property database in use, in the menu and the label, as its menu command sets them.</summary>
     Friend Sub InitialInfo()
-        MainForm.CM_MenuStrip_ASME.Checked = CalcASME
-        MainForm.CM_MenuStrip_NBS.Checked = Not CalcASME
-        If CalcASME Then
-            MainForm.LBL_PropertySourceName.Text = "ASME Steam Tables (IAPWS-IF97)"
-        Else
-            MainForm.LBL_PropertySourceName.Text = "NBS Steam Tables (1984)"
-        End If
-        MainForm.LBL_DemoInfo.Visible = False
+        If CalcASME Then MainForm.CM_MenuStrip_ASME.PerformClick() Else MainForm.CM_MenuStrip_NBS.PerformClick()
     End Sub
 
     ''' <summary>The default inputs: single point, pressure and temperature in preferred units, no values.</summary>
