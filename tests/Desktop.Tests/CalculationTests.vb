@@ -49,9 +49,7 @@ Public Class CalculationTests
     Public Sub SinglePointMatchesIF97InBothDatabases(ByVal asme As Boolean)
         If asme Then Main.CM_MenuStrip_ASME.PerformClick() Else Main.CM_MenuStrip_NBS.PerformClick()
         Assert.Equal(asme, Main.LBL_PropertySourceName.Text.StartsWith("ASME"))
-        Main.TXT_Property1Value1.Text = "100"
-        Main.TXT_Property2Value1.Text = "500"
-        Main.BTN_Calculate.PerformClick()
+        Calculate("100", "500")
 
         Assert.Equal("Value", Main.GRD_Output(1, 0).Value)
         Assert.Equal("Density (lbm/ft3)", Main.GRD_Output(0, Row("Density")).Value)
@@ -109,9 +107,7 @@ Public Class CalculationTests
 
     <Fact>
     Public Sub ErrorsShowTheirMessageAndLeaveNoResults()
-        Main.TXT_Property1Value1.Text = "100"
-        Main.TXT_Property2Value1.Text = "500"
-        Main.BTN_Calculate.PerformClick()
+        Calculate("100", "500")
         Assert.True(Main.GRD_Output.RowCount > 1)
 
         Main.TXT_Property1Value1.Text = "-5"
@@ -137,16 +133,20 @@ Public Class CalculationTests
     End Sub
 
     <Fact>
-    Public Sub DemoTrialIsRefusedAndOtherDemosSayTheirInputsChanged()
+    Public Sub DemoTrialIsRefusedAndOtherDemosChangeTheResultsAndSaySo()
         Main.TXT_Property1Value1.Text = "100"
         Main.TXT_Property2Value1.Text = "500"
         Try
             DemoType = DemoTypes.demo_Trial
             Main.BTN_Calculate.PerformClick()
             Assert.Equal(0, Main.GRD_Output.RowCount)
+            DemoType = DemoTypes.demo_NotDemo
+            Main.BTN_Calculate.PerformClick()
+            Dim plain() As Double = {Value("Density", 1), Value("Enthalpy", 1), Value("Entropy", 1)}
+            Assert.False(Main.LBL_DemoInfo.Visible)
             DemoType = CType(1, DemoTypes)
             Main.BTN_Calculate.PerformClick()
-            Assert.True(Main.GRD_Output.RowCount > 1)
+            Assert.NotEqual(plain, {Value("Density", 1), Value("Enthalpy", 1), Value("Entropy", 1)})
             Assert.True(Main.LBL_DemoInfo.Visible)
         Finally
             DemoType = DemoTypes.demo_NotDemo
@@ -155,9 +155,7 @@ Public Class CalculationTests
 
     <Fact>
     Public Sub DoubleClickedCellChangesUnitsAndCopyPutsSelectionOnClipboard()
-        Main.TXT_Property1Value1.Text = "100"
-        Main.TXT_Property2Value1.Text = "500"
-        Main.BTN_Calculate.PerformClick()
+        Calculate("100", "500")
 
         StmCalcWork.ChangeCellUnits(Row("Temperature"), 1)
         StmCalcWork.UnitsMenu.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = "deg. C").PerformClick()
