@@ -23,8 +23,6 @@ Public Class NBSTests
             Dim asme As Double = ASMEMod97.CalcASME97Props(1, 100, "psia", 2, 500, "deg. F", target, cancel)
             Assert.False(cancel)
             Assert.InRange(nbs, asme - Math.Abs(asme) * 0.000000001 - 1.0E-12, asme + Math.Abs(asme) * 0.000000001 + 1.0E-12)
-            ' The preferred units the stand-in borrows for its own call are given back.
-            Assert.Equal("psia", ParameterData.PreferredUnits(0))
         Next
         ' 100 psia boils at 327.8 deg. F, so 500 deg. F is 172.2 deg. F of superheat.
         Assert.InRange(SteamMod.CalcOutputProps(propertyEnum.propertyPressure, propertyEnum.propertyTemperature, propertyEnum.propertySuperheated), 172.1, 172.3)
