@@ -12,10 +12,8 @@ Friend Class eLManager
     Friend WithEvents BTN_OK As New Button
 
     Friend Sub New()
-        FormBorderStyle = FormBorderStyle.FixedDialog
-        MaximizeBox = False
-        MinimizeBox = False
-        StartPosition = FormStartPosition.CenterParent
+        SetDialogStyle(Me)
+        ShowInTaskbar = True
         ClientSize = New Size(340, 110)
         LBL_Status.SetBounds(12, 12, 316, 50)
         BTN_OK.SetBounds(253, 75, 75, 23)
