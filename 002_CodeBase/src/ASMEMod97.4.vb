@@ -761,7 +761,6 @@ Partial Friend Module ASMEMod97
             AboveHvTmin = False
             HvRange = 1
         End If
-        Index = 1
         Dim Direction, Tguess, D2 As Double
         ' Saturated vapor enthalpy peaks at T_HvMax, so a value above HvatTmin can match two
         ' saturation temperatures: each bracket is solved into its own slot.
