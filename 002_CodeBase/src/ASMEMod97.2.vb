@@ -83,13 +83,17 @@ Partial Module ASMEMod97
                     SetRegionInterpValues(1, 0) 'sub-region 1
                     CVf = GetSpecificCV(stateSaturation, 1, PVal, TVal, DVal, Qual)
                 Else
+                    ' Above T1max both sides lie in Region 3, each at its own saturated density.
                     SetRegionInterpValues(3, 0) 'sub-region 3
-                    CVf = GetSpecificCV(stateSaturation, 3, PVal, TVal, DVal, Qual)
+                    CVf = GetSpecificCV(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 0), Qual)
                 End If
-                SetRegionInterpValues(2, 0) 'sub-region 2 implied for the saturated vapor line
-                ' The vapour side uses Region 2 for every temperature, including above T1max,
-                ' where the liquid side switched to Region 3.
-                CVg = GetSpecificCV(stateSaturation, 2, PVal, TVal, DVal, Qual)
+                If TVal <= T1max Then
+                    SetRegionInterpValues(2, 0) 'sub-region 2
+                    CVg = GetSpecificCV(stateSaturation, 2, PVal, TVal, DVal, Qual)
+                Else
+                    SetRegionInterpValues(3, 0) 'sub-region 3
+                    CVg = GetSpecificCV(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 1), Qual)
+                End If
                 ' Qual is the vapour fraction: 0 gives the liquid value and 1 the vapour value.
                 ' For example, CVf = 4, CVg = 2 and Qual = 0.25 give 3.5. Any stateSaturation
                 ' other than 0 or 1 lands in this branch.
@@ -185,10 +189,15 @@ Partial Module ASMEMod97
                     CVf = GetSpecificSpeedSound(stateSaturation, 1, PVal, TVal, DVal, Qual)
                 Else
                     SetRegionInterpValues(3, 0) 'sub-region 3
-                    CVf = GetSpecificSpeedSound(stateSaturation, 3, PVal, TVal, DVal, Qual)
+                    CVf = GetSpecificSpeedSound(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 0), Qual)
                 End If
-                SetRegionInterpValues(2, 0) 'sub-region 2 implied for the saturated vapor line
-                CVg = GetSpecificSpeedSound(stateSaturation, 2, PVal, TVal, DVal, Qual)
+                If TVal <= T1max Then
+                    SetRegionInterpValues(2, 0) 'sub-region 2
+                    CVg = GetSpecificSpeedSound(stateSaturation, 2, PVal, TVal, DVal, Qual)
+                Else
+                    SetRegionInterpValues(3, 0) 'sub-region 3
+                    CVg = GetSpecificSpeedSound(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 1), Qual)
+                End If
                 GetSpecificSpeedSound = CVf + Qual * (CVg - CVf)
             End Select
         Case 5
@@ -264,10 +273,15 @@ Partial Module ASMEMod97
                     uf = GetSpecificInternalEnergy(stateSaturation, 1, PVal, TVal, DVal, Qual)
                 Else
                     SetRegionInterpValues(3, 0) 'sub-region 3
-                    uf = GetSpecificInternalEnergy(stateSaturation, 3, PVal, TVal, DVal, Qual)
+                    uf = GetSpecificInternalEnergy(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 0), Qual)
                 End If
-                SetRegionInterpValues(2, 0) 'sub-region 2 implied for the saturated vapor line
-                ug = GetSpecificInternalEnergy(stateSaturation, 2, PVal, TVal, DVal, Qual)
+                If TVal <= T1max Then
+                    SetRegionInterpValues(2, 0) 'sub-region 2
+                    ug = GetSpecificInternalEnergy(stateSaturation, 2, PVal, TVal, DVal, Qual)
+                Else
+                    SetRegionInterpValues(3, 0) 'sub-region 3
+                    ug = GetSpecificInternalEnergy(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 1), Qual)
+                End If
                 GetSpecificInternalEnergy = uf + Qual * (ug - uf)
             End Select
         Case 5
@@ -363,10 +377,15 @@ Partial Module ASMEMod97
                     sf = GetSpecificEntropy(stateSaturation, 1, PVal, TVal, DVal, Qual)
                 Else
                     SetRegionInterpValues(3, 0) 'sub-region 3
-                    sf = GetSpecificEntropy(stateSaturation, 3, PVal, TVal, DVal, Qual)
+                    sf = GetSpecificEntropy(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 0), Qual)
                 End If
-                SetRegionInterpValues(2, 0) 'sub-region 2 implied for the saturated vapor line
-                sg = GetSpecificEntropy(stateSaturation, 2, PVal, TVal, DVal, Qual)
+                If TVal <= T1max Then
+                    SetRegionInterpValues(2, 0) 'sub-region 2
+                    sg = GetSpecificEntropy(stateSaturation, 2, PVal, TVal, DVal, Qual)
+                Else
+                    SetRegionInterpValues(3, 0) 'sub-region 3
+                    sg = GetSpecificEntropy(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 1), Qual)
+                End If
                 GetSpecificEntropy = sf + Qual * (sg - sf)
             End Select
         Case 5

@@ -81,10 +81,11 @@ Partial Friend Module ASMEMod97
                                 IterateToGetDasme(2, InProp1, SatState, Region, Pasme, Tasme, DasmeLiq)
                                 DasmeVap = InitialDensityGuessPT_Region3(Pasme, Tasme, True, 1)
                                 IterateToGetDasme(2, InProp1, SatState, Region, Pasme, Tasme, DasmeVap)
-                                ' The two-phase density is taken linearly on quality between the
-                                ' liquid and vapor densities. For example, liquid 600, vapor 100
-                                ' and quality 0.25 give 600 + 0.25 × (100 − 600) = 475.
-                                Dasme = DasmeLiq + Quality * (DasmeVap - DasmeLiq)
+                                ' The two-phase specific volume is taken linearly on quality
+                                ' between the liquid and vapor volumes. For example, liquid 600,
+                                ' vapor 100 and quality 0.25 give 1 / (1/600 + 0.25 × (1/100 −
+                                ' 1/600)) = 267.
+                                Dasme = 1 / (1 / DasmeLiq + Quality * (1 / DasmeVap - 1 / DasmeLiq))
                             Else
                                 Dasme = InitialDensityGuessPT_Region3(Pasme, Tasme, True, SatState)
                                 IterateToGetDasme(2, InProp1, SatState, Region, Pasme, Tasme, Dasme)
@@ -101,7 +102,7 @@ Partial Friend Module ASMEMod97
                                 IterateToGetDasme(1, InProp1, SatState, Region, Pasme, Tasme, DasmeLiq)
                                 DasmeVap = InitialDensityGuessPT_Region3(Pasme, Tasme, True, 1)
                                 IterateToGetDasme(1, InProp1, SatState, Region, Pasme, Tasme, DasmeVap)
-                                Dasme = DasmeLiq + Quality * (DasmeVap - DasmeLiq)
+                                Dasme = 1 / (1 / DasmeLiq + Quality * (1 / DasmeVap - 1 / DasmeLiq))
                             Else
                                 Dasme = InitialDensityGuessPT_Region3(Pasme, Tasme, True, SatState)
                                 IterateToGetDasme(1, InProp1, SatState, Region, Pasme, Tasme, Dasme)

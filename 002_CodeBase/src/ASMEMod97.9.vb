@@ -631,15 +631,15 @@ CheckEntropyRegion:
                     End If
                 End If
 
-                If (Pressure < Pc) Then
-                    'get Boundaries For more than 165.29 kPa
-                    BoundaryHighEntropy = GetASME97PropertyResults(6, 0, 1, Pressure, Tmin, 1, 1)
-                    BoundaryLowEntropy = GetASME97PropertyResults(6, 0, 2, Pressure, Tmax, 1, 1)
-                    If PropertyValueIn2 < BoundaryHighEntropy Or PropertyValueIn2 > BoundaryLowEntropy Then
-                        ErrorFlag = True : ErrorNumber = 9150
-                        Return 0 : Exit Function
-                    End If
+                'get Boundaries For more than 165.29 kPa
+                BoundaryHighEntropy = GetASME97PropertyResults(6, 0, 1, Pressure, Tmin, 1, 1)
+                BoundaryLowEntropy = GetASME97PropertyResults(6, 0, 2, Pressure, Tmax, 1, 1)
+                If PropertyValueIn2 < BoundaryHighEntropy Or PropertyValueIn2 > BoundaryLowEntropy Then
+                    ErrorFlag = True : ErrorNumber = 9150
+                    Return 0 : Exit Function
+                End If
 
+                If (Pressure < Pc) Then
                     ' PsatLocal holds the saturation temperature, and S1T and S2T are the liquid
                     ' and vapor entropies at it.
                     PsatLocal = GetTsat(Pressure)
@@ -901,7 +901,7 @@ CheckDensityRegion:
                     End If
                 End If
 
-                If Temperature < T1max Then
+                If Temperature <= T1max Then
                     If PropertyValueIn2 < Enthalpy1 Then
                         SubRegion = 1 : Return SubRegion : Exit Function
                     ElseIf PropertyValueIn2 > Enthalpy2 Then

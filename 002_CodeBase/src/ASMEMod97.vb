@@ -650,7 +650,8 @@ Partial Module ASMEMod97
 
         ' When the 1 % step would reach the saturation pressure, it is reshaped by phase. Phase 1
         ' steps only downward (dm = 0, dp doubled) and phase 0 only upward (dp = 0, dm doubled).
-        ' For phase -1 at P = 1 MPa and SatP = 0.995 MPa, dp becomes 0.005 * 1.001 = 0.005005 MPa.
+        ' For phase -1 at P = 1 MPa and SatP = 0.995 MPa, dp becomes 0.005 * 0.999 = 0.004995 MPa,
+        ' so the lower probe stays above saturation.
         If dm > Abs(Pressure - SatP) Then
             Select Case Phase
                 Case 1
@@ -665,7 +666,7 @@ Partial Module ASMEMod97
                 ' Phase -3 keeps the symmetric 1 % step.
                 Case -3
                 Case -1
-                    dp = Abs(Pressure - SatP) + 0.001 * Abs(Pressure - SatP)
+                    dp = Abs(Pressure - SatP) - 0.001 * Abs(Pressure - SatP)
                     dm = Minimum(dp, 2.0# * dm)
                 Case -2
                     dm = Abs(Pressure - SatP) - 0.001 * Abs(Pressure - SatP)
@@ -716,10 +717,12 @@ Partial Module ASMEMod97
         Else
             Region_pmax = GetRegion97_Pressure(PressMin, 2, Temperature)
             If Region_pmax = 3 Then
-                pmax_rho = InitialDensityGuessPT_Region3(PressMax, Temperature, False, 0)
+                pmax_rho = InitialDensityGuessPT_Region3(PressMin, Temperature, False, 0)
                 IterateToGetDasme(1, PressMin, Phase, Region_pmax, PressMin, Temperature, pmax_rho)
             Else
-                pmax_rho = GetASME97PropertyResults(4, Phase, Region_pmax, PressMin, Temperature, pmax_rho, 1.0#)
+                ' A compressed-liquid probe in the 0.001 MPa band that counts as saturated (region
+                ' 4) takes the liquid side, quality 0.
+                pmax_rho = GetASME97PropertyResults(4, Phase, Region_pmax, PressMin, Temperature, pmax_rho, If(Phase = -1, 0, 1.0#))
             End If
         End If
 
@@ -887,11 +890,16 @@ Partial Module ASMEMod97
                             hf = GetSpecificEnthalpy(stateSaturation, 1, PVal, TVal, DVal, Qual)
                         Else
                             SetRegionInterpValues(3, 0&)
-                            hf = GetSpecificEnthalpy(stateSaturation, 3, PVal, TVal, DVal, Qual)
+                            hf = GetSpecificEnthalpy(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 0), Qual)
 
                         End If
-                        SetRegionInterpValues(2, 0&)
-                        hg = GetSpecificEnthalpy(stateSaturation, 2, PVal, TVal, DVal, Qual)
+                        If TVal <= T1max Then
+                            SetRegionInterpValues(2, 0&)
+                            hg = GetSpecificEnthalpy(stateSaturation, 2, PVal, TVal, DVal, Qual)
+                        Else
+                            SetRegionInterpValues(3, 0&)
+                            hg = GetSpecificEnthalpy(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 1), Qual)
+                        End If
 
                         ' Quality mixing is linear, as for specific volume, since hf and hg share
                         ' the factor R*T.
@@ -979,11 +987,16 @@ Partial Module ASMEMod97
                             Cpf = GetSpecificCP(stateSaturation, 1, PVal, TVal, DVal, Qual)
                         Else
                             SetRegionInterpValues(3, 0&)
-                            Cpf = GetSpecificCP(stateSaturation, 3, PVal, TVal, DVal, Qual)
+                            Cpf = GetSpecificCP(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 0), Qual)
 
                         End If
-                        SetRegionInterpValues(2, 0&)
-                        Cpg = GetSpecificCP(stateSaturation, 2, PVal, TVal, DVal, Qual)
+                        If TVal <= T1max Then
+                            SetRegionInterpValues(2, 0&)
+                            Cpg = GetSpecificCP(stateSaturation, 2, PVal, TVal, DVal, Qual)
+                        Else
+                            SetRegionInterpValues(3, 0&)
+                            Cpg = GetSpecificCP(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 1), Qual)
+                        End If
 
                         ' Two-phase Cp is interpolated linearly in Qual, like volume and enthalpy.
                         GetSpecificCP = Cpf + Qual * (Cpg - Cpf)

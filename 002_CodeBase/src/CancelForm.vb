@@ -1,5 +1,5 @@
 Friend Class CancelForm
-	Private FormUsage As formusageEnum
+	Private FormUsage As formusageEnum = formusageEnum.formusageStandardModeless
 	Friend HelpTopic As Long
 	Friend PrimeLabel As String
 
@@ -62,11 +62,10 @@ Friend Class CancelForm
 
     Private Sub CancelForm_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
-        ' PrimeLabel and NumFormLoad are cleared each time the form is loaded.
+        ' PrimeLabel and NumFormLoad are cleared each time the form is loaded. FormUsage keeps the
+        ' mode the Show method set.
         PrimeLabel = ""
         NumFormLoad = 0
-
-        FormUsage = formusageEnum.formusageStandardModeless
 
         SetFonts(Me)
 

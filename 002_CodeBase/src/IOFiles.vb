@@ -89,7 +89,7 @@ NotFound:
             PrintLine(ff, New Object() {lastsection})
         Loop
 
-        If EOF(ininum) Then         ' not found so print it
+        If lastsection <> "[Unit Preferences]" Then         ' not found so print it
             PrintLine(ff, New Object() {"[Unit Preferences]"})
         End If
 
@@ -210,9 +210,9 @@ AddItem:
         End If
 
 EODErr:
-        ' Errors that leave the file at its end are not reported. Defaults are reloaded in either
-        ' case.
-        If EOF(ff) = False Then
+        ' Errors that leave the file at its end are not reported; a file that could not be opened
+        ' is. Defaults are reloaded in either case.
+        If Not FileExists(INI_FileName) OrElse EOF(ff) = False Then
             msg = "Error reading " & INI_FileName & " custom unit preferences. "
             msg = msg & AppName & " default unit preferences were used."
 
@@ -361,7 +361,7 @@ UseDefaults:
             PrintLine(ff, New Object() {lastsection})
         Loop
 
-        If EOF(ininum) Then         ' not found so print it
+        If lastsection <> "[Property Database]" Then         ' not found so print it
             PrintLine(ff, New Object() {"[Property Database]"})
         End If
 
@@ -432,7 +432,7 @@ AddItem:
             PrintLine(ff, New Object() {lastsection})
         Loop
 
-        If EOF(ininum) Then         ' not found so print it
+        If lastsection <> "[Output Preferences]" Then         ' not found so print it
             PrintLine(ff, New Object() {"[Output Preferences]"})
         End If
 
@@ -594,7 +594,8 @@ ReadEOD:
 UseDefaults:
         Call LoadINIControlDefaults()
 
-        If EOF(ff) = False Then
+        ' A file that could not be opened has no end to test and is reported as well.
+        If Not FileExists(INI_FileName) OrElse EOF(ff) = False Then
             msg = "Error reading " & INI_FileName & " [INI Controls] section."
             msg = msg & AppName & " default parameters were used."
             If ResultMessage.Length > 0 Then msg = msg & vbCrLf & ResultMessage

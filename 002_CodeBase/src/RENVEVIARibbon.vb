@@ -124,6 +124,8 @@ Public Class RENVEVIARibbon
     End Sub
 
     Private Sub InsertFormula(ByVal formula As String)
+        ' With no workbook open Excel has no active cell.
+        If GlobalMod.ExcelApp.ActiveCell Is Nothing Then Return
         Dim cell As Microsoft.Office.Interop.Excel.Range = GlobalMod.ExcelApp.ActiveCell.Cells
         cell.Formula = formula
         ' Opens the Insert Function dialog on the cell so the user can fill in the empty argument

@@ -229,7 +229,7 @@ Public Module SCExcelFunctions
         ' to the message.
         If InitializedAddIn = False Then Return "*** Error - " & AppName & " not initialized"
         If ParsePropertyType(PropertyType) = False Then
-            Return PropertyType
+            Return "*** Error - Invalid Input Property Type"
         End If
         Dim tmpDesc As String
         Try
@@ -473,8 +473,10 @@ Public Module SCExcelFunctions
     <ExcelFunction(Category:=SCCategory, Name:="SCVersion", Description:="Display the version of Contoso SteamCalc AddIn being used", HelpTopic:="StmCalcAdd.chm!41")> _
     Public Function SCVersion() As String
         ' Takes the characters at indices 3 and 4 and everything from index 5 onward. For example,
-        ' "XYZ4102" gives "4.1.02". AppVersion must hold at least 5 characters. It must also
-        ' already have been filled by CopyGlobals, which this function does not call.
+        ' "XYZ4102" gives "4.1.02". AppVersion must hold at least 5 characters; CopyGlobals fills
+        ' it once the add-in is initialized.
+        CopyGlobals()
+        If InitializedAddIn = False Then Return "*** Error - " & AppName & " not initialized"
         Return AppVersion(3) & "." & AppVersion(4) & "." & AppVersion.Substring(5)
     End Function
 

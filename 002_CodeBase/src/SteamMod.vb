@@ -252,6 +252,8 @@ Module SteamMod
             StmProp(PropFlag, IFlagX, Pres, Temp, Enth, Rho, Entrop, Energy, Qual, Gibbs, Cp, Cv, Sound, TCond, DVisc, EnthL, RhoL, EntL, EnrgL, CpL, CvL, SoundL, TCondL, DViscL, Kflg)
         Catch ERR As Exception
             Common.ShowErrorMessage(ERR, "SteamMod", "CalcSteamProps")
+            CancelOp = True
+            ErrorMessage = ERR.Message
         End Try
 
         ' Only a nonzero status from StmProp leads to an error message.
@@ -275,7 +277,7 @@ Module SteamMod
                 Err12 = "Unknown Error"
         End Select
 
-        ' Only the error path writes to CancelOp and ErrorMessage.
+        ' Only the error paths write to CancelOp and ErrorMessage.
         CancelOp = True
         ErrorMessage = Err12
 

@@ -89,6 +89,7 @@ Public Class ASMEMod97Tests
     <InlineData(3, 1500.0, "kJ/kg", 6, 4.0, "kJ/kg-K", 9290)>
     <InlineData(3, 5219.76, "kJ/kg", 6, 9.654, "kJ/kg-K", 9160)>
     <InlineData(3, -100.0, "kJ/kg", 6, 1.0, "kJ/kg-K", 9170)>
+    <InlineData(1, 30.0, "MPa", 6, 10.0, "kJ/kg-K", 9150)>
     <InlineData(2, 539.405572, "deg. K", 3, 1170.14234719, "kJ/kg", 9500)>
     Public Sub InvalidCombinationsAreReported(ByVal type1 As Integer, ByVal value1 As Double, ByVal units1 As String,
                                               ByVal type2 As Integer, ByVal value2 As Double, ByVal units2 As String,
@@ -99,6 +100,7 @@ Public Class ASMEMod97Tests
             {9290, "Enthalpy/Entropy Combination in the Two-Phase Region - Unable to Determine Properties"},
             {9160, "Enthalpy/Entropy Combination in High Pressure Region 5 - Unable to Determine Properties"},
             {9170, "Invalid Enthalpy/Entropy Combination - Out of Range"},
+            {9150, "Invalid Input Property - Entropy Out of Range"},
             {9500, "Error in Pressure Solution - Maximum Iterations Exceeded"}}
         Assert.Equal(GetSpecialOutputFlags(3, False), Calc(type1, value1, units1, type2, value2, units2, propertyEnum.propertyEnthalpy))
         Assert.True(ASMEMod97.ErrorFlag)
@@ -148,6 +150,22 @@ Public Class ASMEMod97Tests
         Assert.False(ASMEMod97.ErrorFlag)
     End Sub
 
+    ' Two-phase above 623.15 K, where both saturated sides lie in region 3: quality 0.5 at 640 K
+    ' (20.2659 MPa) and at 20 MPa (638.896 K). The density mixes the sides' volumes; cv, like the
+    ' others, mixes the sides' values.
+    <Theory>
+    <InlineData(2, 640.0, "deg. K", 259.291, 2118.2)>
+    <InlineData(1, 20.0, "MPa", 253.263, 2119.24)>
+    Public Sub TwoPhaseStatesAboveRegion1MixBothSaturatedSides(ByVal type1 As Integer, ByVal value1 As Double, ByVal units1 As String,
+                                                                ByVal density As Double, ByVal enthalpy As Double)
+        UseSI()
+        Assert.InRange(Calc(type1, value1, units1, 8, 0.5, "decimal", propertyEnum.propertyDensity), density * 0.9995, density * 1.0005)
+        Assert.InRange(Calc(type1, value1, units1, 8, 0.5, "decimal", propertyEnum.propertyEnthalpy), enthalpy - 0.1, enthalpy + 0.1)
+        Dim liquid As Double = Calc(type1, value1, units1, propertyEnum.propertySaturatedLiquid, 0, "", propertyEnum.propertyCv)
+        Dim vapour As Double = Calc(type1, value1, units1, propertyEnum.propertySaturatedVapor, 0, "", propertyEnum.propertyCv)
+        Assert.Equal((liquid + vapour) / 2, Calc(type1, value1, units1, 8, 0.5, "decimal", propertyEnum.propertyCv), 4)
+    End Sub
+
     <Fact>
     Public Sub ConductivityAndBulkModulusNearTheCriticalPoint()
         UseSI()
@@ -158,6 +176,8 @@ Public Class ASMEMod97Tests
         Dim density As Double = Calc(1, 18, "MPa", propertyEnum.propertySaturatedVapor, 0, "", propertyEnum.propertyDensity)
         Printed(Calc(2, 630.141813, "deg. K", 4, density, "kg/m3", propertyEnum.propertyBulkModulus), vapour, 6)
         Assert.InRange(Calc(1, 18, "MPa", propertyEnum.propertySaturatedLiquid, 0, "", propertyEnum.propertyBulkModulus), 30, 45)
+        ' Compressed liquid within 1 % of saturation (0.9322 MPa at 450 K): both probes stay liquid.
+        Printed(1354.234, Calc(1, 0.94, "MPa", 2, 450, "deg. K", propertyEnum.propertyBulkModulus), 6)
     End Sub
 
     ' Above the critical pressure, temperature or both; saturation temperature and superheat are

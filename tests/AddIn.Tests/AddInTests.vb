@@ -154,6 +154,7 @@ Public Class AddInTests
         Assert.False(host.Ribbon.MNU_SteamCalc.Enabled Or host.Ribbon.MNU_Database.Enabled Or host.Ribbon.BTN_UnitPrefs.Enabled)
         Assert.Equal(1, host.App.Recalcs)
         Assert.Equal("*** Error - SteamCalc not initialized", SCExcelFunctions.SCDensity(100, 500, "P", "T"))
+        Assert.Equal("*** Error - SteamCalc not initialized", SCExcelFunctions.SCVersion())
     End Sub
 
     <Fact>

@@ -100,4 +100,11 @@ Public Class DialogTests
         Assert.Equal("kJ/kg", OutputData.ShownParameters.First(Function(s) s.PropertyIndex = propertyEnum.propertyEnthalpy).Units)
     End Sub
 
+    <Fact>
+    Public Sub AMissingIniFileGivesTheDefaultControlsAndSaysSo()
+        IO.File.Delete(INI_FileName)
+        Read_INI_INIControls()
+        Assert.Contains("[INI Controls] section", Boxes.AllText)
+    End Sub
+
 End Class
