@@ -266,6 +266,7 @@ Module SteamMod
 
         Catch ex As Exception
             Common.ShowErrorMessage(ex, "SteamMod", "CalcSteamProps")
+            CancelOp = True
         End Try
 
         ' Error code 0 means success; results stay in the module fields.

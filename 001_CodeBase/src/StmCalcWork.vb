@@ -401,8 +401,10 @@ Module StmCalcWork
         ' Set rowcol order to prop row & state col - easier for diffs
         CompData.OutputData.RowColOrder(0) = rowcolEnum.rowcolRowData
 
-        ' Setup dynamic array
-        Dim Results(2, CompData.OutputData.ShownParameters.Length) As Double
+        ' Setup dynamic array: Results is ResultsMatrix, where the DLL (set 1) and ASME (set 2)
+        ' calculations below write their rows.
+        ReDim SteamMod.ResultsMatrix(2, CompData.OutputData.ShownParameters.Length)
+        Dim Results(,) As Double = SteamMod.ResultsMatrix
 
         MainForm.LBL_DemoInfo.Visible = True
 

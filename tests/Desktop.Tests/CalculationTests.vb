@@ -205,4 +205,16 @@ Public Class CalculationTests
         Assert.Empty(Boxes.Texts)
     End Sub
 
+    ' The debug self-check compares the NBS (set 1) and ASME (set 2) results of 580 states and logs
+    ' each property that differs by more than 0.1 %: the NBS path gives 0 where it computes none.
+    <Fact>
+    Public Sub SelfCheckComparesBothDatabasesResults()
+        GetType(StmCalcMain).Assembly.GetType("CodeBase.StmCalcWork").GetMethod("TestFunctionValues",
+            Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing)
+        Assert.Matches("^There were [1-9][0-9]* errors in 580 calcs", Main.LBL_DemoInfo.Text)
+        Dim log As String = BuildFilePath("FuncCheck.txt", 1, 0)
+        Assert.Contains(": DLL=0  ASME=", IO.File.ReadAllText(log))
+        IO.File.Delete(log)
+    End Sub
+
 End Class
