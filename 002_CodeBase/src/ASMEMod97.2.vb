@@ -82,16 +82,12 @@ Partial Module ASMEMod97
                 If TVal <= T1max Then
                     SetRegionInterpValues(1, 0) 'sub-region 1
                     CVf = GetSpecificCV(stateSaturation, 1, PVal, TVal, DVal, Qual)
+                    SetRegionInterpValues(2, 0) 'sub-region 2
+                    CVg = GetSpecificCV(stateSaturation, 2, PVal, TVal, DVal, Qual)
                 Else
                     ' Above T1max both sides lie in Region 3, each at its own saturated density.
                     SetRegionInterpValues(3, 0) 'sub-region 3
                     CVf = GetSpecificCV(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 0), Qual)
-                End If
-                If TVal <= T1max Then
-                    SetRegionInterpValues(2, 0) 'sub-region 2
-                    CVg = GetSpecificCV(stateSaturation, 2, PVal, TVal, DVal, Qual)
-                Else
-                    SetRegionInterpValues(3, 0) 'sub-region 3
                     CVg = GetSpecificCV(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 1), Qual)
                 End If
                 ' Qual is the vapour fraction: 0 gives the liquid value and 1 the vapour value.
@@ -187,15 +183,11 @@ Partial Module ASMEMod97
                 If TVal <= T1max Then
                     SetRegionInterpValues(1, 0) 'sub-region 1
                     CVf = GetSpecificSpeedSound(stateSaturation, 1, PVal, TVal, DVal, Qual)
-                Else
-                    SetRegionInterpValues(3, 0) 'sub-region 3
-                    CVf = GetSpecificSpeedSound(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 0), Qual)
-                End If
-                If TVal <= T1max Then
                     SetRegionInterpValues(2, 0) 'sub-region 2
                     CVg = GetSpecificSpeedSound(stateSaturation, 2, PVal, TVal, DVal, Qual)
                 Else
                     SetRegionInterpValues(3, 0) 'sub-region 3
+                    CVf = GetSpecificSpeedSound(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 0), Qual)
                     CVg = GetSpecificSpeedSound(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 1), Qual)
                 End If
                 GetSpecificSpeedSound = CVf + Qual * (CVg - CVf)
@@ -271,15 +263,11 @@ Partial Module ASMEMod97
                 If TVal <= T1max Then
                     SetRegionInterpValues(1, 0) 'sub-region 1
                     uf = GetSpecificInternalEnergy(stateSaturation, 1, PVal, TVal, DVal, Qual)
-                Else
-                    SetRegionInterpValues(3, 0) 'sub-region 3
-                    uf = GetSpecificInternalEnergy(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 0), Qual)
-                End If
-                If TVal <= T1max Then
                     SetRegionInterpValues(2, 0) 'sub-region 2
                     ug = GetSpecificInternalEnergy(stateSaturation, 2, PVal, TVal, DVal, Qual)
                 Else
                     SetRegionInterpValues(3, 0) 'sub-region 3
+                    uf = GetSpecificInternalEnergy(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 0), Qual)
                     ug = GetSpecificInternalEnergy(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 1), Qual)
                 End If
                 GetSpecificInternalEnergy = uf + Qual * (ug - uf)
@@ -375,15 +363,11 @@ Partial Module ASMEMod97
                 If TVal <= T1max Then
                     SetRegionInterpValues(1, 0) 'sub-region 1
                     sf = GetSpecificEntropy(stateSaturation, 1, PVal, TVal, DVal, Qual)
-                Else
-                    SetRegionInterpValues(3, 0) 'sub-region 3
-                    sf = GetSpecificEntropy(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 0), Qual)
-                End If
-                If TVal <= T1max Then
                     SetRegionInterpValues(2, 0) 'sub-region 2
                     sg = GetSpecificEntropy(stateSaturation, 2, PVal, TVal, DVal, Qual)
                 Else
                     SetRegionInterpValues(3, 0) 'sub-region 3
+                    sf = GetSpecificEntropy(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 0), Qual)
                     sg = GetSpecificEntropy(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 1), Qual)
                 End If
                 GetSpecificEntropy = sf + Qual * (sg - sf)

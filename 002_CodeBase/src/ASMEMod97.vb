@@ -888,16 +888,11 @@ Partial Module ASMEMod97
                         If TVal <= T1max Then
                             SetRegionInterpValues(1, 0&)
                             hf = GetSpecificEnthalpy(stateSaturation, 1, PVal, TVal, DVal, Qual)
-                        Else
-                            SetRegionInterpValues(3, 0&)
-                            hf = GetSpecificEnthalpy(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 0), Qual)
-
-                        End If
-                        If TVal <= T1max Then
                             SetRegionInterpValues(2, 0&)
                             hg = GetSpecificEnthalpy(stateSaturation, 2, PVal, TVal, DVal, Qual)
                         Else
                             SetRegionInterpValues(3, 0&)
+                            hf = GetSpecificEnthalpy(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 0), Qual)
                             hg = GetSpecificEnthalpy(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 1), Qual)
                         End If
 
@@ -985,16 +980,11 @@ Partial Module ASMEMod97
                         If TVal <= T1max Then
                             SetRegionInterpValues(1, 0&)
                             Cpf = GetSpecificCP(stateSaturation, 1, PVal, TVal, DVal, Qual)
-                        Else
-                            SetRegionInterpValues(3, 0&)
-                            Cpf = GetSpecificCP(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 0), Qual)
-
-                        End If
-                        If TVal <= T1max Then
                             SetRegionInterpValues(2, 0&)
                             Cpg = GetSpecificCP(stateSaturation, 2, PVal, TVal, DVal, Qual)
                         Else
                             SetRegionInterpValues(3, 0&)
+                            Cpf = GetSpecificCP(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 0), Qual)
                             Cpg = GetSpecificCP(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 1), Qual)
                         End If
 
