@@ -363,21 +363,21 @@ Partial Module ASMEMod97
         Dim BoundaryHigh As Double, BoundaryLow As Double
         Dim SubRegion As Integer
         Dim Density1 As Double, Density2 As Double, Density3 As Double, Density4 As Double
-        Dim H1T As Double, H2T As Double, H3T As Double, H4T As Double
+        Dim V1T As Double, V2T As Double, H3T As Double, H4T As Double
         Dim H1P As Double, H2P As Double, H3P As Double, H4P As Double
         Dim S1P As Double, S2P As Double, S3P As Double, S4P As Double
         Dim S1T As Double, S2T As Double, S3T As Double, S4T As Double
         Dim BoundaryHighEnthalpy As Double, BoundaryLowEnthalpy As Double
         Dim BoundaryHighEntropy As Double, BoundaryLowEntropy As Double
         Dim BoundaryHighVoverV As Double, BoundaryLowVoverV As Double
-        Dim BoundaryHighVfoverV As Double, BoundaryLowVfoverV As Double
+        Dim PsatBand As Double, BoundaryLowVfoverV As Double
         Dim DensityTemp As Double, TemperatureBoundary As Double 'used to GET dBoundary
-        Dim RangeDensityValue As Double, PsatLocal As Double
+        Dim PsatTolerance As Double, PsatLocal As Double
         Dim PropertyValueIn2 As Double : PropertyValueIn2 = PropertyValueIn
 
-        ' RangeDensityValue serves as a pressure tolerance around the saturation line, not as a
+        ' PsatTolerance serves as a pressure tolerance around the saturation line, not as a
         ' density.
-        RangeDensityValue = 0.001 'used for to use RangeDensityValue*P5max if pressure is close to zero or 0.00001 for other cases
+        PsatTolerance = 0.001 'used for to use PsatTolerance*P5max if pressure is close to zero or 0.00001 for other cases
         SubRegion = 0
 
         ' Pressures outside Pmin to 100 MPa are refused before any property is looked at.
@@ -412,18 +412,18 @@ CheckTemperatureRegion:
 
                         PsatLocal = GetPsat(PropertyValueIn2)
 
-                        ' Below 0.01 MPa (RangeDensityValue × P5max) the band around Psat is
+                        ' Below 0.01 MPa (PsatTolerance × P5max) the band around Psat is
                         ' relative; otherwise it is a fixed 0.001 MPa. Example: Psat = 0.004 MPa
                         ' gives ±0.000004 MPa, while at 5 MPa the band is ±0.001 MPa.
-                        If Pressure < RangeDensityValue * P5max Then
-                            BoundaryHighVfoverV = PsatLocal * RangeDensityValue
+                        If Pressure < PsatTolerance * P5max Then
+                            PsatBand = PsatLocal * PsatTolerance
                         Else
-                            BoundaryHighVfoverV = RangeDensityValue
+                            PsatBand = PsatTolerance
                         End If
 
                         ' Within the band the point counts as saturated (4). Below Psat it is
                         ' vapor (2). Above Psat it stays region 1.
-                        If Math.Abs(Pressure - PsatLocal) <= BoundaryHighVfoverV Then
+                        If Math.Abs(Pressure - PsatLocal) <= PsatBand Then
                             SubRegion = 4 : Return SubRegion : Exit Function
                         ElseIf Pressure < PsatLocal Then
                             SubRegion = 2 : Return SubRegion : Exit Function
@@ -436,7 +436,7 @@ CheckTemperatureRegion:
                     If Pressure < Pc And PropertyValueIn2 < Tc Then
                         PsatLocal = GetPsat(PropertyValueIn2)
                         ' Only the fixed 0.001 MPa band is used on this branch.
-                        If Math.Abs(Pressure - PsatLocal) <= RangeDensityValue Then
+                        If Math.Abs(Pressure - PsatLocal) <= PsatTolerance Then
                             SubRegion = 4 : Return SubRegion : Exit Function
                         End If
                     End If
@@ -565,7 +565,7 @@ CheckDensityRegion:
 
                 'get Boundaries for Pmin<P<16.529 MPa
                 If Pressure < Pc Then
-                    ' PsatLocal holds the saturation temperature here, and H1T and H2T hold the
+                    ' PsatLocal holds the saturation temperature here, and V1T and V2T hold the
                     ' liquid and vapor volumes.
                     PsatLocal = GetTsat(Pressure)
                     ' Above T1max the saturation volumes are 1/density from the iterated
@@ -576,22 +576,22 @@ CheckDensityRegion:
                         If ErrorNumber > 0 Then Return 0 : Exit Function
                         IterateToGetPsatTsat(1, Pressure, 1, 4, Pressure, PsatLocal, Density2, 1)
                         If ErrorNumber > 0 Then Return 0 : Exit Function
-                        H1T = 1 / Density1
-                        H2T = 1 / Density2
+                        V1T = 1 / Density1
+                        V2T = 1 / Density2
                     Else
-                        H1T = GetASME97PropertyResults(5, 0, 4, Pressure, PsatLocal, 1, 1)
-                        H2T = GetASME97PropertyResults(5, 1, 4, Pressure, PsatLocal, 1, 1)
+                        V1T = GetASME97PropertyResults(5, 0, 4, Pressure, PsatLocal, 1, 1)
+                        V2T = GetASME97PropertyResults(5, 1, 4, Pressure, PsatLocal, 1, 1)
                     End If
-                    If PropertyValueIn2 >= H1T And PropertyValueIn2 <= H2T Then
+                    If PropertyValueIn2 >= V1T And PropertyValueIn2 <= V2T Then
                         SubRegion = 4 : Return SubRegion : Exit Function
                     End If
                 End If
 
                 'Continue for pressure ranges of 0 to 16.529 MPa
                 If Pressure <= P3Min Then
-                    If PropertyValueIn2 < H1T Then
+                    If PropertyValueIn2 < V1T Then
                         SubRegion = 1 : Return SubRegion : Exit Function
-                    ElseIf PropertyValueIn2 > H2T Then
+                    ElseIf PropertyValueIn2 > V2T Then
                         SubRegion = 2 : Return SubRegion : Exit Function
                     Else
                         Exit Function
@@ -700,9 +700,9 @@ CheckEntropyRegion:
         Dim RegionStartSearch As Integer
         Dim DensityBoundary As Double
         Dim DensityStart As Double, Density1 As Double, Density2 As Double, Density3 As Double, Density4 As Double
-        Dim RegionOf3 As Integer
-        Dim Enthalpy1 As Double, Enthalpy2 As Double, Enthalpy3 As Double, Enthalpy4 As Double
-        Dim EnthalpyBoundary As Double, EnthalpySaturation As Double
+        Dim RegionAtPmax As Integer
+        Dim SatLiquidValue As Double, SatVaporValue As Double, Enthalpy3 As Double, Enthalpy4 As Double
+        Dim PressureBoundary23 As Double, EnthalpySaturation As Double
         Dim TemperatureBoundary As Double
         Dim FlagLiquidBounded As Boolean, FlagLiquidBounded2 As Boolean, FlagLiquidBounded3 As Boolean
         Dim RangeDensityValue As Double, PsatLocal As Double
@@ -710,7 +710,7 @@ CheckEntropyRegion:
 
         RangeDensityValue = 0.001 'used for to use RangeDensityValue*P5max if pressure is close to zero or 0.00001 for other cases
         SubRegion = 0
-        RegionOf3 = 0
+        RegionAtPmax = 0
 
         If (Temperature < Tmin Or Temperature > T5max) Then
             ErrorFlag = True : ErrorNumber = 9110
@@ -743,19 +743,19 @@ CheckEnthalpyRegion:
                 ' T1max, and 1 below that. Only region 3 needs a density, found by iteration from
                 ' InitialDensityGuessPT_Region3. The other regions keep DensityBoundary = 1.
                 If Temperature >= T23max Then
-                    RegionOf3 = 2
+                    RegionAtPmax = 2
                 ElseIf Temperature >= T1max Then
-                    RegionOf3 = 3
+                    RegionAtPmax = 3
                     DensityBoundary = InitialDensityGuessPT_Region3(100, Temperature, False, 0)
-                    IterateToGetDasme(1, 100, 0, RegionOf3, 100, Temperature, DensityBoundary)
+                    IterateToGetDasme(1, 100, 0, RegionAtPmax, 100, Temperature, DensityBoundary)
                     If ErrorNumber > 0 Then Return 0 : Exit Function
                 Else
-                    RegionOf3 = 1
+                    RegionAtPmax = 1
                 End If
 
                 ' The 100 MPa value bounds the input on the high-pressure side, and the region 2
                 ' value at Pmin bounds it on the low-pressure side.
-                BoundaryHigh = GetASME97PropertyResults(3, 0, RegionOf3, 100, Temperature, DensityBoundary, 1)
+                BoundaryHigh = GetASME97PropertyResults(3, 0, RegionAtPmax, 100, Temperature, DensityBoundary, 1)
                 BoundaryLow = GetASME97PropertyResults(3, 0, 2, Pmin, Temperature, 1, 1)
 
                 'check if the results could lead to a point under saturation curve
@@ -792,10 +792,10 @@ CheckEnthalpyRegion:
                     If ErrorNumber > 0 Then Return 0 : Exit Function
                     IterateToGetPsatTsat(2, Temperature, 1, 4, PsatLocal, Temperature, Density2, 1)
                     If ErrorNumber > 0 Then Return 0 : Exit Function
-                    Enthalpy1 = GetASME97PropertyResults(3, 0, 4, PsatLocal, Temperature, Density1, 1)
-                    Enthalpy2 = GetASME97PropertyResults(3, 1, 4, PsatLocal, Temperature, Density2, 1)
+                    SatLiquidValue = GetASME97PropertyResults(3, 0, 4, PsatLocal, Temperature, Density1, 1)
+                    SatVaporValue = GetASME97PropertyResults(3, 1, 4, PsatLocal, Temperature, Density2, 1)
                     If FlagLiquidBounded Then
-                        If PropertyValueIn2 >= Enthalpy1 And PropertyValueIn2 <= Enthalpy2 Then
+                        If PropertyValueIn2 >= SatLiquidValue And PropertyValueIn2 <= SatVaporValue Then
                             SubRegion = 4 : Return SubRegion : Exit Function
                         End If
                     End If
@@ -803,15 +803,15 @@ CheckEnthalpyRegion:
 
                 If Temperature <= T1max Then
                     If FlagLiquidBounded Then
-                        If PropertyValueIn2 < Enthalpy1 Then
+                        If PropertyValueIn2 < SatLiquidValue Then
                             SubRegion = 1 : Return SubRegion : Exit Function
-                        ElseIf PropertyValueIn2 > Enthalpy2 Then
+                        ElseIf PropertyValueIn2 > SatVaporValue Then
                             SubRegion = 2 : Return SubRegion : Exit Function
                         End If
                     Else
-                        If PropertyValueIn2 > Enthalpy2 Then
+                        If PropertyValueIn2 > SatVaporValue Then
                             SubRegion = 2 : Return SubRegion : Exit Function
-                        ElseIf PropertyValueIn2 > Enthalpy1 Then
+                        ElseIf PropertyValueIn2 > SatLiquidValue Then
                             SubRegion = 1 : Return SubRegion : Exit Function
                         End If
                     End If
@@ -860,17 +860,17 @@ CheckDensityRegion:
                 DensityBoundary = 1 'initialize variable
 
                 If Temperature >= T23max Then
-                    RegionOf3 = 2
+                    RegionAtPmax = 2
                 ElseIf Temperature >= T1max Then
-                    RegionOf3 = 3
+                    RegionAtPmax = 3
                     DensityBoundary = InitialDensityGuessPT_Region3(100, Temperature, False, 0)
-                    IterateToGetDasme(1, 100, 0, RegionOf3, 100, Temperature, DensityBoundary)
+                    IterateToGetDasme(1, 100, 0, RegionAtPmax, 100, Temperature, DensityBoundary)
                     If ErrorNumber > 0 Then Return 0 : Exit Function
                 Else
-                    RegionOf3 = 1
+                    RegionAtPmax = 1
                 End If
 
-                BoundaryLow = GetASME97PropertyResults(5, 0, RegionOf3, 100, Temperature, DensityBoundary, 1)
+                BoundaryLow = GetASME97PropertyResults(5, 0, RegionAtPmax, 100, Temperature, DensityBoundary, 1)
                 BoundaryHigh = GetASME97PropertyResults(5, 0, 2, Pmin, Temperature, 1, 1)
 
 
@@ -884,27 +884,27 @@ CheckDensityRegion:
                     PsatLocal = GetPsat(Temperature)
                     ' Above T1max the saturation volumes are 1/density from the iterated
                     ' densities. At or below T1max they come from the region 4 property call.
-                    ' Enthalpy1 and Enthalpy2 hold volumes in this branch.
+                    ' SatLiquidValue and SatVaporValue hold volumes in this branch.
                     If Temperature > T1max Then 'if Tsat is less than 623.15 then use the point on the Hsat line at coordinate P,Tc
                         IterateToGetPsatTsat(2, Temperature, 0, 4, PsatLocal, Temperature, Density1, 1)
                         If ErrorNumber > 0 Then Return 0 : Exit Function
                         IterateToGetPsatTsat(2, Temperature, 1, 4, PsatLocal, Temperature, Density2, 1)
                         If ErrorNumber > 0 Then Return 0 : Exit Function
-                        Enthalpy1 = 1 / Density1
-                        Enthalpy2 = 1 / Density2
+                        SatLiquidValue = 1 / Density1
+                        SatVaporValue = 1 / Density2
                     Else
-                        Enthalpy1 = GetASME97PropertyResults(5, 0, 4, PsatLocal, Temperature, 1, 1)
-                        Enthalpy2 = GetASME97PropertyResults(5, 1, 4, PsatLocal, Temperature, 1, 1)
+                        SatLiquidValue = GetASME97PropertyResults(5, 0, 4, PsatLocal, Temperature, 1, 1)
+                        SatVaporValue = GetASME97PropertyResults(5, 1, 4, PsatLocal, Temperature, 1, 1)
                     End If
-                    If (PropertyValueIn2 >= Enthalpy1 And PropertyValueIn2 <= Enthalpy2) Then
+                    If (PropertyValueIn2 >= SatLiquidValue And PropertyValueIn2 <= SatVaporValue) Then
                         SubRegion = 4 : Return SubRegion : Exit Function
                     End If
                 End If
 
                 If Temperature <= T1max Then
-                    If PropertyValueIn2 < Enthalpy1 Then
+                    If PropertyValueIn2 < SatLiquidValue Then
                         SubRegion = 1 : Return SubRegion : Exit Function
-                    ElseIf PropertyValueIn2 > Enthalpy2 Then
+                    ElseIf PropertyValueIn2 > SatVaporValue Then
                         SubRegion = 2 : Return SubRegion : Exit Function
                     End If
                 Else
@@ -912,11 +912,11 @@ CheckDensityRegion:
                         SubRegion = 2 : Return SubRegion : Exit Function
                     End If
 
-                    ' EnthalpyBoundary holds the 2–3 boundary pressure, and EnthalpySaturation
+                    ' PressureBoundary23 holds the 2–3 boundary pressure, and EnthalpySaturation
                     ' holds the region 2 volume there. Inputs at or above that volume are region
                     ' 2.
-                    EnthalpyBoundary = GetP23Boundary(Temperature)
-                    EnthalpySaturation = GetASME97PropertyResults(5, 0, 2, EnthalpyBoundary, Temperature, 1, 1)
+                    PressureBoundary23 = GetP23Boundary(Temperature)
+                    EnthalpySaturation = GetASME97PropertyResults(5, 0, 2, PressureBoundary23, Temperature, 1, 1)
                     If PropertyValueIn2 >= EnthalpySaturation Then
                         SubRegion = 2 : Return SubRegion : Exit Function
                     Else
@@ -946,17 +946,17 @@ CheckEntropyRegion:
                 DensityBoundary = 1 'initialize variable
 
                 If Temperature >= T23max Then
-                    RegionOf3 = 2
+                    RegionAtPmax = 2
                 ElseIf Temperature >= T1max Then
-                    RegionOf3 = 3
+                    RegionAtPmax = 3
                     DensityBoundary = InitialDensityGuessPT_Region3(100, Temperature, False, 0)
-                    IterateToGetDasme(1, 100, 0, RegionOf3, 100, Temperature, DensityBoundary)
+                    IterateToGetDasme(1, 100, 0, RegionAtPmax, 100, Temperature, DensityBoundary)
                     If ErrorNumber > 0 Then Return 0 : Exit Function
                 Else
-                    RegionOf3 = 1
+                    RegionAtPmax = 1
                 End If
 
-                BoundaryHigh = GetASME97PropertyResults(6, 0, RegionOf3, 100, Temperature, DensityBoundary, 1)
+                BoundaryHigh = GetASME97PropertyResults(6, 0, RegionAtPmax, 100, Temperature, DensityBoundary, 1)
                 BoundaryLow = GetASME97PropertyResults(6, 0, 2, Pmin, Temperature, 1, 1)
 
                 If PropertyValueIn2 < BoundaryHigh Or PropertyValueIn2 > BoundaryLow Then
@@ -970,18 +970,18 @@ CheckEntropyRegion:
                     If ErrorNumber > 0 Then Return 0 : Exit Function
                     IterateToGetPsatTsat(2, Temperature, 1, 4, PsatLocal, Temperature, Density2, 1)
                     If ErrorNumber > 0 Then Return 0 : Exit Function
-                    ' Enthalpy1 and Enthalpy2 hold the saturated liquid and vapor entropies here.
-                    Enthalpy1 = GetASME97PropertyResults(6, 0, 4, PsatLocal, Temperature, Density1, 1)
-                    Enthalpy2 = GetASME97PropertyResults(6, 1, 4, PsatLocal, Temperature, Density2, 1)
-                    If (PropertyValueIn2 >= Enthalpy1 And PropertyValueIn2 <= Enthalpy2) Then
+                    ' SatLiquidValue and SatVaporValue hold the saturated liquid and vapor entropies here.
+                    SatLiquidValue = GetASME97PropertyResults(6, 0, 4, PsatLocal, Temperature, Density1, 1)
+                    SatVaporValue = GetASME97PropertyResults(6, 1, 4, PsatLocal, Temperature, Density2, 1)
+                    If (PropertyValueIn2 >= SatLiquidValue And PropertyValueIn2 <= SatVaporValue) Then
                         SubRegion = 4 : Return SubRegion : Exit Function
                     End If
                 End If
 
                 If (Temperature <= T1max) Then
-                    If PropertyValueIn2 < Enthalpy1 Then
+                    If PropertyValueIn2 < SatLiquidValue Then
                         SubRegion = 1 : Return SubRegion : Exit Function
-                    ElseIf PropertyValueIn2 > Enthalpy2 Then
+                    ElseIf PropertyValueIn2 > SatVaporValue Then
                         SubRegion = 2 : Return SubRegion : Exit Function
                     End If
                 Else
@@ -989,8 +989,8 @@ CheckEntropyRegion:
                     If Temperature > T23max Then
                         SubRegion = 2 : Return SubRegion : Exit Function
                     End If
-                    EnthalpyBoundary = GetP23Boundary(Temperature)
-                    EnthalpySaturation = GetASME97PropertyResults(6, 0, 2, EnthalpyBoundary, Temperature, 1, 1)
+                    PressureBoundary23 = GetP23Boundary(Temperature)
+                    EnthalpySaturation = GetASME97PropertyResults(6, 0, 2, PressureBoundary23, Temperature, 1, 1)
                     If PropertyValueIn2 >= EnthalpySaturation Then
                         SubRegion = 2 : Return SubRegion : Exit Function
                     Else

@@ -167,17 +167,17 @@ Partial Friend Module ASMEMod97
                                     If Region = 1 Or Region = 2 Then
                                         Tasme = GetTasmeFromBackwardEquations(Pasme, 3, InProp2, Region)
                                     Else
-                                        IterateToGetTamse(3, InProp2, SatState, Region, Pasme, Tasme, Dasme)
+                                        IterateToGetTasme(3, InProp2, SatState, Region, Pasme, Tasme, Dasme)
                                     End If
                                 Case 4
-                                    IterateToGetTamse(4, InProp2, SatState, Region, Pasme, Tasme, Dasme)
+                                    IterateToGetTasme(4, InProp2, SatState, Region, Pasme, Tasme, Dasme)
                                 Case 5
-                                    IterateToGetTamse(5, InProp2, SatState, Region, Pasme, Tasme, Dasme)
+                                    IterateToGetTasme(5, InProp2, SatState, Region, Pasme, Tasme, Dasme)
                                 Case 6
                                     If Region = 1 Or Region = 2 Then
                                         Tasme = GetTasmeFromBackwardEquations(Pasme, 6, InProp2, Region)
                                     Else
-                                        IterateToGetTamse(6, InProp2, SatState, Region, Pasme, Tasme, Dasme)
+                                        IterateToGetTasme(6, InProp2, SatState, Region, Pasme, Tasme, Dasme)
                                     End If
                                 Case Else
                                     ErrorFlag = True
@@ -241,11 +241,11 @@ Partial Friend Module ASMEMod97
                                     ' computed pressure matches, starting from 740 K.
                                     Dasme = InProp2
                                     Tasme = 740
-                                    IterateToGetTamse(1, InProp1, SatState, Region, Pasme, Tasme, Dasme)
+                                    IterateToGetTasme(1, InProp1, SatState, Region, Pasme, Tasme, Dasme)
                                 Case 5
                                     Dasme = 1 / InProp2
                                     Tasme = 740
-                                    IterateToGetTamse(1, InProp1, SatState, Region, Pasme, Tasme, Dasme)
+                                    IterateToGetTasme(1, InProp1, SatState, Region, Pasme, Tasme, Dasme)
                                 Case 6
                                     Tasme = GetTasmeFromBackwardEquations(Pasme, 6, InProp2, Region)
                                     Dasme = GetDasmeFromBackwardEquations(Pasme, 6, InProp2, Region)
@@ -263,9 +263,9 @@ Partial Friend Module ASMEMod97
                                     Dasme = 1 / InProp2
                                     Pasme = GetASME97PropertyResults(1, SatState, Region, Pasme, Tasme, Dasme, Quality)
                                 Case 3
-                                    IterateToGetPamseDasmeRegion3(3, InProp2, Pasme, Tasme, Dasme)
+                                    IterateToGetPasmeDasmeRegion3(3, InProp2, Pasme, Tasme, Dasme)
                                 Case 6
-                                    IterateToGetPamseDasmeRegion3(6, InProp2, Pasme, Tasme, Dasme)
+                                    IterateToGetPasmeDasmeRegion3(6, InProp2, Pasme, Tasme, Dasme)
                                 Case Else
                                     ErrorFlag = True
                                     ErrorNumber = 9300
@@ -519,7 +519,7 @@ Partial Friend Module ASMEMod97
     ''' Bracketed search inside region 3 for the temperature at fixed pressure that reproduces the
     ''' given property. It also returns the matching density.
     ''' </summary>
-    Private Sub IterateToGetTamseDasmeRegion3(PropType As Integer, PropValue As Double, Pressure As Double, ByRef Temperature As Double, ByRef Density As Double)
+    Private Sub IterateToGetTasmeDasmeRegion3(PropType As Integer, PropValue As Double, Pressure As Double, ByRef Temperature As Double, ByRef Density As Double)
         If GlobalMod.EXE_Mode Then
             On Error Resume Next
         End If
@@ -612,7 +612,7 @@ Partial Friend Module ASMEMod97
     ''' <summary>
     ''' Same search on pressure at fixed temperature; the top of the bracket is fixed at 100 MPa.
     ''' </summary>
-    Private Sub IterateToGetPamseDasmeRegion3(PropType As Integer, PropValue As Double, ByRef Pressure As Double, Temperature As Double, ByRef Density As Double)
+    Private Sub IterateToGetPasmeDasmeRegion3(PropType As Integer, PropValue As Double, ByRef Pressure As Double, Temperature As Double, ByRef Density As Double)
         If GlobalMod.EXE_Mode Then
             On Error Resume Next
         End If
@@ -701,7 +701,7 @@ Partial Friend Module ASMEMod97
     ''' Newton search on temperature at fixed pressure and density. The slope comes from a forward
     ''' difference with a step of 0.5% of the current temperature; at 500 K the probe is at 502.5 K.
     ''' </summary>
-    Private Sub IterateToGetTamse(UserPropType As Integer, PropInASMEUnits As Double, stateSaturation As Integer, Region As Integer, Pasme As Double, ByRef Tasme As Double, Dasme As Double)
+    Private Sub IterateToGetTasme(UserPropType As Integer, PropInASMEUnits As Double, stateSaturation As Integer, Region As Integer, Pasme As Double, ByRef Tasme As Double, Dasme As Double)
         If GlobalMod.EXE_Mode Then
             On Error Resume Next
         End If

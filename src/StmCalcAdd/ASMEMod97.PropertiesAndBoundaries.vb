@@ -16,7 +16,7 @@ Partial Module ASMEMod97
         If EXE_Mode Then On Error Resume Next
 
         Dim CurrentRegion As Integer
-        Dim GasDensity As Double
+        Dim DeltaVal As Double
         Dim Tau As Double
         Dim PiVal As Double
         Dim Pi17 As Double
@@ -54,8 +54,8 @@ Partial Module ASMEMod97
             ' Region 3 works in density: delta = rho / 322 kg/m^3 and tau = 647.096 K / T. DVal
             ' must therefore be a density here, not a pressure.
             Tau = 647.096 / TVal
-            GasDensity = DVal / 322
-            GetSpecificCV = -Tau ^ 2 * GetPhiTauTau(CurrentRegion, Tau, GasDensity)
+            DeltaVal = DVal / 322
+            GetSpecificCV = -Tau ^ 2 * GetPhiTauTau(CurrentRegion, Tau, DeltaVal)
         Case 4
             Select Case stateSaturation
             Case 0 'saturated liquid
@@ -113,7 +113,7 @@ Partial Module ASMEMod97
         If EXE_Mode Then On Error Resume Next
 
         Dim CurrentRegion As Integer
-        Dim GasDensity As Double
+        Dim DeltaVal As Double
         Dim Tau As Double
         Dim PiVal As Double
         Dim CV1 As Double
@@ -149,15 +149,15 @@ Partial Module ASMEMod97
         Case 3
             SetRegionInterpValues(CurrentRegion, 0)
             Tau = 647.096 / TVal
-            GasDensity = DVal / 322
+            DeltaVal = DVal / 322
             ' w^2/(R T) = 2 delta phi-delta + delta^2 phi-delta-delta - (delta phi-delta - delta
             ' tau phi-delta-tau)^2 / (tau^2 phi-tau-tau). The first two terms are accumulated
             ' here, and the squared term is subtracted below.
-            GetSpecificSpeedSound = 2 * GasDensity * GetPhiDelta(CurrentRegion, Tau, GasDensity) _
-             + GasDensity ^ 2 * GetPhiDeltaDelta(CurrentRegion, Tau, GasDensity)
-            CV1 = GasDensity * GetPhiDelta(CurrentRegion, Tau, GasDensity) - GasDensity * Tau _
-             * GetPhiDeltaTau(CurrentRegion, Tau, GasDensity)
-            CV2 = Tau ^ 2 * GetPhiTauTau(CurrentRegion, Tau, GasDensity)
+            GetSpecificSpeedSound = 2 * DeltaVal * GetPhiDelta(CurrentRegion, Tau, DeltaVal) _
+             + DeltaVal ^ 2 * GetPhiDeltaDelta(CurrentRegion, Tau, DeltaVal)
+            CV1 = DeltaVal * GetPhiDelta(CurrentRegion, Tau, DeltaVal) - DeltaVal * Tau _
+             * GetPhiDeltaTau(CurrentRegion, Tau, DeltaVal)
+            CV2 = Tau ^ 2 * GetPhiTauTau(CurrentRegion, Tau, DeltaVal)
             GetSpecificSpeedSound = GetSpecificSpeedSound - CV1 ^ 2 / CV2
         Case 4
             Select Case stateSaturation
@@ -178,19 +178,19 @@ Partial Module ASMEMod97
                     GetSpecificSpeedSound = GetSpecificSpeedSound(stateSaturation, 3, PVal, TVal, DVal, Qual)
                 End If
             Case Else
-                Dim CVf As Double
-                Dim CVg As Double
+                Dim Wf As Double
+                Dim Wg As Double
                 If TVal <= T1max Then
                     SetRegionInterpValues(1, 0) 'sub-region 1
-                    CVf = GetSpecificSpeedSound(stateSaturation, 1, PVal, TVal, DVal, Qual)
+                    Wf = GetSpecificSpeedSound(stateSaturation, 1, PVal, TVal, DVal, Qual)
                     SetRegionInterpValues(2, 0) 'sub-region 2
-                    CVg = GetSpecificSpeedSound(stateSaturation, 2, PVal, TVal, DVal, Qual)
+                    Wg = GetSpecificSpeedSound(stateSaturation, 2, PVal, TVal, DVal, Qual)
                 Else
                     SetRegionInterpValues(3, 0) 'sub-region 3
-                    CVf = GetSpecificSpeedSound(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 0), Qual)
-                    CVg = GetSpecificSpeedSound(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 1), Qual)
+                    Wf = GetSpecificSpeedSound(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 0), Qual)
+                    Wg = GetSpecificSpeedSound(stateSaturation, 3, PVal, TVal, InitialDensityGuessPT_Region3(PVal, TVal, True, 1), Qual)
                 End If
-                GetSpecificSpeedSound = CVf + Qual * (CVg - CVf)
+                GetSpecificSpeedSound = Wf + Qual * (Wg - Wf)
             End Select
         Case 5
             SetRegionInterpValues(CurrentRegion, 0)
@@ -211,7 +211,7 @@ Partial Module ASMEMod97
         If EXE_Mode Then On Error Resume Next
 
         Dim CurrentRegion As Integer
-        Dim GasDensity As Double
+        Dim DeltaVal As Double
         Dim Tau As Double
         Dim PiVal As Double
 
@@ -235,9 +235,9 @@ Partial Module ASMEMod97
         Case 3
             SetRegionInterpValues(CurrentRegion, 0)
             Tau = 647.096 / TVal
-            GasDensity = DVal / 322
+            DeltaVal = DVal / 322
             ' In the density-based Region 3 form, u/(R T) reduces to tau phi-tau.
-            GetSpecificInternalEnergy = Tau * GetPhiTau(CurrentRegion, Tau, GasDensity)
+            GetSpecificInternalEnergy = Tau * GetPhiTau(CurrentRegion, Tau, DeltaVal)
         Case 4
             Select Case stateSaturation
             Case 0 'saturated liquid
@@ -286,7 +286,7 @@ Partial Module ASMEMod97
      ByVal PVal As Double, ByVal TVal As Double, ByVal DVal As Double, ByVal Qual As Double) As Double
         If EXE_Mode Then On Error Resume Next
 
-        Dim GasDensity As Double
+        Dim DeltaVal As Double
 
         ' Only Region 3 is evaluated. Select Case does not fall through, so Regions 1, 2, 4 and 5
         ' and any other value return 0.
@@ -296,10 +296,10 @@ Partial Module ASMEMod97
         Case 3
             SetRegionInterpValues(Region, 0)
             Dim Tau As Double = 647.096 / TVal
-            GasDensity = DVal / 322
+            DeltaVal = DVal / 322
             ' p/(rho R T) = delta phi-delta. PVal is not read, and the result is not multiplied by
             ' rho R T here.
-            GetSpecificPressure = GasDensity * GetPhiDelta(Region, Tau, GasDensity)
+            GetSpecificPressure = DeltaVal * GetPhiDelta(Region, Tau, DeltaVal)
         Case 4
         Case 5
         Case Else
@@ -311,7 +311,7 @@ Partial Module ASMEMod97
         If EXE_Mode Then On Error Resume Next
 
         Dim CurrentRegion As Integer
-        Dim GasDensity As Double
+        Dim DeltaVal As Double
         Dim Tau As Double
         Dim PiVal As Double
 
@@ -334,10 +334,10 @@ Partial Module ASMEMod97
         Case 3
             SetRegionInterpValues(CurrentRegion, 0)
             Tau = 647.096 / TVal
-            GasDensity = DVal / 322
+            DeltaVal = DVal / 322
             ' s/R = tau phi-tau - phi.
-            GetSpecificEntropy = Tau * GetPhiTau(CurrentRegion, Tau, GasDensity) _
-             - GetPhi(CurrentRegion, Tau, GasDensity)
+            GetSpecificEntropy = Tau * GetPhiTau(CurrentRegion, Tau, DeltaVal) _
+             - GetPhi(CurrentRegion, Tau, DeltaVal)
         Case 4
             Select Case stateSaturation
             Case 0 'saturated liquid
@@ -734,7 +734,7 @@ Partial Module ASMEMod97
     ''' <summary>Get the subregion number for Region 2 or Region 3 based on other property inputs</summary>
     Private Function GetSubRegion97(ByVal Region As Integer, ByVal Property1Type As Integer,
      ByVal Property1 As Double, ByVal Property2Type As Integer, ByVal Property2 As Double) As Integer
-        Dim dummyT As Double
+        Dim SatDensity As Double
 
         If EXE_Mode Then On Error Resume Next
 
@@ -837,10 +837,10 @@ Partial Module ASMEMod97
                     Else
                         Psat = GetPsatfromHorS(Property2, Property2Type)
                         Tsat = 460.123
-                        IterateToGetPsatTsat(Property1Type, Property1, 0, 4, Psat, Tsat, dummyT, Zero)
-                        HfromS = GetASME97PropertyResults(Property2Type, 0, 4, Psat, Tsat, dummyT, Zero)
-                        IterateToGetPsatTsat(Property1Type, Property1, 1, 4, Psat, Tsat, dummyT, Zero)
-                        HgfromS = GetASME97PropertyResults(Property2Type, 1, 4, Psat, Tsat, dummyT, Zero)
+                        IterateToGetPsatTsat(Property1Type, Property1, 0, 4, Psat, Tsat, SatDensity, Zero)
+                        HfromS = GetASME97PropertyResults(Property2Type, 0, 4, Psat, Tsat, SatDensity, Zero)
+                        IterateToGetPsatTsat(Property1Type, Property1, 1, 4, Psat, Tsat, SatDensity, Zero)
+                        HgfromS = GetASME97PropertyResults(Property2Type, 1, 4, Psat, Tsat, SatDensity, Zero)
                         If Property2 < HfromS Then
                             GetSubRegion97 = 4
                         Else

@@ -13,11 +13,11 @@ Partial Module ASMEMod97
     Private Sub SetRegionInterpValues(ByVal CurrentRegion As Integer, Optional ByVal SubRegion As Integer = 0)
 
         ' These are the region codes the Select Case accepts. Callers must pass these same values.
-        Const CRRD = 2
-        Const CRRT = 3
-        Const CRRX = 1
-        Const CRRT0 = 5
-        Const CRRP0 = 4
+        Const Region2 = 2
+        Const Region3 = 3
+        Const Region1 = 1
+        Const Region5 = 5
+        Const Region4 = 4
 
         ' With EXE_Mode set, a failing statement is skipped and the rest still runs, including the
         ' marker update at the end. A partly filled table would then stay cached for later calls.
@@ -26,12 +26,12 @@ Partial Module ASMEMod97
         If (EXE_Mode) Then On Error Resume Next
 
         ' Only the last region is remembered. Alternating between two regions reloads every time:
-        ' CRRD, then CRRX, then CRRD assigns 43, 34 and again 43 entries per array.
+        ' Region2, then Region1, then Region2 assigns 43, 34 and again 43 entries per array.
         If CurrentInterpValRegion = CurrentRegion Then Exit Sub
         Select Case CurrentRegion
             ' This case fills only SmallN. CapI, CapJ and both ideal arrays keep whatever the last
             ' region that set them left there.
-            Case CRRP0
+            Case Region4
                 NumInterpValues = 10
                 ' ReDim without Preserve discards the old contents and zeroes the array, so any
                 ' slot from 1 to 10 left unassigned below would read as zero.
@@ -48,7 +48,7 @@ Partial Module ASMEMod97
                 SmallN(10) = 650.17534844798
             ' This case fills both table sets: 6 ideal entries, then 5 entries each in CapI, CapJ
             ' and SmallN.
-            Case CRRT0
+            Case Region5
                 NumInterpValuesIdeal = 6
                 ReDim CapJIdeal(NumInterpValuesIdeal)
                 ReDim SmallNIdeal(NumInterpValuesIdeal)
@@ -89,7 +89,7 @@ Partial Module ASMEMod97
                 SmallN(4) = (-0.0000039724828359569)
                 SmallN(5) = 0.00000012919228289784
             ' This case fills 9 ideal entries, then 43 entries each in CapI, CapJ and SmallN.
-            Case CRRD
+            Case Region2
                 NumInterpValuesIdeal = 9
                 ReDim CapJIdeal(NumInterpValuesIdeal)
                 ReDim SmallNIdeal(NumInterpValuesIdeal)
@@ -254,7 +254,7 @@ Partial Module ASMEMod97
                 SmallN(43) = (-0.0000009436970724121)
             ' This case fills only CapI, CapJ and SmallN, with 34 entries each. The ideal arrays
             ' keep an earlier region's values.
-            Case CRRX
+            Case Region1
                 NumInterpValues = 34
                 ReDim CapI(NumInterpValues)
                 ReDim CapJ(NumInterpValues)
@@ -364,9 +364,9 @@ Partial Module ASMEMod97
                 SmallN(33) = 1.8228094581404E-24
                 SmallN(34) = (-9.3537087292458E-26)
 
-            ' Like CRRX, this case fills 40 entries in CapI, CapJ and SmallN and leaves the ideal
+            ' Like Region1, this case fills 40 entries in CapI, CapJ and SmallN and leaves the ideal
             ' arrays untouched.
-            Case CRRT
+            Case Region3
                 NumInterpValues = 40
                 ReDim CapI(NumInterpValues)
                 ReDim CapJ(NumInterpValues)

@@ -161,8 +161,8 @@ Partial Module ASMEMod97
     ''' </summary>
     Private Function GetPsatfromHorS(ByVal PropertyValue As Double, ByVal PropertyType As Integer) As Double
         If EXE_Mode Then On Error Resume Next
-        Const P2 As Double = 22.0
-        Const EntropyStar2ac As Double = 5.2
+        Const PStarSat3 As Double = 22.0
+        Const SStarSat3 As Double = 5.2
         Dim N As Integer
         Dim I As Integer
         Dim J As Integer()
@@ -172,7 +172,7 @@ Partial Module ASMEMod97
         Select Case PropertyType
             Case 3 'Enthalpy as input
                 I = 14 : ReDim J(0 To I) : ReDim K(0 To I) : ReDim n_(0 To I)
-                Const H2ac As Double = 2600.0
+                Const HStarSat3 As Double = 2600.0
 
                 J(1) = +0 : J(2) = +1 : J(3) = +1 : J(4) = +1 : J(5) = +1 : J(6) = +5 : J(7) = +7 : J(8) = +8 : J(9) = +14
                 J(10) = +20 : J(11) = +22 : J(12) = +24 : J(13) = +28 : J(14) = +36
@@ -188,12 +188,12 @@ Partial Module ASMEMod97
 
                 GetPsatfromHorS = 0.0
                 For N = 1 To I
-                    ' At h = 2600 the two bases are -0.02 and 0.392. The result is scaled by P2 to
+                    ' At h = 2600 the two bases are -0.02 and 0.392. The result is scaled by PStarSat3 to
                     ' give MPa.
-                    GetPsatfromHorS = GetPsatfromHorS + n_(N) * (PropertyValue / H2ac - 1.02) ^ J(N) * (PropertyValue / H2ac - 0.608) ^
+                    GetPsatfromHorS = GetPsatfromHorS + n_(N) * (PropertyValue / HStarSat3 - 1.02) ^ J(N) * (PropertyValue / HStarSat3 - 0.608) ^
                                       K(N)
                 Next
-                GetPsatfromHorS = P2 * GetPsatfromHorS
+                GetPsatfromHorS = PStarSat3 * GetPsatfromHorS
 
             Case 6                            'Entropy as input
                 I = 10 : ReDim J(0 To I) : ReDim K(0 To I) : ReDim n_(0 To I)
@@ -212,10 +212,10 @@ Partial Module ASMEMod97
                 GetPsatfromHorS = 0.0
                 For N = 1 To I
                     ' At s = 5.2 the two bases are -0.03 and 0.301.
-                    GetPsatfromHorS = GetPsatfromHorS + n_(N) * (PropertyValue / EntropyStar2ac - 1.03) ^ J(N) * (PropertyValue /
-                        EntropyStar2ac - 0.699) ^ K(N)
+                    GetPsatfromHorS = GetPsatfromHorS + n_(N) * (PropertyValue / SStarSat3 - 1.03) ^ J(N) * (PropertyValue /
+                        SStarSat3 - 0.699) ^ K(N)
                 Next
-                GetPsatfromHorS = P2 * GetPsatfromHorS
+                GetPsatfromHorS = PStarSat3 * GetPsatfromHorS
         End Select
     End Function
 
@@ -303,8 +303,8 @@ Partial Module ASMEMod97
         GetTsat = Disc / 2
     End Function
 
-    Private Function GetViscosity(TvAL As Double, RHOIN As Double) As Double
-        'TvAL is the temperature in deg K and RHOIN the density in kg/m^3; returns the viscosity in kg/m-sec
+    Private Function GetViscosity(TVal As Double, RHOIN As Double) As Double
+        'TVal is the temperature in deg K and RHOIN the density in kg/m^3; returns the viscosity in kg/m-sec
 
         If EXE_Mode Then On Error Resume Next
 
@@ -346,7 +346,7 @@ Partial Module ASMEMod97
         ' Density and temperature are reduced by 317.763 and 647.226. At exactly those values TN =
         ' 1, NI = 0 and RN = 0 after the shift below.
         RN = RHOIN / 317.763
-        TN = TvAL / 647.226
+        TN = TVal / 647.226
         NI = 1 / TN - 1
         ' RN is overwritten with the shifted value, so V1 later recomputes the unshifted reduced
         ' density from RHOIN.
@@ -387,8 +387,8 @@ Partial Module ASMEMod97
 
     End Function
 
-    Private Function GetThermCond(TvAL As Double, RHOIN As Double) As Double
-        'Returns the thermal conductivity in W/m-K for TvAL in deg K and RHOIN in kg/m^3
+    Private Function GetThermCond(TVal As Double, RHOIN As Double) As Double
+        'Returns the thermal conductivity in W/m-K for TVal in deg K and RHOIN in kg/m^3
         If EXE_Mode Then On Error Resume Next
 
         Dim K0(0 To 3) As Double
@@ -420,7 +420,7 @@ Partial Module ASMEMod97
 
         ' These reference values, 647.26 and 317.7, belong to this correlation and are separate
         ' from the ones used in GetViscosity.
-        TBAR = TvAL / 647.26
+        TBAR = TVal / 647.26
         RHOBAR = RHOIN / 317.7
 
         Dim I As Integer, S As Double
