@@ -63,9 +63,9 @@ Partial Module ASMEMod97
                             ' Worked reduction: p = 1 MPa and h = 500 kJ/kg give a pressure term
                             ' of 1 and an enthalpy term of 500/2500 + 1 = 1.2. The sum is the
                             ' temperature in K as it stands.
-                            BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / 1) ^ (CapI_bw(i)) * (Property2Value / 2500 + 1) ^ (CapJ_bw(i))
+                            BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / PStar1_BWPH) ^ (CapI_bw(i)) * (Property2Value / HStar1_BWPH + 1) ^ (CapJ_bw(i))
                         Next i
-                        BackwardEqResult = 1 * BackwardEqResult
+                        BackwardEqResult = TStar1_BWPH * BackwardEqResult
                     Case 2
                         ' The subregion has to be found before the setter call, because it picks
                         ' which coefficient set is loaded. The 1 marks the first value as a
@@ -77,23 +77,23 @@ Partial Module ASMEMod97
                                 'set backward equation constant values
                                 BackwardEqResult = 0
                                 For i = 1 To NumBackwardEqConstantValues
-                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / 1) ^ (CapI_bw(i)) * (Property2Value / 2000 - 2.1) ^ (CapJ_bw(i))
+                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / PStar2_BWPH) ^ (CapI_bw(i)) * (Property2Value / HStar2_BWPH - 2.1) ^ (CapJ_bw(i))
                                 Next i
-                                BackwardEqResult = 1 * BackwardEqResult
+                                BackwardEqResult = TStar2_BWPH * BackwardEqResult
                             Case 2
                                 'set backward equation constant values
                                 BackwardEqResult = 0
                                 For i = 1 To NumBackwardEqConstantValues
-                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / 1 - 2) ^ (CapI_bw(i)) * (Property2Value / 2000 - 2.6) ^ (CapJ_bw(i))
+                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / PStar2_BWPH - 2) ^ (CapI_bw(i)) * (Property2Value / HStar2_BWPH - 2.6) ^ (CapJ_bw(i))
                                 Next i
-                                BackwardEqResult = 1 * BackwardEqResult
+                                BackwardEqResult = TStar2_BWPH * BackwardEqResult
                             Case 3
                                 'set backward equation constant values
                                 BackwardEqResult = 0
                                 For i = 1 To NumBackwardEqConstantValues
-                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / 1 + 25) ^ (CapI_bw(i)) * (Property2Value / 2000 - 1.8) ^ (CapJ_bw(i))
+                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / PStar2_BWPH + 25) ^ (CapI_bw(i)) * (Property2Value / HStar2_BWPH - 1.8) ^ (CapJ_bw(i))
                                 Next i
-                                BackwardEqResult = 1 * BackwardEqResult
+                                BackwardEqResult = TStar2_BWPH * BackwardEqResult
                         End Select
                     Case 3
                         SubRegion = GetSubRegion97(Region, 1, Pressure, Property2, Property2Value)
@@ -103,18 +103,18 @@ Partial Module ASMEMod97
                                 'set backward equation constant values
                                 BackwardEqResult = 0
                                 For i = 1 To NumBackwardEqConstantValues
-                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / 100 + 0.24) ^ (CapI_bw(i)) * (Property2Value / 2300 - 0.615) ^ (CapJ_bw(i))
+                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / PStar3_BWPHa + 0.24) ^ (CapI_bw(i)) * (Property2Value / HStar3_BWPHa - 0.615) ^ (CapJ_bw(i))
                                 Next i
                                 ' Region 3 sums are scaled to K, by 760 in subregion 4 and by 860
                                 ' in subregion 5.
-                                BackwardEqResult = 760 * BackwardEqResult
+                                BackwardEqResult = TStar3_BWPHa * BackwardEqResult
                             Case 5
                                 'set backward equation constant values
                                 BackwardEqResult = 0
                                 For i = 1 To NumBackwardEqConstantValues
-                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / 100 + 0.298) ^ (CapI_bw(i)) * (Property2Value / 2800 - 0.72) ^ (CapJ_bw(i))
+                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / PStar3_BWPHb + 0.298) ^ (CapI_bw(i)) * (Property2Value / HStar3_BWPHb - 0.72) ^ (CapJ_bw(i))
                                 Next i
-                                BackwardEqResult = 860 * BackwardEqResult
+                                BackwardEqResult = TStar3_BWPHb * BackwardEqResult
                         End Select
                 End Select
             Case 6
@@ -124,9 +124,9 @@ Partial Module ASMEMod97
                         'set backward equation constant values
                         BackwardEqResult = 0
                         For i = 1 To NumBackwardEqConstantValues
-                            BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / 1) ^ (CapI_bw(i)) * (Property2Value / 1 + 2) ^ (CapJ_bw(i))
+                            BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / PStar1_BWPS) ^ (CapI_bw(i)) * (Property2Value / SStar1_BWPS + 2) ^ (CapJ_bw(i))
                         Next i
-                        BackwardEqResult = 1 * BackwardEqResult
+                        BackwardEqResult = TStar1_BWPS * BackwardEqResult
                     Case 2
                         SubRegion = GetSubRegion97(Region, 1, Pressure, Property2, Property2Value)
                         Call SetTemperatureBackwardEquationConstantValues(Region, Property2, SubRegion)
@@ -137,26 +137,25 @@ Partial Module ASMEMod97
                                 For i = 1 To NumBackwardEqConstantValues
                                     ' This is the one sum whose pressure exponents are read as
                                     ' Doubles from CapIreal_bw; CapI_bw is not used here.
-                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / 1) ^ (CapIreal_bw(i)) * (Property2Value / 2 - 2) ^ (CapJ_bw(i))
+                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / PStar2_BWPS2a) ^ (CapIreal_bw(i)) * (Property2Value / SStar2_BWPS2a - 2) ^ (CapJ_bw(i))
                                 Next i
-                                BackwardEqResult = 1 * BackwardEqResult
+                                BackwardEqResult = TStar2_BWPS2a * BackwardEqResult
                             Case 2
                                 'set backward equation constant values
                                 BackwardEqResult = 0
                                 For i = 1 To NumBackwardEqConstantValues
-                                    ' P5max enters here only as the number 10. The term is 10
-                                    ' minus s/0.7853, so changing P5max would also change this
-                                    ' equation. Example: s = 6 gives 10 - 7.6404 = 2.3596.
-                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / 1) ^ (CapI_bw(i)) * (P5max - Property2Value / (SStar2_BWPS2b)) ^ (CapJ_bw(i))
+                                    ' The term is 10 minus s/0.7853. Example: s = 6 gives 10 -
+                                    ' 7.6404 = 2.3596.
+                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / PStar2_BWPS2b) ^ (CapI_bw(i)) * (10 - Property2Value / (SStar2_BWPS2b)) ^ (CapJ_bw(i))
                                 Next i
-                                BackwardEqResult = 1 * BackwardEqResult
+                                BackwardEqResult = TStar2_BWPS2b * BackwardEqResult
                             Case 3
                                 'set backward equation constant values
                                 BackwardEqResult = 0
                                 For i = 1 To NumBackwardEqConstantValues
-                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / 1) ^ (CapI_bw(i)) * (2 - Property2Value / (SStar2_BWPS2c)) ^ (CapJ_bw(i))
+                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / PStar2_BWPS2c) ^ (CapI_bw(i)) * (2 - Property2Value / (SStar2_BWPS2c)) ^ (CapJ_bw(i))
                                 Next i
-                                BackwardEqResult = 1 * BackwardEqResult
+                                BackwardEqResult = TStar2_BWPS2c * BackwardEqResult
                             Case Else
                         End Select
                     Case 3
@@ -167,16 +166,16 @@ Partial Module ASMEMod97
                                 'set backward equation constant values
                                 BackwardEqResult = 0
                                 For i = 1 To NumBackwardEqConstantValues
-                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / 100 + 0.24) ^ (CapI_bw(i)) * (Property2Value / 4.4 - 0.703) ^ (CapJ_bw(i))
+                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / PStar3_BWPS3a + 0.24) ^ (CapI_bw(i)) * (Property2Value / SStar3_BWPS3a - 0.703) ^ (CapJ_bw(i))
                                 Next i
-                                BackwardEqResult = 760 * BackwardEqResult
+                                BackwardEqResult = TStar3_BWPS3a * BackwardEqResult
                             Case 5
                                 'set backward equation constant values
                                 BackwardEqResult = 0
                                 For i = 1 To NumBackwardEqConstantValues
-                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / 100 + 0.76) ^ (CapI_bw(i)) * (Property2Value / 5.3 - 0.818) ^ (CapJ_bw(i))
+                                    BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Pressure / PStar3_BWPS3b + 0.76) ^ (CapI_bw(i)) * (Property2Value / SStar3_BWPS3b - 0.818) ^ (CapJ_bw(i))
                                 Next i
-                                BackwardEqResult = 860 * BackwardEqResult
+                                BackwardEqResult = TStar3_BWPS3b * BackwardEqResult
                             Case Else
                         End Select
                     Case Else
@@ -214,7 +213,7 @@ Partial Module ASMEMod97
                     BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Enthalpy / HStar1_BWHS + 0.05) ^ (CapI_bw(i)) * (Entropy / SStar1_BWHS + 0.05) ^ (CapJ_bw(i))
                 Next i
                 ' Region 1 scales the sum by 100 to give MPa.
-                BackwardEqResult = 100 * BackwardEqResult
+                BackwardEqResult = PStar1_BWHS * BackwardEqResult
 
             Case 2
                 SubRegion = GetSubRegion97(Region, 3, Enthalpy, 6, Entropy)
@@ -229,21 +228,21 @@ Partial Module ASMEMod97
                         ' In region 2 the sum is raised to the fourth power, so its sign is lost.
                         ' A sum of -0.5 and a sum of 0.5 both give 4 × 0.0625 = 0.25 MPa.
                         ' Subregion 1 scales by 4, the other two by 100.
-                        BackwardEqResult = 4 * (BackwardEqResult) ^ 4
+                        BackwardEqResult = PStar2_BWHS2a * (BackwardEqResult) ^ 4
                     Case 2
                         'set backward equation constant values
                         BackwardEqResult = 0
                         For i = 1 To NumBackwardEqConstantValues
                             BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Enthalpy / HStar2_BWHS2b - 0.6) ^ (CapI_bw(i)) * (Entropy / SStar2_BWHS2b - 1.01) ^ (CapJ_bw(i))
                         Next i
-                        BackwardEqResult = 100 * (BackwardEqResult) ^ 4
+                        BackwardEqResult = PStar2_BWHS2b * (BackwardEqResult) ^ 4
                     Case 3
                         'set backward equation constant values
                         BackwardEqResult = 0
                         For i = 1 To NumBackwardEqConstantValues
                             BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Enthalpy / HStar2_BWHS2c - 0.7) ^ (CapI_bw(i)) * (Entropy / SStar2_BWHS2c - 1.1) ^ (CapJ_bw(i))
                         Next i
-                        BackwardEqResult = 100 * (BackwardEqResult) ^ 4
+                        BackwardEqResult = PStar2_BWHS2c * (BackwardEqResult) ^ 4
                 End Select
             Case 3
                 SubRegion = GetSubRegion97(Region, 3, Enthalpy, 6, Entropy)
@@ -253,14 +252,14 @@ Partial Module ASMEMod97
                         'set backward equation constant values
                         BackwardEqResult = 0
                         For i = 1 To NumBackwardEqConstantValues
-                            BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Enthalpy / 2300 - 1.01) ^ (CapI_bw(i)) * (Entropy / 4.4 - 0.75) ^ (CapJ_bw(i))
+                            BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Enthalpy / HStar3_BWHS3a - 1.01) ^ (CapI_bw(i)) * (Entropy / SStar3_BWHS3a - 0.75) ^ (CapJ_bw(i))
                         Next i
                         BackwardEqResult = PStar3_BWHS3a * BackwardEqResult
                     Case 5
                         'set backward equation constant values
                         BackwardEqResult = 0
                         For i = 1 To NumBackwardEqConstantValues
-                            BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Enthalpy / 2800 - 0.681) ^ (CapI_bw(i)) * (Entropy / 5.3 - 0.792) ^ (CapJ_bw(i))
+                            BackwardEqResult = BackwardEqResult + SmallN_bw(i) * (Enthalpy / HStar3_BWHS3b - 0.681) ^ (CapI_bw(i)) * (Entropy / SStar3_BWHS3b - 0.792) ^ (CapJ_bw(i))
                         Next i
                         ' Subregion 5 divides instead of multiplying, so p = 16.6 / sum. A sum of
                         ' exactly 0 gives a Double infinity rather than an exception.
@@ -381,7 +380,7 @@ Partial Module ASMEMod97
         SubRegion = 0
 
         ' Pressures outside Pmin to 100 MPa are refused before any property is looked at.
-        If (Pressure < Pmin Or Pressure > 100) Then
+        If (Pressure < Pmin Or Pressure > Pmax) Then
             ErrorFlag = True : ErrorNumber = 9100
             Return 0 : Exit Function
         End If
@@ -746,8 +745,8 @@ CheckEnthalpyRegion:
                     RegionAtPmax = 2
                 ElseIf Temperature >= T1max Then
                     RegionAtPmax = 3
-                    DensityBoundary = InitialDensityGuessPT_Region3(100, Temperature, False, 0)
-                    IterateToGetDasme(1, 100, 0, RegionAtPmax, 100, Temperature, DensityBoundary)
+                    DensityBoundary = InitialDensityGuessPT_Region3(Pmax, Temperature, False, 0)
+                    IterateToGetDasme(1, Pmax, 0, RegionAtPmax, Pmax, Temperature, DensityBoundary)
                     If ErrorNumber > 0 Then Return 0 : Exit Function
                 Else
                     RegionAtPmax = 1
@@ -755,7 +754,7 @@ CheckEnthalpyRegion:
 
                 ' The 100 MPa value bounds the input on the high-pressure side, and the region 2
                 ' value at Pmin bounds it on the low-pressure side.
-                BoundaryHigh = GetASME97PropertyResults(3, 0, RegionAtPmax, 100, Temperature, DensityBoundary, 1)
+                BoundaryHigh = GetASME97PropertyResults(3, 0, RegionAtPmax, Pmax, Temperature, DensityBoundary, 1)
                 BoundaryLow = GetASME97PropertyResults(3, 0, 2, Pmin, Temperature, 1, 1)
 
                 'check if the results could lead to a point under saturation curve
@@ -863,14 +862,14 @@ CheckDensityRegion:
                     RegionAtPmax = 2
                 ElseIf Temperature >= T1max Then
                     RegionAtPmax = 3
-                    DensityBoundary = InitialDensityGuessPT_Region3(100, Temperature, False, 0)
-                    IterateToGetDasme(1, 100, 0, RegionAtPmax, 100, Temperature, DensityBoundary)
+                    DensityBoundary = InitialDensityGuessPT_Region3(Pmax, Temperature, False, 0)
+                    IterateToGetDasme(1, Pmax, 0, RegionAtPmax, Pmax, Temperature, DensityBoundary)
                     If ErrorNumber > 0 Then Return 0 : Exit Function
                 Else
                     RegionAtPmax = 1
                 End If
 
-                BoundaryLow = GetASME97PropertyResults(5, 0, RegionAtPmax, 100, Temperature, DensityBoundary, 1)
+                BoundaryLow = GetASME97PropertyResults(5, 0, RegionAtPmax, Pmax, Temperature, DensityBoundary, 1)
                 BoundaryHigh = GetASME97PropertyResults(5, 0, 2, Pmin, Temperature, 1, 1)
 
 
@@ -949,14 +948,14 @@ CheckEntropyRegion:
                     RegionAtPmax = 2
                 ElseIf Temperature >= T1max Then
                     RegionAtPmax = 3
-                    DensityBoundary = InitialDensityGuessPT_Region3(100, Temperature, False, 0)
-                    IterateToGetDasme(1, 100, 0, RegionAtPmax, 100, Temperature, DensityBoundary)
+                    DensityBoundary = InitialDensityGuessPT_Region3(Pmax, Temperature, False, 0)
+                    IterateToGetDasme(1, Pmax, 0, RegionAtPmax, Pmax, Temperature, DensityBoundary)
                     If ErrorNumber > 0 Then Return 0 : Exit Function
                 Else
                     RegionAtPmax = 1
                 End If
 
-                BoundaryHigh = GetASME97PropertyResults(6, 0, RegionAtPmax, 100, Temperature, DensityBoundary, 1)
+                BoundaryHigh = GetASME97PropertyResults(6, 0, RegionAtPmax, Pmax, Temperature, DensityBoundary, 1)
                 BoundaryLow = GetASME97PropertyResults(6, 0, 2, Pmin, Temperature, 1, 1)
 
                 If PropertyValueIn2 < BoundaryHigh Or PropertyValueIn2 > BoundaryLow Then

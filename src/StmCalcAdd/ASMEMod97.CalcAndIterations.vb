@@ -187,7 +187,7 @@ Partial Friend Module ASMEMod97
                             Tasme = InProp1
                             ' Starting pressures for the Newton searches in each region.
                             If Region = 1 Then
-                                Pasme = P5max
+                                Pasme = 10
                             ElseIf Region = 2 Then
                                 Pasme = 0.01
                             Else
@@ -347,7 +347,7 @@ Partial Friend Module ASMEMod97
                                 Tasme = GetTsatfromHandS(InProp1, InProp2)
                                 ' Above 647.096 K there is no saturation state, so the pair cannot
                                 ' lie in the two-phase region.
-                                If Tasme > 647.096 Then
+                                If Tasme > Tc Then
                                     ErrorFlag = True
                                     ErrorNumber = 9300
                                 End If
@@ -597,10 +597,10 @@ Partial Friend Module ASMEMod97
                 Dens1 = Dguess
                 Prop1 = PropCalc
             End If
-        Loop While Math.Abs(RelError) >= Tolerance And Iter <= TStar5
+        Loop While Math.Abs(RelError) >= Tolerance And Iter <= 1000
         ' Temperature and Density are written only after convergence; on failure the caller's
         ' values stay as they were.
-        If Iter > TStar5 Then
+        If Iter > 1000 Then
             ErrorFlag = True
             ErrorNumber = 9540
             Exit Sub
@@ -619,18 +619,18 @@ Partial Friend Module ASMEMod97
         Dim Dguess, DsatLiq, DsatVap, Dens2, Dens1 As Double
         Dim Iter As Integer
         Dim Tolerance As Double
-        If Temperature < 647.096 Then
+        If Temperature < Tc Then
             Tolerance = 0.0001
         Else
             Tolerance = 0.000001
         End If
         Dim Pguess, P2, P1, PropSatLiq, PropSatVap, Prop2, Prop1 As Double
         Dim RegionNum As Integer = 3
-        P2 = 100
+        P2 = Pmax
         ' Above 647.096 K the bracket runs from the 2/3 boundary pressure to 100 MPa. Below it, a
         ' target under the saturated liquid value uses Psat to 100 MPa; otherwise the bracket is
         ' the 2/3 boundary pressure to Psat.
-        If Temperature > 647.096 Then
+        If Temperature > Tc Then
             P1 = GetP23Boundary(Temperature)
             Prop1 = GetASME97PropertyResults(PropType, 0, 1, P1, Temperature, 0, 0)
             Prop2 = GetASME97PropertyResults(PropType, 0, 2, P2, Temperature, 0, 0)
@@ -686,9 +686,9 @@ Partial Friend Module ASMEMod97
                 Dens1 = Dguess
                 Prop1 = PropCalc
             End If
-        Loop While Math.Abs(RelError) >= Tolerance And Iter <= TStar5
+        Loop While Math.Abs(RelError) >= Tolerance And Iter <= 1000
         ' Pressure and Density are written only after convergence.
-        If Iter > TStar5 Then
+        If Iter > 1000 Then
             ErrorFlag = True
             ErrorNumber = 9550
             Exit Sub
@@ -784,18 +784,18 @@ Partial Friend Module ASMEMod97
                         P1 = GetPsat(T1)
                         D1 = GetASME97PropertyResults(4, stateSaturation, Region, P1, T1, D1, 0)
                         Prop1 = GetASME97PropertyResults(UserPropType, stateSaturation, Region, P1, T1, D1, Qual)
-                        T2 = 647.096
+                        T2 = Tc
                         P2 = Pc
-                        D2 = 322
+                        D2 = Dc
                         Prop2 = GetASME97PropertyResults(UserPropType, stateSaturation, Region, P2, T2, D2, Qual)
                     Else
                         T1 = Tmin
                         P1 = GetPsat(T1)
                         D1 = GetASME97PropertyResults(4, stateSaturation, Region, P1, T1, D1, 0)
                         Prop1 = GetASME97PropertyResults(UserPropType, stateSaturation, Region, P1, T1, D1, Qual)
-                        T2 = 647.096
+                        T2 = Tc
                         P2 = Pc
-                        D2 = 322
+                        D2 = Dc
                         Prop2 = GetASME97PropertyResults(UserPropType, stateSaturation, Region, P2, T2, D2, Qual)
                     End If
                 Case Else
@@ -805,9 +805,9 @@ Partial Friend Module ASMEMod97
                     P1 = GetPsat(T1)
                     D1 = GetASME97PropertyResults(4, stateSaturation, Region, P1, T1, D1, 0)
                     Prop1 = GetASME97PropertyResults(UserPropType, stateSaturation, Region, P1, T1, D1, Qual)
-                    T2 = 647.096
+                    T2 = Tc
                     P2 = Pc
-                    D2 = 322
+                    D2 = Dc
                     Prop2 = GetASME97PropertyResults(UserPropType, stateSaturation, Region, P2, T2, D2, Qual)
             End Select
             ' Direction lets the bracket update work whether the property rises or falls along the
@@ -864,10 +864,10 @@ Partial Friend Module ASMEMod97
                     D1 = Dguess
                     Prop1 = PropCalc
                 End If
-            Loop While Math.Abs(RelError) >= 0.0001 And Iter <= TStar5
+            Loop While Math.Abs(RelError) >= 0.0001 And Iter <= 1000
             ' Failure is reported only when the cap was passed without reaching the 1e-4
             ' tolerance.
-            If Iter > TStar5 And Math.Abs(RelError) >= 0.0001 Then
+            If Iter > 1000 And Math.Abs(RelError) >= 0.0001 Then
                 ErrorFlag = True
                 ErrorNumber = 9530
                 Exit Sub
@@ -935,9 +935,9 @@ Partial Friend Module ASMEMod97
             Else
                 Dasme = Dasme * 1.01
             End If
-        Loop While Iter <= TStar5
+        Loop While Iter <= 1000
         ' Dasme keeps the last iterate even when 9520 is set.
-        If Iter > TStar5 Then
+        If Iter > 1000 Then
             ErrorFlag = True
             ErrorNumber = 9520
         End If

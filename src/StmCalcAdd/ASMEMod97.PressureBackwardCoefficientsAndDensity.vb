@@ -656,12 +656,12 @@ Partial Module ASMEMod97
 									' Pressure is reduced by 100 and shifted. For example, 25 MPa
 									' gives 0.25 + 0.128 = 0.378. A negative second base is
 									' allowed because CapJ_bw holds whole numbers.
-									GetDasmeFromBackwardEquations = GetDasmeFromBackwardEquations + SmallN_bw(I) * (Pressure / 100.0# + 0.128) ^ CapI_bw(I) * (Property2Value / HStar3_BWVPHa - 0.727) ^ CapJ_bw(I)
+									GetDasmeFromBackwardEquations = GetDasmeFromBackwardEquations + SmallN_bw(I) * (Pressure / PStar3_BWVPHa + 0.128) ^ CapI_bw(I) * (Property2Value / HStar3_BWVPHa - 0.727) ^ CapJ_bw(I)
 								Next I
 								' The scale 0.0028 turns the reduced sum into specific volume. For
 								' example, a sum of 0.6 gives 0.00168, and the inversion at the
 								' end gives a density of about 595.2 kg/m3.
-								GetDasmeFromBackwardEquations = 0.0028 * GetDasmeFromBackwardEquations
+								GetDasmeFromBackwardEquations = VStar3_BWVPHa * GetDasmeFromBackwardEquations
 							Case 5
 								GetDasmeFromBackwardEquations = 0.0#
 								For I = 1 To NumBackwardEqConstantValues
@@ -669,12 +669,12 @@ Partial Module ASMEMod97
 									' plays the role that HStar3_BWVPHa plays for subregion 4. For
 									' example, a Property2Value of 2200 reduces to 2200 / 2800 -
 									' 0.72 ≈ 0.066.
-									GetDasmeFromBackwardEquations = GetDasmeFromBackwardEquations + SmallN_bw(I) * (Pressure / 100.0# + 0.0661) ^ CapI_bw(I) * (Property2Value / 2800.0 - 0.72) ^ CapJ_bw(I)
+									GetDasmeFromBackwardEquations = GetDasmeFromBackwardEquations + SmallN_bw(I) * (Pressure / PStar3_BWVPHb + 0.0661) ^ CapI_bw(I) * (Property2Value / HStar3_BWVPHb - 0.72) ^ CapJ_bw(I)
 								Next I
 								' Subregion 5 scales by 0.0088 instead of 0.0028. A sum that comes
 								' out zero or negative gives an infinite or negative density after
 								' the inversion, with no check.
-								GetDasmeFromBackwardEquations = 0.0088 * GetDasmeFromBackwardEquations
+								GetDasmeFromBackwardEquations = VStar3_BWVPHb * GetDasmeFromBackwardEquations
 						End Select
 				End Select
 			Case 6
@@ -689,20 +689,20 @@ Partial Module ASMEMod97
 									' For Property2 6, the second variable is Property2Value /
 									' 4.4. For example, 25 MPa and 4.0 give the bases 0.25 + 0.187
 									' = 0.437 and 4.0 / 4.4 - 0.755 ≈ 0.154.
-									GetDasmeFromBackwardEquations = GetDasmeFromBackwardEquations + SmallN_bw(I) * (Pressure / 100.0# + 0.187) ^ CapI_bw(I) * (Property2Value / 4.4 - 0.755) ^ CapJ_bw(I)
+									GetDasmeFromBackwardEquations = GetDasmeFromBackwardEquations + SmallN_bw(I) * (Pressure / PStar3_BWVPSa + 0.187) ^ CapI_bw(I) * (Property2Value / SStar3_BWVPSa - 0.755) ^ CapJ_bw(I)
 								Next I
-								GetDasmeFromBackwardEquations = 0.0028 * GetDasmeFromBackwardEquations
+								GetDasmeFromBackwardEquations = VStar3_BWVPSa * GetDasmeFromBackwardEquations
 							Case 5
 								GetDasmeFromBackwardEquations = 0.0#
 								For I = 1 To NumBackwardEqConstantValues
 									' Subregion 5 shifts pressure by 0.298 and scales
 									' Property2Value by 5.3. For example, 25 MPa and 5.0 give
 									' 0.548 and 5.0 / 5.3 - 0.816 ≈ 0.127.
-									GetDasmeFromBackwardEquations = GetDasmeFromBackwardEquations + SmallN_bw(I) * (Pressure / 100.0# + 0.298) ^ CapI_bw(I) * (Property2Value / 5.3 - 0.816) ^ CapJ_bw(I)
+									GetDasmeFromBackwardEquations = GetDasmeFromBackwardEquations + SmallN_bw(I) * (Pressure / PStar3_BWVPSb + 0.298) ^ CapI_bw(I) * (Property2Value / SStar3_BWVPSb - 0.816) ^ CapJ_bw(I)
 								Next I
 								' The same 0.0088 volume scale as for subregion 5 with Property2
 								' 3. The result is inverted after the Select blocks.
-								GetDasmeFromBackwardEquations = 0.0088 * GetDasmeFromBackwardEquations
+								GetDasmeFromBackwardEquations = VStar3_BWVPSb * GetDasmeFromBackwardEquations
 						End Select
 				End Select
 		End Select

@@ -29,7 +29,7 @@ Partial Module ASMEMod97
         Case 1
             SetRegionInterpValues(CurrentRegion, 0)
             PiVal = PVal / PStar1
-            Tau = 1386 / TVal
+            Tau = TStar1 / TVal
             ' The result is the dimensionless cv/R. No function in this group multiplies by the
             ' gas constant.
             GetSpecificCV = -Tau ^ 2 * GetGammaTauTau(CurrentRegion, PiVal, Tau)
@@ -39,8 +39,8 @@ Partial Module ASMEMod97
         Case 2
             SetRegionInterpValues(CurrentRegion, 0)
             ' Regions 2 and 5 reduce by 1 MPa, so pi equals the pressure in MPa.
-            PiVal = PVal / 1
-            Tau = 540 / TVal
+            PiVal = PVal / PStar2
+            Tau = TStar2 / TVal
             GetSpecificCV = -Tau ^ 2 * GetGammaTauTau(CurrentRegion, PiVal, Tau)
             ' The True argument asks for residual-only values, matching the ResidualOnly flag of
             ' GetGammaPiPi. The IF97 cv expression for Regions 2 and 5 needs the residual parts
@@ -53,8 +53,8 @@ Partial Module ASMEMod97
             SetRegionInterpValues(CurrentRegion, 0)
             ' Region 3 works in density: delta = rho / 322 kg/m^3 and tau = 647.096 K / T. DVal
             ' must therefore be a density here, not a pressure.
-            Tau = 647.096 / TVal
-            DeltaVal = DVal / 322
+            Tau = Tc / TVal
+            DeltaVal = DVal / Dc
             GetSpecificCV = -Tau ^ 2 * GetPhiTauTau(CurrentRegion, Tau, DeltaVal)
         Case 4
             Select Case stateSaturation
@@ -97,8 +97,8 @@ Partial Module ASMEMod97
             End Select
         Case 5
             SetRegionInterpValues(CurrentRegion, 0)
-            PiVal = PVal / 1
-            Tau = 1000 / TVal
+            PiVal = PVal / PStar5
+            Tau = TStar5 / TVal
             GetSpecificCV = -Tau ^ 2 * GetGammaTauTau(CurrentRegion, PiVal, Tau)
             CV1 = 1 + PiVal * GetGammaPi(CurrentRegion, PiVal, Tau, True) _
              - Tau * PiVal * GetGammaPiTau(CurrentRegion, PiVal, Tau, True)
@@ -125,7 +125,7 @@ Partial Module ASMEMod97
         Case 1
             SetRegionInterpValues(CurrentRegion, 0)
             PiVal = PVal / PStar1
-            Tau = 1386 / TVal
+            Tau = TStar1 / TVal
             CV1 = GetGammaPi(CurrentRegion, PiVal, Tau, False) _
              - Tau * GetGammaPiTau(CurrentRegion, PiVal, Tau, False)
             ' w^2/(R T) = gamma-pi^2 / ((gamma-pi - tau gamma-pi-tau)^2 / (tau^2 gamma-tau-tau) -
@@ -135,8 +135,8 @@ Partial Module ASMEMod97
             GetSpecificSpeedSound = GetGammaPi(CurrentRegion, PiVal, Tau, False) ^ 2 / CV2
         Case 2
             SetRegionInterpValues(CurrentRegion, 0)
-            PiVal = PVal / 1
-            Tau = 540 / TVal
+            PiVal = PVal / PStar2
+            Tau = TStar2 / TVal
             CV1 = 1 + PiVal * GetGammaPi(CurrentRegion, PiVal, Tau, True) _
              - Tau * PiVal * GetGammaPiTau(CurrentRegion, PiVal, Tau, True)
             CV2 = CV1 ^ 2 / (Tau ^ 2 * GetGammaTauTau(CurrentRegion, PiVal, Tau))
@@ -148,8 +148,8 @@ Partial Module ASMEMod97
             GetSpecificSpeedSound = CV1 / CV2
         Case 3
             SetRegionInterpValues(CurrentRegion, 0)
-            Tau = 647.096 / TVal
-            DeltaVal = DVal / 322
+            Tau = Tc / TVal
+            DeltaVal = DVal / Dc
             ' w^2/(R T) = 2 delta phi-delta + delta^2 phi-delta-delta - (delta phi-delta - delta
             ' tau phi-delta-tau)^2 / (tau^2 phi-tau-tau). The first two terms are accumulated
             ' here, and the squared term is subtracted below.
@@ -194,8 +194,8 @@ Partial Module ASMEMod97
             End Select
         Case 5
             SetRegionInterpValues(CurrentRegion, 0)
-            PiVal = PVal / 1
-            Tau = 1000 / TVal
+            PiVal = PVal / PStar5
+            Tau = TStar5 / TVal
             CV1 = 1 + PiVal * GetGammaPi(CurrentRegion, PiVal, Tau, True) _
              - Tau * PiVal * GetGammaPiTau(CurrentRegion, PiVal, Tau, True)
             CV2 = CV1 ^ 2 / (Tau ^ 2 * GetGammaTauTau(CurrentRegion, PiVal, Tau))
@@ -221,21 +221,21 @@ Partial Module ASMEMod97
         Case 1
             SetRegionInterpValues(CurrentRegion, 0)
             PiVal = PVal / PStar1
-            Tau = 1386 / TVal
+            Tau = TStar1 / TVal
             ' u/(R T) = tau gamma-tau - pi gamma-pi. GetGammaPi gets False here, unlike in the cv
             ' and sound-speed formulas, so the full derivative is used.
             GetSpecificInternalEnergy = Tau * GetGammaTau(CurrentRegion, PiVal, Tau) _
              - PiVal * GetGammaPi(CurrentRegion, PiVal, Tau, False)
         Case 2
             SetRegionInterpValues(CurrentRegion, 0)
-            PiVal = PVal / 1
-            Tau = 540 / TVal
+            PiVal = PVal / PStar2
+            Tau = TStar2 / TVal
             GetSpecificInternalEnergy = Tau * GetGammaTau(CurrentRegion, PiVal, Tau) _
              - PiVal * GetGammaPi(CurrentRegion, PiVal, Tau, False)
         Case 3
             SetRegionInterpValues(CurrentRegion, 0)
-            Tau = 647.096 / TVal
-            DeltaVal = DVal / 322
+            Tau = Tc / TVal
+            DeltaVal = DVal / Dc
             ' In the density-based Region 3 form, u/(R T) reduces to tau phi-tau.
             GetSpecificInternalEnergy = Tau * GetPhiTau(CurrentRegion, Tau, DeltaVal)
         Case 4
@@ -274,8 +274,8 @@ Partial Module ASMEMod97
             End Select
         Case 5
             SetRegionInterpValues(CurrentRegion, 0)
-            PiVal = PVal / 1
-            Tau = 1000 / TVal
+            PiVal = PVal / PStar5
+            Tau = TStar5 / TVal
             GetSpecificInternalEnergy = Tau * GetGammaTau(CurrentRegion, PiVal, Tau) _
              - PiVal * GetGammaPi(CurrentRegion, PiVal, Tau, False)
         End Select
@@ -295,8 +295,8 @@ Partial Module ASMEMod97
         Case 2
         Case 3
             SetRegionInterpValues(Region, 0)
-            Dim Tau As Double = 647.096 / TVal
-            DeltaVal = DVal / 322
+            Dim Tau As Double = Tc / TVal
+            DeltaVal = DVal / Dc
             ' p/(rho R T) = delta phi-delta. PVal is not read, and the result is not multiplied by
             ' rho R T here.
             GetSpecificPressure = DeltaVal * GetPhiDelta(Region, Tau, DeltaVal)
@@ -321,20 +321,20 @@ Partial Module ASMEMod97
         Case 1
             SetRegionInterpValues(CurrentRegion, 0)
             PiVal = PVal / PStar1
-            Tau = 1386 / TVal
+            Tau = TStar1 / TVal
             ' s/R = tau gamma-tau - gamma.
             GetSpecificEntropy = Tau * GetGammaTau(CurrentRegion, PiVal, Tau) _
              - GetGamma(CurrentRegion, PiVal, Tau)
         Case 2
             SetRegionInterpValues(CurrentRegion, 0)
-            PiVal = PVal / 1
-            Tau = 540 / TVal
+            PiVal = PVal / PStar2
+            Tau = TStar2 / TVal
             GetSpecificEntropy = Tau * GetGammaTau(Region, PiVal, Tau) _
              - GetGamma(Region, PiVal, Tau)
         Case 3
             SetRegionInterpValues(CurrentRegion, 0)
-            Tau = 647.096 / TVal
-            DeltaVal = DVal / 322
+            Tau = Tc / TVal
+            DeltaVal = DVal / Dc
             ' s/R = tau phi-tau - phi.
             GetSpecificEntropy = Tau * GetPhiTau(CurrentRegion, Tau, DeltaVal) _
              - GetPhi(CurrentRegion, Tau, DeltaVal)
@@ -374,8 +374,8 @@ Partial Module ASMEMod97
             End Select
         Case 5
             SetRegionInterpValues(CurrentRegion, 0)
-            PiVal = PVal / 1
-            Tau = 1000 / TVal
+            PiVal = PVal / PStar5
+            Tau = TStar5 / TVal
             GetSpecificEntropy = Tau * GetGammaTau(CurrentRegion, PiVal, Tau) _
              - GetGamma(CurrentRegion, PiVal, Tau)
         End Select
