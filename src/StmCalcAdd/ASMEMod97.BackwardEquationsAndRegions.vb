@@ -1,6 +1,4 @@
 Option Explicit On
-Imports CodeBase.GlobalMod
-Imports System.Runtime.InteropServices
 Partial Module ASMEMod97
 
 #Region "Variable Declaration"
@@ -24,11 +22,6 @@ Partial Module ASMEMod97
     Private Const VfMin As Double = 0.0010002
 
 #End Region
-
-    ''' <summary>
-    ''' Reducing values for the backward equations. Each one divides h or s before the coefficient
-    ''' sums; PStar3_BWHS3a and PStar3_BWHS3b instead multiply or divide the finished sum.
-    ''' </summary>
 
 #Region "Table 5-4 Temperature given Pressure and Property, All calculations are in Si Units at the end, MPa for Pressure and kJ/kgC for property"
 
@@ -283,7 +276,7 @@ Partial Module ASMEMod97
     ''' density, 9250 entropy. ErrorFlag is left alone. stateSaturation 0 checks the liquid side and
     ''' 1 the vapor side. Any other value, or a type not listed, checks nothing and returns False.
     ''' </summary>
-    Private Function CheckSaturatedPropertyLimits(ByVal PropertyType As Integer, ByVal PropertyValueIn As Double, ByVal stateSaturation As Integer)
+    Private Function CheckSaturatedPropertyLimits(ByVal PropertyType As Integer, ByVal PropertyValueIn As Double, ByVal stateSaturation As Integer) As Boolean
         If EXE_Mode Then On Error Resume Next
 
         CheckSaturatedPropertyLimits = False
@@ -359,18 +352,17 @@ Partial Module ASMEMod97
 
         'Table 2-3 page 30 green
 
-        Dim BoundaryHigh As Double, BoundaryLow As Double
+        Dim BoundaryLow As Double
         Dim SubRegion As Integer
-        Dim Density1 As Double, Density2 As Double, Density3 As Double, Density4 As Double
-        Dim V1T As Double, V2T As Double, H3T As Double, H4T As Double
-        Dim H1P As Double, H2P As Double, H3P As Double, H4P As Double
-        Dim S1P As Double, S2P As Double, S3P As Double, S4P As Double
-        Dim S1T As Double, S2T As Double, S3T As Double, S4T As Double
+        Dim Density1 As Double, Density2 As Double
+        Dim V1T As Double, V2T As Double
+        Dim H1P As Double, H2P As Double
+        Dim S1T As Double, S2T As Double
         Dim BoundaryHighEnthalpy As Double, BoundaryLowEnthalpy As Double
         Dim BoundaryHighEntropy As Double, BoundaryLowEntropy As Double
         Dim BoundaryHighVoverV As Double, BoundaryLowVoverV As Double
-        Dim PsatBand As Double, BoundaryLowVfoverV As Double
-        Dim DensityTemp As Double, TemperatureBoundary As Double 'used to GET dBoundary
+        Dim PsatBand As Double
+        Dim TemperatureBoundary As Double 'used to GET dBoundary
         Dim PsatTolerance As Double, PsatLocal As Double
         Dim PropertyValueIn2 As Double : PropertyValueIn2 = PropertyValueIn
 
@@ -382,26 +374,24 @@ Partial Module ASMEMod97
         ' Pressures outside Pmin to 100 MPa are refused before any property is looked at.
         If (Pressure < Pmin Or Pressure > Pmax) Then
             ErrorFlag = True : ErrorNumber = 9100
-            Return 0 : Exit Function
+            Return 0
         End If
 
         Select Case PropertyType
 
             Case 2 'input Temperature 
 
-CheckTemperatureRegion:
-
                 If (PropertyValueIn2 < Tmin Or PropertyValueIn2 > T5max) Then
                     ErrorFlag = True : ErrorNumber = 9110
-                    Return 0 : Exit Function
+                    Return 0
                 ElseIf (PropertyValueIn2 >= Tmax And Pressure > P5max) Then
                     ErrorFlag = True : ErrorNumber = 9100
-                    Return 0 : Exit Function
+                    Return 0
                 ElseIf (Pressure <= P5max And PropertyValueIn2 >= Tmax And PropertyValueIn2 <= T5max) Then
-                    Return 5 : Exit Function
+                    Return 5
                 ElseIf PropertyValueIn2 > Tmax Then 'case for 10<P<100 Mpa and Triple point<Temp<1073.15 
                     ErrorFlag = True : ErrorNumber = 9110
-                    Return 0 : Exit Function
+                    Return 0
                 ElseIf PropertyValueIn2 <= T1max Then
                     'Region 1 or Saturated Liquid in Region 4
                     SubRegion = 1
@@ -423,20 +413,20 @@ CheckTemperatureRegion:
                         ' Within the band the point counts as saturated (4). Below Psat it is
                         ' vapor (2). Above Psat it stays region 1.
                         If Math.Abs(Pressure - PsatLocal) <= PsatBand Then
-                            SubRegion = 4 : Return SubRegion : Exit Function
+                            SubRegion = 4 : Return SubRegion
                         ElseIf Pressure < PsatLocal Then
-                            SubRegion = 2 : Return SubRegion : Exit Function
+                            SubRegion = 2 : Return SubRegion
                         End If
                     End If
 
-                    Return SubRegion : Exit Function
+                    Return SubRegion
 
                 Else 'case for 10<P<100 Mpa and 623.15<Temp<1073.15 
                     If Pressure < Pc And PropertyValueIn2 < Tc Then
                         PsatLocal = GetPsat(PropertyValueIn2)
                         ' Only the fixed 0.001 MPa band is used on this branch.
                         If Math.Abs(Pressure - PsatLocal) <= PsatTolerance Then
-                            SubRegion = 4 : Return SubRegion : Exit Function
+                            SubRegion = 4 : Return SubRegion
                         End If
                     End If
                     If PropertyValueIn2 > T23max Then
@@ -450,12 +440,10 @@ CheckTemperatureRegion:
                             SubRegion = 2
                         End If
                     End If
-                    Return SubRegion : Exit Function
+                    Return SubRegion
                 End If
 
             Case 3 'input Enthalpy
-
-CheckEnthalpyRegion:
 
                 ' At or below P5max, values above the region 5 enthalpy at T5max are refused, and
                 ' values above the one at Tmax are region 5. These tests must run before the
@@ -465,9 +453,9 @@ CheckEnthalpyRegion:
                     BoundaryHighEnthalpy = GetASME97PropertyResults(3, 0, 5, Pressure, T5max, 1, 1)
                     If PropertyValueIn2 > BoundaryHighEnthalpy Then
                         ErrorFlag = True : ErrorNumber = 9120
-                        Return 0 : Exit Function
+                        Return 0
                     ElseIf PropertyValueIn2 > BoundaryLowEnthalpy Then
-                        SubRegion = 5 : Return SubRegion : Exit Function
+                        SubRegion = 5 : Return SubRegion
                     End If
                 End If
 
@@ -476,7 +464,7 @@ CheckEnthalpyRegion:
                 BoundaryHighEnthalpy = GetASME97PropertyResults(3, 0, 2, Pressure, Tmax, 1, 1)
                 If PropertyValueIn2 < BoundaryLowEnthalpy Or PropertyValueIn2 > BoundaryHighEnthalpy Then
                     ErrorFlag = True : ErrorNumber = 9120
-                    Return 0 : Exit Function
+                    Return 0
                 End If
 
                 'get Boundaries for more than 165.29 Pmin<P<10 MPa
@@ -488,14 +476,14 @@ CheckEnthalpyRegion:
                     IterateToGetPsatTsat(1, Pressure, 0, 4, Pressure, TemperatureBoundary, Density1, 1)
                     ' Any nonzero ErrorNumber stops the search with 0, including one set before
                     ' this function was called.
-                    If ErrorNumber > 0 Then Return 0 : Exit Function
+                    If ErrorNumber > 0 Then Return 0
                     IterateToGetPsatTsat(1, Pressure, 1, 4, Pressure, TemperatureBoundary, Density2, 1)
-                    If ErrorNumber > 0 Then Return 0 : Exit Function
+                    If ErrorNumber > 0 Then Return 0
                     H1P = GetASME97PropertyResults(3, 0, 4, Pressure, TemperatureBoundary, Density1, 1)
                     H2P = GetASME97PropertyResults(3, 1, 4, Pressure, TemperatureBoundary, Density2, 1)
                     If PropertyValueIn2 >= H1P And PropertyValueIn2 <= H2P Then
                         SubRegion = 4
-                        Return SubRegion : Exit Function
+                        Return SubRegion
                     End If
 
                 End If
@@ -504,9 +492,9 @@ CheckEnthalpyRegion:
                 If Pressure <= P3Min Then
                     'Continue for pressure ranges of 0 to 16.529 MPa
                     If PropertyValueIn2 < H1P Then
-                        SubRegion = 1 : Return SubRegion : Exit Function
+                        SubRegion = 1 : Return SubRegion
                     ElseIf PropertyValueIn2 > H2P Then
-                        SubRegion = 2 : Return SubRegion : Exit Function
+                        SubRegion = 2 : Return SubRegion
                     Else
                         ' Returns 0 without setting ErrorFlag.
                         Exit Function
@@ -517,21 +505,19 @@ CheckEnthalpyRegion:
                 BoundaryLowEnthalpy = GetASME97PropertyResults(3, 0, 1, Pressure, T1max, 1, 1)
                 If PropertyValueIn2 <= BoundaryLowEnthalpy Then
                     SubRegion = 1
-                    Return SubRegion : Exit Function
+                    Return SubRegion
                 End If
 
                 TemperatureBoundary = GetT23Boundary(Pressure)
                 BoundaryHighEnthalpy = GetASME97PropertyResults(3, 0, 2, Pressure, TemperatureBoundary, 1, 1)
                 If PropertyValueIn2 >= BoundaryHighEnthalpy Then
                     SubRegion = 2
-                    Return SubRegion : Exit Function
+                    Return SubRegion
                 End If
                 SubRegion = 3
-                Return SubRegion : Exit Function
+                Return SubRegion
 
             Case 4, 5 'input Density or Nu
-
-CheckDensityRegion:
 
                 ' Density is turned into specific volume, so every boundary in this branch is a
                 ' volume from property type 5. A density of 0 becomes infinity and is refused by
@@ -547,9 +533,9 @@ CheckDensityRegion:
                     If PropertyValueIn2 > BoundaryLowVoverV Then
                         ErrorFlag = True
                         If PropertyType = 5 Then ErrorNumber = 9130 Else ErrorNumber = 9140
-                        Return 0 : Exit Function
+                        Return 0
                     ElseIf PropertyValueIn2 > BoundaryHighVoverV Then
-                        SubRegion = 5 : Return SubRegion : Exit Function
+                        SubRegion = 5 : Return SubRegion
                     End If
                 End If
 
@@ -559,7 +545,7 @@ CheckDensityRegion:
                 If PropertyValueIn2 < BoundaryLowVoverV Or PropertyValueIn2 > BoundaryHighVoverV Then
                     ErrorFlag = True
                     If PropertyType = 5 Then ErrorNumber = 9130 Else ErrorNumber = 9140
-                    Return 0 : Exit Function
+                    Return 0
                 End If
 
                 'get Boundaries for Pmin<P<16.529 MPa
@@ -572,9 +558,9 @@ CheckDensityRegion:
                     ' call.
                     If PsatLocal > T1max Then 'if Tsat is less than 623.15 then use the point on the Hsat line at coordinate P,Tc
                         IterateToGetPsatTsat(1, Pressure, 0, 4, Pressure, PsatLocal, Density1, 1)
-                        If ErrorNumber > 0 Then Return 0 : Exit Function
+                        If ErrorNumber > 0 Then Return 0
                         IterateToGetPsatTsat(1, Pressure, 1, 4, Pressure, PsatLocal, Density2, 1)
-                        If ErrorNumber > 0 Then Return 0 : Exit Function
+                        If ErrorNumber > 0 Then Return 0
                         V1T = 1 / Density1
                         V2T = 1 / Density2
                     Else
@@ -582,16 +568,16 @@ CheckDensityRegion:
                         V2T = GetASME97PropertyResults(5, 1, 4, Pressure, PsatLocal, 1, 1)
                     End If
                     If PropertyValueIn2 >= V1T And PropertyValueIn2 <= V2T Then
-                        SubRegion = 4 : Return SubRegion : Exit Function
+                        SubRegion = 4 : Return SubRegion
                     End If
                 End If
 
                 'Continue for pressure ranges of 0 to 16.529 MPa
                 If Pressure <= P3Min Then
                     If PropertyValueIn2 < V1T Then
-                        SubRegion = 1 : Return SubRegion : Exit Function
+                        SubRegion = 1 : Return SubRegion
                     ElseIf PropertyValueIn2 > V2T Then
-                        SubRegion = 2 : Return SubRegion : Exit Function
+                        SubRegion = 2 : Return SubRegion
                     Else
                         Exit Function
                     End If
@@ -601,32 +587,30 @@ CheckDensityRegion:
                 BoundaryLowEnthalpy = GetASME97PropertyResults(5, 0, 1, Pressure, T1max, 1, 1)
                 If (PropertyValueIn2 <= BoundaryLowEnthalpy) Then
                     SubRegion = 1
-                    Return SubRegion : Exit Function
+                    Return SubRegion
                 End If
 
                 TemperatureBoundary = GetT23Boundary(Pressure)
                 BoundaryHighEnthalpy = GetASME97PropertyResults(5, 0, 2, Pressure, TemperatureBoundary, 1, 1)
                 If (PropertyValueIn2 >= BoundaryHighEnthalpy) Then
                     SubRegion = 2
-                    Return SubRegion : Exit Function
+                    Return SubRegion
                 Else
                     SubRegion = 3
-                    Return SubRegion : Exit Function
+                    Return SubRegion
                 End If
 
 
             Case 6 'input Entropy
-
-CheckEntropyRegion:
 
                 If Pressure <= P5max Then
                     BoundaryHighEntropy = GetASME97PropertyResults(6, 0, 5, Pressure, Tmax, 1, 1)
                     BoundaryLowEntropy = GetASME97PropertyResults(6, 0, 5, Pressure, T5max, 1, 1)
                     If (PropertyValueIn2 > BoundaryLowEntropy) Then
                         ErrorFlag = True : ErrorNumber = 9150
-                        Return 0 : Exit Function
+                        Return 0
                     ElseIf (PropertyValueIn2 >= BoundaryHighEntropy) Then
-                        SubRegion = 5 : Return SubRegion : Exit Function
+                        SubRegion = 5 : Return SubRegion
                     End If
                 End If
 
@@ -635,7 +619,7 @@ CheckEntropyRegion:
                 BoundaryLowEntropy = GetASME97PropertyResults(6, 0, 2, Pressure, Tmax, 1, 1)
                 If PropertyValueIn2 < BoundaryHighEntropy Or PropertyValueIn2 > BoundaryLowEntropy Then
                     ErrorFlag = True : ErrorNumber = 9150
-                    Return 0 : Exit Function
+                    Return 0
                 End If
 
                 If (Pressure < Pc) Then
@@ -643,14 +627,14 @@ CheckEntropyRegion:
                     ' and vapor entropies at it.
                     PsatLocal = GetTsat(Pressure)
                     IterateToGetPsatTsat(1, Pressure, 0, 4, Pressure, PsatLocal, Density1, 1)
-                    If ErrorNumber > 0 Then Return 0 : Exit Function
+                    If ErrorNumber > 0 Then Return 0
                     IterateToGetPsatTsat(1, Pressure, 1, 4, Pressure, PsatLocal, Density2, 1)
-                    If ErrorNumber > 0 Then Return 0 : Exit Function
+                    If ErrorNumber > 0 Then Return 0
 
                     S1T = GetASME97PropertyResults(6, 0, 4, Pressure, PsatLocal, Density1, 1)
                     S2T = GetASME97PropertyResults(6, 1, 4, Pressure, PsatLocal, Density2, 1)
                     If (PropertyValueIn2 >= S1T And PropertyValueIn2 <= S2T) Then
-                        SubRegion = 4 : Return SubRegion : Exit Function
+                        SubRegion = 4 : Return SubRegion
                     End If
                 End If
 
@@ -658,9 +642,9 @@ CheckEntropyRegion:
                 ' below Pc.
                 If (Pressure <= P3Min) Then
                     If PropertyValueIn2 < S1T Then
-                        SubRegion = 1 : Return SubRegion : Exit Function
+                        SubRegion = 1 : Return SubRegion
                     ElseIf PropertyValueIn2 > S2T Then
-                        SubRegion = 2 : Return SubRegion : Exit Function
+                        SubRegion = 2 : Return SubRegion
                     Else
                         Exit Function
                     End If
@@ -669,13 +653,13 @@ CheckEntropyRegion:
                 'get Boundaries For less than 165.29 kPa
                 BoundaryLowEntropy = GetASME97PropertyResults(6, 0, 1, Pressure, T1max, 1, 1)
                 If (PropertyValueIn2 <= BoundaryLowEntropy) Then
-                    SubRegion = 1 : Return SubRegion : Exit Function
+                    SubRegion = 1 : Return SubRegion
                 End If
 
                 TemperatureBoundary = GetT23Boundary(Pressure)
                 BoundaryHighEntropy = GetASME97PropertyResults(6, 0, 2, Pressure, TemperatureBoundary, 1, 1)
                 If (PropertyValueIn2 >= BoundaryHighEntropy) Then
-                    SubRegion = 2 : Return SubRegion : Exit Function
+                    SubRegion = 2 : Return SubRegion
                 End If
 
                 SubRegion = 3 : Return SubRegion
@@ -696,31 +680,26 @@ CheckEntropyRegion:
         Dim BoundaryLow As Double
         Dim SubRegion As Integer
         Dim BoundaryHigh As Double
-        Dim RegionStartSearch As Integer
         Dim DensityBoundary As Double
-        Dim DensityStart As Double, Density1 As Double, Density2 As Double, Density3 As Double, Density4 As Double
+        Dim Density1 As Double, Density2 As Double
         Dim RegionAtPmax As Integer
-        Dim SatLiquidValue As Double, SatVaporValue As Double, Enthalpy3 As Double, Enthalpy4 As Double
+        Dim SatLiquidValue As Double, SatVaporValue As Double
         Dim PressureBoundary23 As Double, EnthalpySaturation As Double
-        Dim TemperatureBoundary As Double
-        Dim FlagLiquidBounded As Boolean, FlagLiquidBounded2 As Boolean, FlagLiquidBounded3 As Boolean
-        Dim RangeDensityValue As Double, PsatLocal As Double
+        Dim FlagLiquidBounded As Boolean
+        Dim PsatLocal As Double
         Dim PropertyValueIn2 As Double : PropertyValueIn2 = PropertyValueIn
 
-        RangeDensityValue = 0.001 'used for to use RangeDensityValue*P5max if pressure is close to zero or 0.00001 for other cases
         SubRegion = 0
         RegionAtPmax = 0
 
         If (Temperature < Tmin Or Temperature > T5max) Then
             ErrorFlag = True : ErrorNumber = 9110
-            Return 0 : Exit Function
+            Return 0
         End If
 
         Select Case PropertyType
 
             Case 3 'input Enthalpy
-
-CheckEnthalpyRegion:
 
                 ' From Tmax to T5max every valid point is region 5. The value at P5max, held in
                 ' BoundaryHigh, is the lower limit, and the value at Pmin, held in BoundaryLow, is
@@ -730,10 +709,10 @@ CheckEnthalpyRegion:
                     BoundaryLow = GetASME97PropertyResults(3, 0, 5, Pmin, Temperature, 1, 1)
                     If (PropertyValueIn2 < BoundaryHigh Or PropertyValueIn2 > BoundaryLow) Then
                         ErrorFlag = True : ErrorNumber = 9120
-                        Return 0 : Exit Function
+                        Return 0
                     End If
 
-                    SubRegion = 5 : Return SubRegion : Exit Function
+                    SubRegion = 5 : Return SubRegion
                 End If
 
                 DensityBoundary = 1 'initialize variable
@@ -747,7 +726,7 @@ CheckEnthalpyRegion:
                     RegionAtPmax = 3
                     DensityBoundary = InitialDensityGuessPT_Region3(Pmax, Temperature, False, 0)
                     IterateToGetDasme(1, Pmax, 0, RegionAtPmax, Pmax, Temperature, DensityBoundary)
-                    If ErrorNumber > 0 Then Return 0 : Exit Function
+                    If ErrorNumber > 0 Then Return 0
                 Else
                     RegionAtPmax = 1
                 End If
@@ -780,7 +759,7 @@ CheckEnthalpyRegion:
 
                 If PropertyValueIn2 < BoundaryHigh Or PropertyValueIn2 > BoundaryLow Then
                     ErrorFlag = True : ErrorNumber = 9120
-                    Return 0 : Exit Function
+                    Return 0
                 End If
 
                 If Temperature < Tc Then
@@ -788,14 +767,14 @@ CheckEnthalpyRegion:
                     ' The leading 2 pairs with the temperature given as the second argument, just
                     ' as 1 pairs with pressure in GetRegion97_Pressure.
                     IterateToGetPsatTsat(2, Temperature, 0, 4, PsatLocal, Temperature, Density1, 1)
-                    If ErrorNumber > 0 Then Return 0 : Exit Function
+                    If ErrorNumber > 0 Then Return 0
                     IterateToGetPsatTsat(2, Temperature, 1, 4, PsatLocal, Temperature, Density2, 1)
-                    If ErrorNumber > 0 Then Return 0 : Exit Function
+                    If ErrorNumber > 0 Then Return 0
                     SatLiquidValue = GetASME97PropertyResults(3, 0, 4, PsatLocal, Temperature, Density1, 1)
                     SatVaporValue = GetASME97PropertyResults(3, 1, 4, PsatLocal, Temperature, Density2, 1)
                     If FlagLiquidBounded Then
                         If PropertyValueIn2 >= SatLiquidValue And PropertyValueIn2 <= SatVaporValue Then
-                            SubRegion = 4 : Return SubRegion : Exit Function
+                            SubRegion = 4 : Return SubRegion
                         End If
                     End If
                 End If
@@ -803,15 +782,15 @@ CheckEnthalpyRegion:
                 If Temperature <= T1max Then
                     If FlagLiquidBounded Then
                         If PropertyValueIn2 < SatLiquidValue Then
-                            SubRegion = 1 : Return SubRegion : Exit Function
+                            SubRegion = 1 : Return SubRegion
                         ElseIf PropertyValueIn2 > SatVaporValue Then
-                            SubRegion = 2 : Return SubRegion : Exit Function
+                            SubRegion = 2 : Return SubRegion
                         End If
                     Else
                         If PropertyValueIn2 > SatVaporValue Then
-                            SubRegion = 2 : Return SubRegion : Exit Function
+                            SubRegion = 2 : Return SubRegion
                         ElseIf PropertyValueIn2 > SatLiquidValue Then
-                            SubRegion = 1 : Return SubRegion : Exit Function
+                            SubRegion = 1 : Return SubRegion
                         End If
                     End If
                 Else
@@ -820,14 +799,14 @@ CheckEnthalpyRegion:
                     ' region 2 enthalpy at the 2–3 boundary pressure splits region 2 (at or above
                     ' it) from region 3.
                     If Temperature > T23max Then
-                        SubRegion = 2 : Return SubRegion : Exit Function
+                        SubRegion = 2 : Return SubRegion
                     End If
                     BoundaryLow = GetP23Boundary(Temperature)
                     BoundaryHigh = GetASME97PropertyResults(3, 0, 2, BoundaryLow, Temperature, 1, 1)
                     If PropertyValueIn2 >= BoundaryHigh Then
-                        SubRegion = 2 : Return SubRegion : Exit Function
+                        SubRegion = 2 : Return SubRegion
                     Else
-                        SubRegion = 3 : Return SubRegion : Exit Function
+                        SubRegion = 3 : Return SubRegion
                     End If
                 End If
 
@@ -835,11 +814,8 @@ CheckEnthalpyRegion:
                 ' FlagLiquidBounded False with an input exactly equal to hf.
                 If SubRegion = 0 Then ErrorFlag = True : ErrorNumber = 9400
                 Return SubRegion
-                Exit Function
 
             Case 4, 5 'input Density or Nu
-
-CheckDensityRegion:
 
                 If PropertyType = 4 Then PropertyValueIn2 = 1 / PropertyValueIn2
 
@@ -850,10 +826,10 @@ CheckDensityRegion:
                     If (PropertyValueIn2 < BoundaryLow Or PropertyValueIn2 > BoundaryHigh) Then
                         ErrorFlag = True
                         If PropertyType = 5 Then ErrorNumber = 9130 Else ErrorNumber = 9140
-                        Return 0 : Exit Function
+                        Return 0
                     End If
 
-                    SubRegion = 5 : Return SubRegion : Exit Function
+                    SubRegion = 5 : Return SubRegion
                 End If
 
                 DensityBoundary = 1 'initialize variable
@@ -864,7 +840,7 @@ CheckDensityRegion:
                     RegionAtPmax = 3
                     DensityBoundary = InitialDensityGuessPT_Region3(Pmax, Temperature, False, 0)
                     IterateToGetDasme(1, Pmax, 0, RegionAtPmax, Pmax, Temperature, DensityBoundary)
-                    If ErrorNumber > 0 Then Return 0 : Exit Function
+                    If ErrorNumber > 0 Then Return 0
                 Else
                     RegionAtPmax = 1
                 End If
@@ -876,7 +852,7 @@ CheckDensityRegion:
                 If PropertyValueIn2 < BoundaryLow Or PropertyValueIn2 > BoundaryHigh Then
                     ErrorFlag = True
                     If PropertyType = 5 Then ErrorNumber = 9130 Else ErrorNumber = 9140
-                    Return 0 : Exit Function
+                    Return 0
                 End If
 
                 If Temperature < Tc Then
@@ -886,9 +862,9 @@ CheckDensityRegion:
                     ' SatLiquidValue and SatVaporValue hold volumes in this branch.
                     If Temperature > T1max Then 'if Tsat is less than 623.15 then use the point on the Hsat line at coordinate P,Tc
                         IterateToGetPsatTsat(2, Temperature, 0, 4, PsatLocal, Temperature, Density1, 1)
-                        If ErrorNumber > 0 Then Return 0 : Exit Function
+                        If ErrorNumber > 0 Then Return 0
                         IterateToGetPsatTsat(2, Temperature, 1, 4, PsatLocal, Temperature, Density2, 1)
-                        If ErrorNumber > 0 Then Return 0 : Exit Function
+                        If ErrorNumber > 0 Then Return 0
                         SatLiquidValue = 1 / Density1
                         SatVaporValue = 1 / Density2
                     Else
@@ -896,19 +872,19 @@ CheckDensityRegion:
                         SatVaporValue = GetASME97PropertyResults(5, 1, 4, PsatLocal, Temperature, 1, 1)
                     End If
                     If (PropertyValueIn2 >= SatLiquidValue And PropertyValueIn2 <= SatVaporValue) Then
-                        SubRegion = 4 : Return SubRegion : Exit Function
+                        SubRegion = 4 : Return SubRegion
                     End If
                 End If
 
                 If Temperature <= T1max Then
                     If PropertyValueIn2 < SatLiquidValue Then
-                        SubRegion = 1 : Return SubRegion : Exit Function
+                        SubRegion = 1 : Return SubRegion
                     ElseIf PropertyValueIn2 > SatVaporValue Then
-                        SubRegion = 2 : Return SubRegion : Exit Function
+                        SubRegion = 2 : Return SubRegion
                     End If
                 Else
                     If Temperature > T23max Then
-                        SubRegion = 2 : Return SubRegion : Exit Function
+                        SubRegion = 2 : Return SubRegion
                     End If
 
                     ' PressureBoundary23 holds the 2–3 boundary pressure, and EnthalpySaturation
@@ -917,29 +893,26 @@ CheckDensityRegion:
                     PressureBoundary23 = GetP23Boundary(Temperature)
                     EnthalpySaturation = GetASME97PropertyResults(5, 0, 2, PressureBoundary23, Temperature, 1, 1)
                     If PropertyValueIn2 >= EnthalpySaturation Then
-                        SubRegion = 2 : Return SubRegion : Exit Function
+                        SubRegion = 2 : Return SubRegion
                     Else
-                        SubRegion = 3 : Return SubRegion : Exit Function
+                        SubRegion = 3 : Return SubRegion
                     End If
                 End If
 
 
                 If SubRegion = 0 Then ErrorFlag = True : ErrorNumber = 9400
                 Return SubRegion
-                Exit Function
 
             Case 6 'input Entropy
-
-CheckEntropyRegion:
 
                 If Temperature >= Tmax And Temperature <= T5max Then
                     BoundaryHigh = GetASME97PropertyResults(6, 0, 5, P5max, Temperature, 1, 1)
                     BoundaryLow = GetASME97PropertyResults(6, 0, 5, Pmin, Temperature, 1, 1)
                     If (PropertyValueIn2 < BoundaryHigh Or PropertyValueIn2 > BoundaryLow) Then
                         ErrorFlag = True : ErrorNumber = 9150
-                        Return 0 : Exit Function
+                        Return 0
                     End If
-                    SubRegion = 5 : Return SubRegion : Exit Function
+                    SubRegion = 5 : Return SubRegion
                 End If
 
                 DensityBoundary = 1 'initialize variable
@@ -950,7 +923,7 @@ CheckEntropyRegion:
                     RegionAtPmax = 3
                     DensityBoundary = InitialDensityGuessPT_Region3(Pmax, Temperature, False, 0)
                     IterateToGetDasme(1, Pmax, 0, RegionAtPmax, Pmax, Temperature, DensityBoundary)
-                    If ErrorNumber > 0 Then Return 0 : Exit Function
+                    If ErrorNumber > 0 Then Return 0
                 Else
                     RegionAtPmax = 1
                 End If
@@ -960,40 +933,40 @@ CheckEntropyRegion:
 
                 If PropertyValueIn2 < BoundaryHigh Or PropertyValueIn2 > BoundaryLow Then
                     ErrorFlag = True : ErrorNumber = 9150
-                    Return 0 : Exit Function
+                    Return 0
                 End If
 
                 If Temperature < Tc Then
                     PsatLocal = GetPsat(Temperature)
                     IterateToGetPsatTsat(2, Temperature, 0, 4, PsatLocal, Temperature, Density1, 1)
-                    If ErrorNumber > 0 Then Return 0 : Exit Function
+                    If ErrorNumber > 0 Then Return 0
                     IterateToGetPsatTsat(2, Temperature, 1, 4, PsatLocal, Temperature, Density2, 1)
-                    If ErrorNumber > 0 Then Return 0 : Exit Function
+                    If ErrorNumber > 0 Then Return 0
                     ' SatLiquidValue and SatVaporValue hold the saturated liquid and vapor entropies here.
                     SatLiquidValue = GetASME97PropertyResults(6, 0, 4, PsatLocal, Temperature, Density1, 1)
                     SatVaporValue = GetASME97PropertyResults(6, 1, 4, PsatLocal, Temperature, Density2, 1)
                     If (PropertyValueIn2 >= SatLiquidValue And PropertyValueIn2 <= SatVaporValue) Then
-                        SubRegion = 4 : Return SubRegion : Exit Function
+                        SubRegion = 4 : Return SubRegion
                     End If
                 End If
 
                 If (Temperature <= T1max) Then
                     If PropertyValueIn2 < SatLiquidValue Then
-                        SubRegion = 1 : Return SubRegion : Exit Function
+                        SubRegion = 1 : Return SubRegion
                     ElseIf PropertyValueIn2 > SatVaporValue Then
-                        SubRegion = 2 : Return SubRegion : Exit Function
+                        SubRegion = 2 : Return SubRegion
                     End If
                 Else
                     'get Boundaries For less than 165.29 kPa
                     If Temperature > T23max Then
-                        SubRegion = 2 : Return SubRegion : Exit Function
+                        SubRegion = 2 : Return SubRegion
                     End If
                     PressureBoundary23 = GetP23Boundary(Temperature)
                     EnthalpySaturation = GetASME97PropertyResults(6, 0, 2, PressureBoundary23, Temperature, 1, 1)
                     If PropertyValueIn2 >= EnthalpySaturation Then
-                        SubRegion = 2 : Return SubRegion : Exit Function
+                        SubRegion = 2 : Return SubRegion
                     Else
-                        SubRegion = 3 : Return SubRegion : Exit Function
+                        SubRegion = 3 : Return SubRegion
                     End If
                 End If
 

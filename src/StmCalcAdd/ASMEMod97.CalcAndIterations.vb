@@ -7,8 +7,6 @@ Partial Friend Module ASMEMod97
     Private Const T_HvMax As Double = 508.15            ' temperature of maximum saturated vapor enthalpy (K)
     Private Const HvatTmin As Double = 2500.9           ' saturated vapor enthalpy at Tmin
 
-    '*****PUBLIC VARIABLES******************************
-
     Friend Function CalcASME97Props(Property1Type As Integer, Property1Value As Double, Property1Units As String, Property2Type As Integer, Property2Value As Double, Property2Units As String, _
                                     TargetPropertyType As GlobalMod.propertyEnum, ByRef Cancel_Op As Boolean) As Double
         ' In EXE mode, run-time errors are skipped and execution continues at the next statement.
@@ -67,7 +65,7 @@ Partial Friend Module ASMEMod97
             If IsSaturated Then
                 InProp1 = SetASME97InProp(Property1Type, Property1Value, Property1Units)
                 Region = 4
-                ErrorFlag = CBool(CheckSaturatedPropertyLimits(Property1Type, InProp1, SatState))
+                ErrorFlag = CheckSaturatedPropertyLimits(Property1Type, InProp1, SatState)
                 If Not ErrorFlag Then
                     If Property1Type = 2 Then
                         Tasme = InProp1
@@ -523,7 +521,7 @@ Partial Friend Module ASMEMod97
         If GlobalMod.EXE_Mode Then
             On Error Resume Next
         End If
-        Dim Dguess, DsatLiq, DsatVap, Dens2, Dens1 As Double
+        Dim Dguess, DsatLiq, DsatVap As Double
         Dim Iter As Integer
         Dim Tolerance As Double
         If Pressure < Pc Then
@@ -590,11 +588,9 @@ Partial Friend Module ASMEMod97
             End If
             If Direction * PropCalc > Direction * PropValue Then
                 T2 = Tguess
-                Dens2 = Dguess
                 Prop2 = PropCalc
             Else
                 T1 = Tguess
-                Dens1 = Dguess
                 Prop1 = PropCalc
             End If
         Loop While Math.Abs(RelError) >= Tolerance And Iter <= 1000
@@ -616,7 +612,7 @@ Partial Friend Module ASMEMod97
         If GlobalMod.EXE_Mode Then
             On Error Resume Next
         End If
-        Dim Dguess, DsatLiq, DsatVap, Dens2, Dens1 As Double
+        Dim Dguess, DsatLiq, DsatVap As Double
         Dim Iter As Integer
         Dim Tolerance As Double
         If Temperature < Tc Then
@@ -679,11 +675,9 @@ Partial Friend Module ASMEMod97
             End If
             If Direction * PropCalc > Direction * PropValue Then
                 P2 = Pguess
-                Dens2 = Dguess
                 Prop2 = PropCalc
             Else
                 P1 = Pguess
-                Dens1 = Dguess
                 Prop1 = PropCalc
             End If
         Loop While Math.Abs(RelError) >= Tolerance And Iter <= 1000

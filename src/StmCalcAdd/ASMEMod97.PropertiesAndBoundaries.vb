@@ -774,8 +774,6 @@ Partial Module ASMEMod97
                     Else
                         GetSubRegion97 = 3
                     End If
-
-                    Exit Function
                 Case 6 ' S [kJ/kgK]
                     If Property1 <= 4 Then
                         GetSubRegion97 = 1
@@ -784,16 +782,10 @@ Partial Module ASMEMod97
                     Else
                         GetSubRegion97 = 3
                     End If
-
-                    Exit Function
                 Case 4 ' Density [kg/m^3]
-                    Exit Function
                 Case 5 ' SpecificVolume [m^3/kg]
-                    Exit Function
                 Case Else
-                    Exit Function
                 End Select
-                Exit Function
             Case 3 ' H [kJ/kg]
                 Select Case Property2Type
                 Case 6 ' S [kJ/kgK]
@@ -813,11 +805,8 @@ Partial Module ASMEMod97
                         End If
                     End If
                 End Select
-                Exit Function
             Case 2
-                Exit Function
             End Select 'End Property1Type for Region 2
-            Exit Function
         Case 3
             ' first limit the subregions to the value of only the first property
             Select Case Property1Type
@@ -847,7 +836,6 @@ Partial Module ASMEMod97
                             GetSubRegion97 = 5
                         End If
                     End If
-                    Exit Function
                 Case 6 ' S [kJ/kgK]
                     ' The split uses the critical entropy alone, and s equal to Sc returns 4.
                     If Property2 <= Sc Then
@@ -855,11 +843,8 @@ Partial Module ASMEMod97
                     Else
                         GetSubRegion97 = 5
                     End If
-                    Exit Function
                 Case Else
-                    Exit Function
                 End Select
-                Exit Function
             Case 3 ' H [kJ/kg]
                 ' Property2 is read as entropy here, and Property2Type is not checked.
                 If Property1 < Hc And Property2 < Sc Then

@@ -1,10 +1,6 @@
 Imports System.Math
 
 Partial Module ASMEMod97
-#Region "Declarations"
-
-#End Region
-
 #Region "Subregion 2a/2b/2c Backwards Functions"
     ''' <summary>
     ''' Entropy is in kJ/kg-K and the result in kJ/kg. Outside both ranges the function sets the

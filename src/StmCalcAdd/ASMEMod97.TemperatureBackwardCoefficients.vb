@@ -1,8 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports System.Math
-
 Partial Module ASMEMod97
 
     ''' <summary>
@@ -102,9 +100,6 @@ Partial Module ASMEMod97
                         SmallN_bw(18) = -9.3477771213947E-13
                         SmallN_bw(19) = 5.8265442020601E-15
                         SmallN_bw(20) = -1.5020185953503E-17
-                        ' Select Case in Visual Basic never falls through, so this only returns
-                        ' early. The Case 4 table would not be loaded either way.
-                        Exit Sub
 
                     ' Prop 4 and Prop 5 load nothing for region 1. The shared arrays and count
                     ' keep their previous values.
@@ -510,9 +505,6 @@ Partial Module ASMEMod97
                             ' arrays as they were.
                             Case Else
                         End Select
-                        ' Exit Select leaves the Select Case Prop, not the sub-region Select.
-                        ' Control then reaches the Exit Sub that ends the region 2 branch.
-                        Exit Select
                     ' Prop 4 and Prop 5 load nothing for region 2 either.
                     Case 4
                     Case 5
@@ -920,9 +912,6 @@ Partial Module ASMEMod97
                             Case Else
                         End Select
                 End Select
-                ' Every Prop 3 and Prop 6 load in region 2 ends here. A Prop value that matched
-                ' nothing also reaches this point with the arrays unchanged.
-                Exit Sub
             ' Region 3 only recognises SubRegion 4 and 5. Passing 1, 2 or 3 here matches Case Else
             ' and loads nothing.
             Case 3
@@ -1349,7 +1338,6 @@ Partial Module ASMEMod97
                     ' In region 3, any Prop other than 3 or 6 loads nothing.
                     Case Else
                 End Select
-                Exit Sub
             ' Any region other than 1, 2 or 3 loads nothing, and the shared arrays and count keep
             ' their previous values.
             Case Else
