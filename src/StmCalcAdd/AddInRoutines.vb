@@ -675,11 +675,11 @@ Module AddInRoutines
 
     Friend Sub LoadDataFromOldVersion(ByVal Wb As Excel.Workbook)
 
-        Dim bookName As String = "SteamCalc Data"
+        Dim dataSheetName As String = "SteamCalc Data"
         Dim dataSheet As Object = Nothing
 
         For Each ws In Wb.Worksheets
-            If ws.Name = bookName Then
+            If ws.Name = dataSheetName Then
                 dataSheet = ws
                 Exit For
             End If

@@ -165,7 +165,7 @@ AddItem:
 
     Friend Function Read_INI_UnitPref(ByRef SourceType As Integer) As Boolean
         Dim ff As Integer
-        Dim idx As Long
+        Dim sectionLen As Long
         Dim buffer, msg As String
 
         buffer = ""
@@ -185,9 +185,9 @@ AddItem:
                 ff = FreeFile()
                 FileOpen(ff, INI_FileName, OpenMode.Input)
             End If
-            Call LoadHeadingData(ff, "[Unit Preferences]", idx, False)
+            Call LoadHeadingData(ff, "[Unit Preferences]", sectionLen, False)
 
-            If idx <> 0 Then        ' If [Unit Preferences] is in the INI file, read it
+            If sectionLen <> 0 Then        ' If [Unit Preferences] is in the INI file, read it
                 Exit Do
             Else                    ' If it is not, default, update the file & reload
                 If SourceType = 0 Then
@@ -233,27 +233,27 @@ EODErr:
 
         Dim paramptr As Integer
         Dim buffer As String
-        Dim idx As Long = 0
+        Dim Length As Long = 0
 
         buffer = ""
         ErrLocation = ""
 
-        GetInputLine("Unit System", idx, buffer, ErrLocation)
-        If (idx = 0 And AllRequired <> 0) Then GoTo ReadEOD
-        If (idx > 0) Then ParameterData.UnitSystem = CInteger(buffer)
+        GetInputLine("Unit System", Length, buffer, ErrLocation)
+        If (Length = 0 And AllRequired <> 0) Then GoTo ReadEOD
+        If (Length > 0) Then ParameterData.UnitSystem = CInteger(buffer)
 
-        GetInputLine("Preferred Units", idx, buffer, ErrLocation)
-        If (idx = 0 And AllRequired <> 0) Then GoTo ReadEOD
+        GetInputLine("Preferred Units", Length, buffer, ErrLocation)
+        If (Length = 0 And AllRequired <> 0) Then GoTo ReadEOD
 
-        If (idx > 0) Then
+        If (Length > 0) Then
             Dim index As Integer
-            Dim zone_number As Integer
-            zone_number = 25
+            Dim RequiredCount As Integer
+            RequiredCount = 25
             ErrLocation = "Preferred Units"
 
             ' An early return leaves the unit configuration and atmospheric pressure unread, with
             ' ErrLocation set.
-            GetStringArray(buffer, 0, zone_number, ParameterData.PreferredUnits, paramptr, ErrLocation)
+            GetStringArray(buffer, 0, RequiredCount, ParameterData.PreferredUnits, paramptr, ErrLocation)
             If (paramptr > 0) Then Return
             ' A unit not in its family is replaced by the default for the current unit system, so
             ' Unit System must be read before this.
@@ -267,9 +267,9 @@ EODErr:
 
         Call ReadUnitConfig(ErrLocation)
 
-        GetInputLine("Atmospheric Pressure", idx, buffer, ErrLocation)
-        If (idx = 0 And AllRequired <> 0) Then GoTo ReadEOD
-        If (idx > 0) Then
+        GetInputLine("Atmospheric Pressure", Length, buffer, ErrLocation)
+        If (Length = 0 And AllRequired <> 0) Then GoTo ReadEOD
+        If (Length > 0) Then
             ErrLocation = "Atmospheric Pressure"
             SplitValueAndUnits(buffer, ParameterData.AtmosphericPressure, ParameterData.AtmosphericPressureUnits, ErrLocation)
 
@@ -305,9 +305,9 @@ ReadEOD:
         ff = FreeFile()
         FileOpen(ff, INI_FileName, OpenMode.Input)
 
-        Dim idx As Long = 0
-        LoadHeadingData(ff, "[Property Database]", idx, False)
-        If idx = 0 Then       ' no data in file
+        Dim SectionLen As Long = 0
+        LoadHeadingData(ff, "[Property Database]", SectionLen, False)
+        If SectionLen = 0 Then       ' no data in file
             FileClose(ff)
             Return
         End If
@@ -321,13 +321,13 @@ ReadEOD:
 
         Dim InitPos As Integer = 1
         Dim SeparatorType As sepTypeEnum = sepTypeEnum.sepTypeComma
-        Dim LocalIntDummy As Integer = 0
+        Dim DatabaseCode As Integer = 0
         Dim EndPos As Integer = 0
-        GetIntegerData(buffer, InitPos, SeparatorType, LocalIntDummy, EndPos)
+        GetIntegerData(buffer, InitPos, SeparatorType, DatabaseCode, EndPos)
 
         ' 0 selects ASME and any other integer clears CalcASME, matching the 0 or 1 written by
         ' Write_INI_PropertyDatabase. A missing section or a read error leaves CalcASME unchanged.
-        If LocalIntDummy = 0 Then
+        If DatabaseCode = 0 Then
             CalcASME = True
         Else
             CalcASME = False
@@ -541,20 +541,20 @@ AddItem:
 
     Friend Sub INIControlsRead(ByVal allRequired As Integer, ByRef errLocation As String)
         On Error GoTo ReadEOD
-        Dim idx As Long = 0
+        Dim length As Long = 0
         Dim buffer As String = ""
         errLocation = ""
 
-        GetInputLine("EXE_Mode", idx, buffer, errLocation)
-        If idx > 0 Then
+        GetInputLine("EXE_Mode", length, buffer, errLocation)
+        If length > 0 Then
             ' Any numeric value other than zero turns EXE_Mode on. A non-numeric string gives Val
             ' 0 and turns it off.
             EXE_Mode = Not (Val(buffer) = 0)
         End If
 
         'added deliberately so that we not break INI files with [INI Controls] section in it
-        GetInputLine("LogUsersToFile", idx, buffer, errLocation)
-        If idx > 0 Then
+        GetInputLine("LogUsersToFile", length, buffer, errLocation)
+        If length > 0 Then
             ' A value CBool cannot convert raises an error and jumps to ReadEOD, leaving
             ' LogUsersToFile unchanged while EXE_Mode keeps its new value.
             LogUsersToFile = CBool(buffer)
@@ -565,7 +565,7 @@ ReadEOD:
 
     Friend Sub Read_INI_INIControls()
         Dim ff As Integer
-        Dim idx As Long
+        Dim SectionLen As Long
         Dim AllRequired As Boolean
         Dim ResultMessage As String
         Dim msg As String
@@ -576,10 +576,10 @@ ReadEOD:
         ff = FreeFile()
         FileOpen(ff, INI_FileName, OpenMode.Input)
 
-        LoadHeadingData(ff, "[INI Controls]", idx, False)
+        LoadHeadingData(ff, "[INI Controls]", SectionLen, False)
         ' A missing section falls through to UseDefaults. No message is shown when the file was
         ' read to its end.
-        If idx = 0 Then         ' no data in file
+        If SectionLen = 0 Then         ' no data in file
             If EOF(ff) = True Then
                 'ok do nothing
             End If
@@ -746,7 +746,7 @@ UseDefaults:
         End If
 
         Dim PathNdx As Integer
-        Dim h As Integer = 0
+        Dim FoundAt As Integer = 0
         LoadHeadingData(ff, "[SEARCH PATHS]", SectionLen, False)
         If SectionLen > 0 Then
             For PathNdx = 0 To 7 Step 1
@@ -763,14 +763,14 @@ UseDefaults:
                             ' stop the program when missing. Any other configured path that cannot
                             ' be found ends the process.
                             Case CRYPKEY_PATH, LOG_PATH
-                                h = .FindPathToFile(1, True)
+                                FoundAt = .FindPathToFile(1, True)
                                 checkDirV = False
                             Case Else
-                                h = .FindPathToFile(1, False)
+                                FoundAt = .FindPathToFile(1, False)
                         End Select
 
                         If checkDirV Then
-                            If h = -1 Then
+                            If FoundAt = -1 Then
                                 Beep()
                                 ok_msg = "Could not find " & .FileNameAndPath & "."
                                 ok_msg = ok_msg & vbCrLf
@@ -792,7 +792,7 @@ UseDefaults:
     End Sub
 
     Friend Sub UpdateControlRENVEVIA(ByVal UpdateParameter As Integer)
-        Dim UpdVal As Object
+        Dim Msg As String
 
         On Error GoTo Control_Renvevia_Err
 
@@ -822,16 +822,16 @@ UseDefaults:
         End With
 
         If R = 0 Then
-            UpdVal = "Updating CONTROL.RENVEVIA failed - this is typically caused by a write protected file."
-            MsgBox(UpdVal, vbExclamation, RENVEVIAAppName)
+            Msg = "Updating CONTROL.RENVEVIA failed - this is typically caused by a write protected file."
+            MsgBox(Msg, vbExclamation, RENVEVIAAppName)
             Exit Sub
         End If
 
         Exit Sub
 
 Control_Renvevia_Err:
-        UpdVal = "Updating CONTROL.RENVEVIA failed - this is typically caused by a write protected file. Please contact your network administrator."
-        MsgBox(UpdVal, vbExclamation, RENVEVIAAppName)
+        Msg = "Updating CONTROL.RENVEVIA failed - this is typically caused by a write protected file. Please contact your network administrator."
+        MsgBox(Msg, vbExclamation, RENVEVIAAppName)
         Exit Sub
 
     End Sub

@@ -224,7 +224,7 @@ Module SteamMod
 
         Dim IFlagX As Integer
         Dim Kflg As Integer         '0 = just return flag.  1 = give error message
-        Dim Err12 As String         'The description of the error that may be reported
+        Dim ErrText As String         'The description of the error that may be reported
         Dim PropFlag As Integer
 
         ' Encodes the input pair as one code. Pressure (1) with temperature (2) gives 12. A second
@@ -262,24 +262,24 @@ Module SteamMod
 
         Select Case Kflg
             Case -1
-                Err12 = "Invalid Property Combination"
+                ErrText = "Invalid Property Combination"
             Case 1
-                Err12 = "Failed to Converge"
+                ErrText = "Failed to Converge"
             Case 2
-                Err12 = "Indeterminate"
+                ErrText = "Indeterminate"
             Case 3
-                Err12 = "Cannot Determine Saturation Properties"
+                ErrText = "Cannot Determine Saturation Properties"
             Case 4
-                Err12 = "1st Input Property Out Of Range"
+                ErrText = "1st Input Property Out Of Range"
             Case 5
-                Err12 = "2nd Input Property Out Of Range"
+                ErrText = "2nd Input Property Out Of Range"
             Case Else
-                Err12 = "Unknown Error"
+                ErrText = "Unknown Error"
         End Select
 
         ' Only the error paths write to CancelOp and ErrorMessage.
         CancelOp = True
-        ErrorMessage = Err12
+        ErrorMessage = ErrText
 
     End Sub
 
@@ -351,10 +351,10 @@ Module SteamMod
             End Select
             'These results are only valid for Saturated Liquid State, return N/A otherwise
         Else
-            Dim TSat12 As Double                                       'Need saturation temp to calculate Temperature Differences
+            Dim TSat As Double                                       'Need saturation temp to calculate Temperature Differences
             Dim R2 As Integer
             Dim TCtr As Integer                                    'Need to return dewpoint temp to calculate Subcooled T, must call with Pressure input
-            Dim InpPar1 As Double
+            Dim Pres_PSIA As Double
             Dim IPFlag As Integer
 
             Select Case PropIndex
@@ -407,16 +407,16 @@ Module SteamMod
                     Select Case Qual
                         Case -1                                    'Superheat Relationship (-1 is a possible output of the Steam Subroutine call
                             'Need to Calculate Dewpoint and Saturated Temp
-                            InpPar1 = Units.ConvertPressure(Pres, "MPa", "psia")
+                            Pres_PSIA = Units.ConvertPressure(Pres, "MPa", "psia")
                             IPFlag = 0  'We want the Dewpoint
                             TCtr = -1  'Get Temperature
                             R2 = 2
-                            TSat12 = 0  'Initial guess - don't care for dewpoint
-                            TSat12 = StmCalc(IPFlag, TCtr, R2, TSat12, InpPar1)
+                            TSat = 0  'Initial guess - don't care for dewpoint
+                            TSat = StmCalc(IPFlag, TCtr, R2, TSat, Pres_PSIA)
                             ' StmCalc returns Rankine. Dividing by 1.8 gives kelvin, for example
                             ' 540 R becomes 300 K, so the difference with Temp is in kelvin.
-                            TSat12 = TSat12 / 1.8   'Output is in Rankine
-                            GetPropertyResults = TSat12 - Temp
+                            TSat = TSat / 1.8   'Output is in Rankine
+                            GetPropertyResults = TSat - Temp
                         Case Else         'Superheat Temp Diff not valid if not a superheated state
                             GetPropertyResults = Common.GetSpecialOutputFlags(3, False)
                     End Select
@@ -424,14 +424,14 @@ Module SteamMod
                     Select Case Qual
                         Case -2
                             'Need to Calculate Saturated Temp
-                            InpPar1 = Units.ConvertPressure(Pres, "MPa", "psia")
+                            Pres_PSIA = Units.ConvertPressure(Pres, "MPa", "psia")
                             IPFlag = 0
                             TCtr = -1  'Get Temperature
                             R2 = 2
-                            TSat12 = 0  'Initial guess
-                            TSat12 = StmCalc(IPFlag, TCtr, R2, TSat12, InpPar1)
-                            TSat12 = TSat12 / 1.8   'Output is in Rankine
-                            GetPropertyResults = Temp - TSat12
+                            TSat = 0  'Initial guess
+                            TSat = StmCalc(IPFlag, TCtr, R2, TSat, Pres_PSIA)
+                            TSat = TSat / 1.8   'Output is in Rankine
+                            GetPropertyResults = Temp - TSat
                         Case Else         'Subcooled Temp Diff not valid if not a subcooled state
                             GetPropertyResults = Common.GetSpecialOutputFlags(3, False)
                     End Select
