@@ -140,17 +140,17 @@ Module AddInRoutines
 
         ' The file's existence is checked first, so a missing help file gives a message instead of
         ' an Excel error.
-        If Not FileExists(AppDir & "\StmCalcAdd.chm") Then
-            ShowHelpFileMissing("StmCalcAdd.chm")
+        If Not FileExists(AppDir & "\" & AddInHelpFile) Then
+            ShowHelpFileMissing(AddInHelpFile)
             Return
         End If
 
         ' The default of -1 opens the help file without a topic. Any non-negative ID opens that
         ' context.
         If ContextID >= 0 Then
-            ExcelApp.Help(AppDir & "\StmCalcAdd.chm", ContextID)
+            ExcelApp.Help(AppDir & "\" & AddInHelpFile, ContextID)
         Else
-            ExcelApp.Help(AppDir & "\StmCalcAdd.chm")
+            ExcelApp.Help(AppDir & "\" & AddInHelpFile)
         End If
 
     End Sub

@@ -157,7 +157,7 @@ AddItem:
         Next Index
         ' Print does not end the line, so CRLF is written after the last unit. The line holds 38
         ' units, indexes 0 to 37, comma separated with no trailing comma.
-        Print(FileNum, Chr(13) & Chr(10))
+        Print(FileNum, vbCrLf)
         Call Units.WriteUnitConfig(FileNum)
 
         PrintLine(FileNum, "Atmospheric Pressure= " & ParameterData.AtmosphericPressure & "," & ParameterData.AtmosphericPressureUnits)
@@ -491,7 +491,7 @@ AddItem:
             ' Str reserves a leading space for the sign of a positive number, and Trim removes it.
             Print(fileNum, Trim(Str(OutputData.ShownParameters(lineNum).PropertyIndex)))
         Next
-        Print(fileNum, Chr(13) & Chr(10))
+        Print(fileNum, vbCrLf)
 
         Print(fileNum, "Property Units= ")
         For paramNum = 1 To OutputData.ShownParameters.Length - 1
@@ -504,7 +504,7 @@ AddItem:
                 Print(fileNum, OutputData.ShownParameters(paramNum).Units)
             End If
         Next
-        Print(fileNum, Chr(13) & Chr(10))
+        Print(fileNum, vbCrLf)
 
         PrintLine(fileNum, "Digits= " & OutputData.Digits)
         PrintLine(fileNum, "Use Exponential= " & OutputData.Exponential)

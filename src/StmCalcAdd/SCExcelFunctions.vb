@@ -71,12 +71,12 @@ Public Module SCExcelFunctions
                 AppName = utils.GetAppName
             End If
             ' Only ever changes from False to True. Once True, it is not read again.
-            If EXE_Mode = False Then EXE_Mode = CBool(utils.GetEXEMode)
+            If EXE_Mode = False Then EXE_Mode = utils.GetEXEMode
             ' Initialization state is asked for again on every call until it reports True. Until
             ' then the method exits here, and AppDir, AppVersion, the parameter data and the
             ' output parameters stay unset.
             If InitializedAddIn = False Then
-                InitializedAddIn = CBool(utils.GetInitializationState)
+                InitializedAddIn = utils.GetInitializationState
                 If InitializedAddIn = False Then Exit Sub
             End If
             If AppDir Is Nothing Then
@@ -99,8 +99,7 @@ Public Module SCExcelFunctions
             ' indexes this array by propertyEnum value, so the entry order must follow the enum.
             ' The array must also have room for every entry.
             If PropOutputParams(0) Is Nothing Then
-                Dim PropOutputParamsStr As String = utils.GetPropOutputParamsStr
-                Dim tmpParamStrArray As String() = PropOutputParamsStr.Split(New [Char]() {"|"c})
+                Dim tmpParamStrArray As String() = utils.GetPropOutputParamsStr.Split(New [Char]() {"|"c})
                 For ctr = 0 To tmpParamStrArray.Length - 1
                     PropOutputParams(ctr) = ParseCOutputParamString(tmpParamStrArray(ctr))
                 Next

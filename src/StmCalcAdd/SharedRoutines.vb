@@ -43,7 +43,7 @@ Friend Module SharedRoutines
 
 
         ' be sure files initialize
-        INI_FileName = PathObj(1).FileNameAndPath
+        INI_FileName = PathObj(INI_PATH).FileNameAndPath
 
         ' see if ini file exists, if not create
         If Not FileExists(INI_FileName) Then
@@ -104,7 +104,7 @@ Friend Module SharedRoutines
             param.UsesUnits = CBool(table(i, 4))
             param.UnitType = CInt(table(i, 5))
             param.TextOnlyOutput = (i = propertyEnum.propertyPhase)
-            param.AppDefault = If(i = 0 Or i = propertyEnum.propertySaturatedLiquid Or i = propertyEnum.propertySaturatedVapor, 0, 1)
+            param.AppDefault = If(i = propertyEnum.propertyUndefined Or i = propertyEnum.propertySaturatedLiquid Or i = propertyEnum.propertySaturatedVapor, 0, 1)
             param.CanBeSorted = True
             param.Units = ""
             param.TempUnits = ""

@@ -230,9 +230,9 @@ Module SteamMod
         ' Encodes the input pair as one code. Pressure (1) with temperature (2) gives 12. A second
         ' input of type 9 gives the negated first type times ten, so pressure becomes -10. Type 10
         ' gives +10.
-        If Property2Type = 9 Then       'Lower Sat
+        If Property2Type = propertyEnum.propertySaturatedLiquid Then       'Lower Sat
             PropFlag = -Property1Type * 10
-        ElseIf Property2Type = 10 Then  'Upper Sat
+        ElseIf Property2Type = propertyEnum.propertySaturatedVapor Then  'Upper Sat
             PropFlag = Property1Type * 10
         Else
             PropFlag = Property1Type * 10 + Property2Type   'i.e., PT = type 12
@@ -293,15 +293,15 @@ Module SteamMod
 
         If StateSaturation = 0 Then     'Saturated Liquid Results
             Select Case PropIndex
-                Case 1                                          'Pressure
+                Case propertyEnum.propertyPressure              'Pressure
                     GetPropertyResults = Pres
-                Case 2                                          'Temperature
+                Case propertyEnum.propertyTemperature           'Temperature
                     GetPropertyResults = Temp
-                Case 3                                          'Enthalpy
+                Case propertyEnum.propertyEnthalpy              'Enthalpy
                     GetPropertyResults = EnthL
-                Case 4                                          'Density
+                Case propertyEnum.propertyDensity               'Density
                     GetPropertyResults = RhoL
-                Case 5                                          'Specific Volume
+                Case propertyEnum.propertySpecificVolume        'Specific Volume
                     ' A zero density returns 0 instead of dividing, so a missing density does not
                     ' produce Infinity.
                     If RhoL <> 0 Then
@@ -309,11 +309,11 @@ Module SteamMod
                     Else
                         GetPropertyResults = 0
                     End If
-                Case 6                                          'Entropy
+                Case propertyEnum.propertyEntropy               'Entropy
                     GetPropertyResults = EntL
-                Case 7                                          'Internal Energy
+                Case propertyEnum.propertyInternalEnergy        'Internal Energy
                     GetPropertyResults = EnrgL
-                Case 8
+                Case propertyEnum.propertyQuality
                     ' This quality output is valid only from 0 to 1. Outside that range it returns
                     ' the not-valid flag, while case 11 returns the raw value.
                     If Qual < 0 Or Qual > 1 Then
@@ -321,32 +321,32 @@ Module SteamMod
                     Else
                         GetPropertyResults = Qual
                     End If
-                Case 9                                          'Superheat State Temp (not valid results at saturation)
+                Case propertyEnum.propertySaturatedLiquid       'Superheat State Temp (not valid results at saturation)
                     GetPropertyResults = 0
-                Case 10                                         'Subcooled State Temp (not valid results at saturation)
+                Case propertyEnum.propertySaturatedVapor        'Subcooled State Temp (not valid results at saturation)
                     GetPropertyResults = 0
-                Case 11                                         'Quality
+                Case propertyEnum.propertyPhase                 'Quality
                     GetPropertyResults = Qual
-                Case 12                                         'Thermal Conductivity
+                Case propertyEnum.propertyThermalConductivity   'Thermal Conductivity
                     GetPropertyResults = TCondL
-                Case 13                                         'Viscosity
+                Case propertyEnum.propertyViscosity             'Viscosity
                     GetPropertyResults = DViscL
-                Case 14                                         'Specific Heat
+                Case propertyEnum.propertyCp                    'Specific Heat
                     GetPropertyResults = CpL
-                Case 15                                         'Specific Heat Ratio (actually Cv)
+                Case propertyEnum.propertyCv                    'Specific Heat Ratio (actually Cv)
                     GetPropertyResults = CvL
-                Case 16                                         'Sonic Velocity
+                Case propertyEnum.propertySonicVelocity         'Sonic Velocity
                     GetPropertyResults = SoundL
-                Case 17                                         'Heat Capacity Ratio
+                Case propertyEnum.propertyGamma                 'Heat Capacity Ratio
                     ' Double division does not raise an error. A zero Cv gives Infinity or NaN
                     ' here.
                     GetPropertyResults = CpL / CvL
                 ' These indices return the default 0 because temperature differences have no
                 ' meaning at saturation.
-                Case 18 To 23   'Temperature Difference - Not Valid Results at Saturation
-                Case 24
+                Case propertyEnum.propertyPrandtlNumber To propertyEnum.propertyVaporPressure 'Temperature Difference - Not Valid Results at Saturation
+                Case propertyEnum.propertySubcooled
                     GetPropertyResults = Common.GetSpecialOutputFlags(3, False)
-                Case 25     'Temperature Difference (between subcooled state and dew point)
+                Case propertyEnum.propertySuperheated 'Temperature Difference (between subcooled state and dew point)
                     GetPropertyResults = Common.GetSpecialOutputFlags(3, False)
             End Select
             'These results are only valid for Saturated Liquid State, return N/A otherwise
@@ -358,49 +358,49 @@ Module SteamMod
             Dim IPFlag As Integer
 
             Select Case PropIndex
-                Case 1                                          'Pressure
+                Case propertyEnum.propertyPressure              'Pressure
                     GetPropertyResults = Pres
-                Case 2                                          'Temperature
+                Case propertyEnum.propertyTemperature           'Temperature
                     GetPropertyResults = Temp
-                Case 3                                          'Enthalpy
+                Case propertyEnum.propertyEnthalpy              'Enthalpy
                     GetPropertyResults = Enth
-                Case 4                                          'Density
+                Case propertyEnum.propertyDensity               'Density
                     GetPropertyResults = Rho
-                Case 5                                          'Specific Volume
+                Case propertyEnum.propertySpecificVolume        'Specific Volume
                     If Rho <> 0 Then
                         GetPropertyResults = 1 / Rho
                     Else
                         GetPropertyResults = 0
                     End If
-                Case 6                                          'Entropy
+                Case propertyEnum.propertyEntropy               'Entropy
                     GetPropertyResults = Entrop
-                Case 7                                          'Internal Energy
+                Case propertyEnum.propertyInternalEnergy        'Internal Energy
                     GetPropertyResults = Energy
-                Case 8
+                Case propertyEnum.propertyQuality
                     If Qual < 0 Or Qual > 1 Then
                         GetPropertyResults = Common.GetSpecialOutputFlags(3, False)
                     Else
                         GetPropertyResults = Qual
                     End If
-                Case 9                                          'Superheat State Temp (not valid results at saturation)
+                Case propertyEnum.propertySaturatedLiquid       'Superheat State Temp (not valid results at saturation)
                     GetPropertyResults = 0
-                Case 10                                         'Subcooled State Temp (not valid results at saturation)
+                Case propertyEnum.propertySaturatedVapor        'Subcooled State Temp (not valid results at saturation)
                     GetPropertyResults = 0
-                Case 11                                         'Quality
+                Case propertyEnum.propertyPhase                 'Quality
                     GetPropertyResults = Qual
-                Case 12                                         'Thermal Conductivity
+                Case propertyEnum.propertyThermalConductivity   'Thermal Conductivity
                     GetPropertyResults = TCond
-                Case 13                                         'Viscosity
+                Case propertyEnum.propertyViscosity             'Viscosity
                     GetPropertyResults = DVisc
-                Case 14                                         'Specific Heat
+                Case propertyEnum.propertyCp                    'Specific Heat
                     GetPropertyResults = Cp
-                Case 15                                         'Specific Heat Ratio (actually Cv)
+                Case propertyEnum.propertyCv                    'Specific Heat Ratio (actually Cv)
                     GetPropertyResults = Cv
-                Case 16                                         'Sonic Velocity
+                Case propertyEnum.propertySonicVelocity         'Sonic Velocity
                     GetPropertyResults = Sound
-                Case 17                                         'Heat Capacity Ratio
+                Case propertyEnum.propertyGamma                 'Heat Capacity Ratio
                     GetPropertyResults = Cp / Cv
-                Case 24                                         'Superheat
+                Case propertyEnum.propertySubcooled             'Superheat
                     ' StmProp reports a superheated state by setting Qual to -1, and a subcooled
                     ' one by -2 (see case 25). Any other value means the difference does not
                     ' apply.
@@ -420,7 +420,7 @@ Module SteamMod
                         Case Else         'Superheat Temp Diff not valid if not a superheated state
                             GetPropertyResults = Common.GetSpecialOutputFlags(3, False)
                     End Select
-                Case 25                     'Subcooled Temp Diff (Diff between Saturated and Temp)
+                Case propertyEnum.propertySuperheated 'Subcooled Temp Diff (Diff between Saturated and Temp)
                     Select Case Qual
                         Case -2
                             'Need to Calculate Saturated Temp
@@ -449,22 +449,22 @@ Module SteamMod
         If EXE_Mode Then On Error Resume Next
 
         Select Case IFlag
-            Case 1      'Pressure - MPa
+            Case propertyEnum.propertyPressure 'Pressure - MPa
                 Pres = Units.ConvertPressure(InValue, InUnits, "MPa")
-            Case 2      'Temperature - deg. K
+            Case propertyEnum.propertyTemperature 'Temperature - deg. K
                 Temp = Units.ConvertTemperature(InValue, InUnits, "deg. K", False)
-            Case 3      'Enthalpy - kJ / kg
+            Case propertyEnum.propertyEnthalpy 'Enthalpy - kJ / kg
                 Enth = InValue * Units.Convert_To_Btu_p_lbm(InUnits) * Units.Convert_From_Btu_p_lbm("kJ/kg")
-            Case 4      'Density - g/cc (kg/m3)
+            Case propertyEnum.propertyDensity 'Density - g/cc (kg/m3)
                 Rho = InValue * Units.Convert_To_lbm_ft3(InUnits) * Units.Convert_From_lbm_ft3("gram/cm3")
-            Case 5      'Specific Volume - cm3/g (m3/kg)
+            Case propertyEnum.propertySpecificVolume 'Specific Volume - cm3/g (m3/kg)
                 ' Specific volume is stored as its inverse, density. For example, 2 ft3/lbm
                 ' becomes 0.5 lbm/ft3 before being converted to gram/cm3.
                 Rho = InValue * Units.Convert_To_ft3_lbm(InUnits)
                 Rho = (1 / Rho) * Units.Convert_From_lbm_ft3("gram/cm3")  ' Invert value and convert to gram/cm3
-            Case 6      'Entropy - kJ/kg-K
+            Case propertyEnum.propertyEntropy 'Entropy - kJ/kg-K
                 Entrop = InValue * Units.Convert_To_Btu_p_lbm_R(InUnits) * Units.Convert_From_Btu_p_lbm_R("kJ/kg-K")
-            Case 8      'Quality - Decimal
+            Case propertyEnum.propertyQuality 'Quality - Decimal
                 Qual = InValue * Units.Convert_To_Decimal(InUnits)
         End Select
     End Sub

@@ -53,7 +53,7 @@ Friend Module Units
         t(9) = NewFamily({"decimal", "percent"}, {1, 100}, {"decimal", "decimal", "decimal"})
         t(10) = NewFamily({"ft2/sec", "m2/sec", "centistoke"}, {1, 0.09290304, 92903.04}, {"ft2/sec", "m2/sec", "centistoke"})
         t(11) = NewFamily({"psi", "MPa", "kPa", "bar"}, {1, psiMPa, psiMPa * 1000, psiMPa * 10}, {"psi", "MPa", "bar"})
-        t(30) = temperature
+        t(UnitEnumType.specialUnit) = temperature
         For i As Integer = 0 To NUM_FAMILIES - 1
             If t(i) Is Nothing Then t(i) = NewFamily(New String() {}, New Double() {}, Nothing)
         Next

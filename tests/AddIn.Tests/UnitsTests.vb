@@ -14,8 +14,8 @@ Public Class UnitsTests
         Near(373.15, Units.ConvertTemperature(212, "deg. F", "Deg. K", False))
         Near(100, Units.ConvertTemperature(671.67, "deg. R", "deg. C", False))
         Near(18, Units.ConvertTemperature(10, "deg. K", "deg. F", True))
-        Near(1.8, Units.GetConversionFactor(30, "Deg. K", "deg. R"))
-        Near(1, Units.GetConversionFactor(30, "Deg. K", "deg. C"))
+        Near(1.8, Units.GetConversionFactor(CompData.UnitEnum.unitDiffT, "Deg. K", "deg. R"))
+        Near(1, Units.GetConversionFactor(CompData.UnitEnum.unitDiffT, "Deg. K", "deg. C"))
     End Sub
 
     <Fact>
@@ -69,7 +69,7 @@ Public Class UnitsTests
             ParameterData.UnitSystem = Units.UNITSYSTEM_SI
             Units.LoadUnitPrefDefaults()
             Assert.Equal("MPa", ParameterData.PreferredUnits(0))
-            Assert.Equal("deg. C", ParameterData.PreferredUnits(30))
+            Assert.Equal("deg. C", ParameterData.PreferredUnits(CompData.UnitEnum.unitDiffT))
             Assert.Equal(38, ParameterData.PreferredUnits.Length)
             Near(14.696, ParameterData.PAtmPSIA, 0.00001)
             ParameterData.UnitSystem = Units.UNITSYSTEM_ENGLISH
