@@ -788,7 +788,6 @@ UseDefaults:
 
         FileClose(ff)
         LogUsersToFile = False
-        Exit Sub
     End Sub
 
     Friend Sub UpdateControlRENVEVIA(ByVal UpdateParameter As Integer)
@@ -824,7 +823,6 @@ UseDefaults:
         If R = 0 Then
             Msg = "Updating CONTROL.RENVEVIA failed - this is typically caused by a write protected file."
             MsgBox(Msg, vbExclamation, RENVEVIAAppName)
-            Exit Sub
         End If
 
         Exit Sub
@@ -832,7 +830,6 @@ UseDefaults:
 Control_Renvevia_Err:
         Msg = "Updating CONTROL.RENVEVIA failed - this is typically caused by a write protected file. Please contact your network administrator."
         MsgBox(Msg, vbExclamation, RENVEVIAAppName)
-        Exit Sub
 
     End Sub
 

@@ -318,9 +318,7 @@ Public Module SCExcelFunctions
             If ParsePropertyType(Property2Type) Then
                 ' All three types must parse. Any failure gives the same message, without saying
                 ' which argument was wrong.
-                If ParsePropertyType(TargetPropertyType) Then
-
-                Else
+                If Not ParsePropertyType(TargetPropertyType) Then
                     Return "*** Error - Invalid Input Property Type"
                 End If
             Else
@@ -342,7 +340,6 @@ Public Module SCExcelFunctions
             ErrorNumber = 9300
             ASMEMod97.ErrorFlag = True
             ErrorMesg = "Invalid Input Property Type"
-            ErrorFlag = True
             If CalcASME Then Return "*** Error - " & ErrorMessage()
             Return "*** Error - " & ErrorMesg
         End If

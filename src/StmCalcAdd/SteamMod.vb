@@ -1,12 +1,6 @@
 Option Strict On
 Option Explicit On
 
-Imports System.Math
-Imports ExcelDna.Integration
-Imports System.Runtime.InteropServices
-Imports Microsoft.Office.Interop
-Imports Microsoft.Office.Core
-
 ''' <summary>
 ''' Module-level state: CalcSteamProps fills the fields below, and CalcOutputProps then reads them.
 ''' Each output therefore reflects the most recent CalcSteamProps call, and only one calculation can

@@ -15,7 +15,7 @@ Friend Class UnitPreferenceForm
     Friend OPT_UnitSystem(2) As RadioButton
     Friend CMB_Units(37) As ComboBox            ' Nothing for a family without a list
     Friend TXT_AtmPressure As New TextBox
-    Friend CMB_AtmPressureUnits As New ComboBox
+    Friend CMB_AtmPressureUnits As ComboBox
     Friend WithEvents BTN_OK As New Button
     Friend BTN_Cancel As New Button
     Private PrefUnits() As String               ' the choices so far, all 38 families
