@@ -233,7 +233,7 @@ Friend Module OutputControl
     ''' </summary>
     Friend Function Read_INI_OutputPref(Optional ByVal sectionLoaded As Boolean = False) As Boolean
         Dim ff As Integer
-        Dim idx As Long
+        Dim length As Long
         Dim buffer As String = ""
         Dim errLocation As String = ""
 
@@ -241,28 +241,28 @@ Friend Module OutputControl
             If Not FileExists(INI_FileName) Then Return False
             ff = FreeFile()
             FileOpen(ff, INI_FileName, OpenMode.Input)
-            LoadHeadingData(ff, "[Output Preferences]", idx, False)
+            LoadHeadingData(ff, "[Output Preferences]", length, False)
             FileClose(ff)
-            If idx = 0 Then Return False
+            If length = 0 Then Return False
         End If
 
-        GetInputLine("Property Order", idx, buffer, errLocation)
-        If idx > 0 Then
+        GetInputLine("Property Order", length, buffer, errLocation)
+        If length > 0 Then
             Dim order As String = buffer
-            GetInputLine("Property Units", idx, buffer, errLocation)
+            GetInputLine("Property Units", length, buffer, errLocation)
             ReadShownParameters(order, buffer)
         End If
-        GetInputLine("Digits", idx, buffer, errLocation)
-        If idx > 0 Then OutputData.Digits = CInteger(buffer)
-        GetInputLine("Use Exponential", idx, buffer, errLocation)
-        If idx > 0 Then OutputData.Exponential = CInteger(buffer)
-        GetInputLine("Column Alignment", idx, buffer, errLocation)
-        If idx > 0 Then OutputData.DecAlign = CInteger(buffer)
-        GetInputLine("Magnitude Limit", idx, buffer, errLocation)
-        If idx > 0 Then OutputData.Limit = CDouble(buffer, False, False)
+        GetInputLine("Digits", length, buffer, errLocation)
+        If length > 0 Then OutputData.Digits = CInteger(buffer)
+        GetInputLine("Use Exponential", length, buffer, errLocation)
+        If length > 0 Then OutputData.Exponential = CInteger(buffer)
+        GetInputLine("Column Alignment", length, buffer, errLocation)
+        If length > 0 Then OutputData.DecAlign = CInteger(buffer)
+        GetInputLine("Magnitude Limit", length, buffer, errLocation)
+        If length > 0 Then OutputData.Limit = CDouble(buffer, False, False)
         For Each key As String In New String() {"Use Short Names", "Wrap Headers", "Row Col Order"}
-            GetInputLine(key, idx, buffer, errLocation)
-            If idx = 0 Then Continue For
+            GetInputLine(key, length, buffer, errLocation)
+            If length = 0 Then Continue For
             Dim pair() As String = buffer.Split(","c)
             For i As Integer = 0 To Math.Min(pair.Length, 2) - 1
                 Select Case key

@@ -229,7 +229,7 @@ Module SteamMod
         'Note: This procedure will only calculate saturation props if the flags are specified as
         '   temperature or pressure.
 
-        Dim Itemp As Integer
+        Dim ErrCode As Integer
         Dim Iflag As Integer
 
         Dim IFlag2 As Integer
@@ -254,7 +254,7 @@ Module SteamMod
         End If
 
         'Perform Error Number Initialization
-        Itemp = 0
+        ErrCode = 0
 
         IFlag2 = 1
 
@@ -262,7 +262,7 @@ Module SteamMod
             Call StmProp(Iflag, IFlag2, Pres, Temp, Enth, Rho, Entrop, Energy, _
                         Qual, Gibbs, Cp, Cv, Sound, TCond, DVisc, _
                         EnthL, RhoL, EntL, EnrgL, CpL, CvL, SoundL, _
-                        TCondL, DViscL, Itemp)
+                        TCondL, DViscL, ErrCode)
 
         Catch ex As Exception
             Common.ShowErrorMessage(ex, "SteamMod", "CalcSteamProps")
@@ -270,10 +270,10 @@ Module SteamMod
         End Try
 
         ' Error code 0 means success; results stay in the module fields.
-        If Itemp = 0 Then Exit Sub
+        If ErrCode = 0 Then Exit Sub
 
         'Get the appropriate dialog box error message.
-        Select Case Itemp
+        Select Case ErrCode
             Case -1
                 straSteamErrorText = "Invalid Property Combination"
             Case 1
