@@ -69,7 +69,6 @@ Module SteamMod
         Dim i As Integer
         Dim tempRowColOrder As rowcolEnum
         Dim tempPropertyType As propertyEnum
-        Dim tempSpecialProp As Boolean
 
         'Setup the row col order for possible single or two point modes
         Select Case MainForm.InputMode
@@ -86,7 +85,6 @@ Module SteamMod
         'Priority goes to undefined, then pressure, then temperature
         If Property1Type = propertyEnum.propertySaturatedLiquid Or
                 Property2Type = propertyEnum.propertySaturatedLiquid Then
-            tempSpecialProp = True
             ' The chosen type goes to GetPropertyResults as StateSaturation, where only a value of
             ' 0 selects the liquid-side fields. Input checks in this order, so saturated liquid
             ' wins over saturated vapor and quality.
@@ -94,16 +92,13 @@ Module SteamMod
 
         ElseIf Property1Type = propertyEnum.propertySaturatedVapor Or
                 Property2Type = propertyEnum.propertySaturatedVapor Then
-            tempSpecialProp = True
             tempPropertyType = propertyEnum.propertyPressure
 
         ElseIf Property1Type = propertyEnum.propertyQuality Or
                 Property2Type = propertyEnum.propertyQuality Then
-            tempSpecialProp = True
             tempPropertyType = propertyEnum.propertyTemperature
 
         Else
-            tempSpecialProp = False
             tempPropertyType = propertyEnum.propertyPressure
         End If
 
@@ -122,10 +117,10 @@ Module SteamMod
 
             ' Text-only outputs skip unit conversion and the flag test.
             If PropOutputParams(prop).TextOnlyOutput Then
-                ResultsMatrix(RowIndex, ColIndex) = GetPropertyResults(prop, CInt(tempPropertyType))
+                ResultsMatrix(RowIndex, ColIndex) = GetPropertyResults(prop, tempPropertyType)
 
             Else
-                tempResults = GetPropertyResults(prop, CInt(tempPropertyType))
+                tempResults = GetPropertyResults(prop, tempPropertyType)
                 'If Not special output flag condition then set results in user units
                 If tempResults > GetSpecialOutputFlags(0, True) Then
                     ResultsMatrix(RowIndex, ColIndex) = GetResultsInUserUnits(tempResults, CType(prop, propertyEnum), _
@@ -154,56 +149,53 @@ Module SteamMod
         'MUST BE MADE IN BOTH PROCEDURES.
 
 
-        Dim UserPropUnits As String
-
-        UserPropUnits = PropertyUnits
         Select Case PropertyType
 
             Case propertyEnum.propertyPressure 'base MPa
-                PropertyValue = ConvertPressure(PropertyValue, "MPa", UserPropUnits)
+                PropertyValue = ConvertPressure(PropertyValue, "MPa", PropertyUnits)
 
             Case propertyEnum.propertyTemperature 'base K
-                PropertyValue = ConvertTemperature(PropertyValue, "deg. K", UserPropUnits, False)
+                PropertyValue = ConvertTemperature(PropertyValue, "deg. K", PropertyUnits, False)
 
             Case propertyEnum.propertyDensity 'base gm/cc
                 PropertyValue = PropertyValue * Convert_To_lbm_ft3("gram/cm3") * _
-                                                Convert_From_lbm_ft3(UserPropUnits)
+                                                Convert_From_lbm_ft3(PropertyUnits)
 
             Case propertyEnum.propertySpecificVolume 'base cc/gm
                 PropertyValue = PropertyValue * Convert_To_ft3_lbm("cm3/gram") * _
-                                                Convert_From_ft3_lbm(UserPropUnits)
+                                                Convert_From_ft3_lbm(PropertyUnits)
 
             Case propertyEnum.propertyEnthalpy, propertyEnum.propertyInternalEnergy 'base kJ/kg
                 PropertyValue = PropertyValue * Convert_To_Btu_p_lbm("kJ/kg") * _
-                                                Convert_From_Btu_p_lbm(UserPropUnits)
+                                                Convert_From_Btu_p_lbm(PropertyUnits)
 
             Case propertyEnum.propertyEntropy, propertyEnum.propertyCp, propertyEnum.propertyCv 'base kJ/kg-K
 
                 PropertyValue = PropertyValue * Convert_To_Btu_p_lbm_R("kJ/kg-K") * _
-                                                Convert_From_Btu_p_lbm_R(UserPropUnits)
+                                                Convert_From_Btu_p_lbm_R(PropertyUnits)
 
             Case propertyEnum.propertyViscosity ' base Pa-sec
                 PropertyValue = PropertyValue * Convert_To_lbm_p_sec_ft("Pa-sec") * _
-                                                Convert_From_lbm_p_sec_ft(UserPropUnits)
+                                                Convert_From_lbm_p_sec_ft(PropertyUnits)
 
             Case propertyEnum.propertyThermalConductivity ' base W/m-K
                 PropertyValue = PropertyValue * Convert_To_Btu_p_hr_ft_R("W/m-K") * _
-                                                Convert_From_Btu_p_hr_ft_R(UserPropUnits)
+                                                Convert_From_Btu_p_hr_ft_R(PropertyUnits)
 
             Case propertyEnum.propertySonicVelocity 'base m/sec
                 PropertyValue = PropertyValue * Convert_to_FPS("meters/sec") * _
-                                                Convert_From_FPS(UserPropUnits)
+                                                Convert_From_FPS(PropertyUnits)
 
             Case propertyEnum.propertyQuality 'base decimal
-                PropertyValue = PropertyValue * Convert_From_Decimal(UserPropUnits)
+                PropertyValue = PropertyValue * Convert_From_Decimal(PropertyUnits)
 
             ' A temperature difference takes no zero offset, so only a factor is applied, unlike
             ' the absolute temperature case.
             Case propertyEnum.propertySubcooled 'base deg. K
-                PropertyValue = PropertyValue * GetConversionFactor(30, "Deg. K", UserPropUnits)
+                PropertyValue = PropertyValue * GetConversionFactor(30, "Deg. K", PropertyUnits)
 
             Case propertyEnum.propertySuperheated 'base deg. K
-                PropertyValue = PropertyValue * GetConversionFactor(30, "Deg. K", UserPropUnits)
+                PropertyValue = PropertyValue * GetConversionFactor(30, "Deg. K", PropertyUnits)
         End Select
 
         ' In demo mode every converted result is scaled by GetRandomMultiplier(0.25, 4.0), so

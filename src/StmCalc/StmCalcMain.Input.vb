@@ -130,7 +130,7 @@ Friend Module MainWindowInput
 
     ''' <summary>The units of the chosen property's family, its preferred unit selected; none for saturated liquid or vapour.</summary>
     Friend Sub LoadStateUnits(ByVal propertyCombo As RENVEVIAComboBox, ByVal unitsCombo As RENVEVIAComboBox)
-        Dim prop As Integer = CInt(CType(propertyCombo.RENVEVIAListSelectedValue(), propertyEnum))
+        Dim prop As Integer = CType(propertyCombo.RENVEVIAListSelectedValue(), propertyEnum)
 
         unitsCombo.Items.Clear()
         If PropOutputParams(prop).UsesUnits Then

@@ -74,8 +74,8 @@ Module StmCalcWork
         Cursor.Current = Cursors.WaitCursor
 
         ' Get user input
-        prop1Type = CType(MainForm.Property1Type, propertyEnum)
-        prop2Type = CType(MainForm.Property2Type, propertyEnum)
+        prop1Type = MainForm.Property1Type
+        prop2Type = MainForm.Property2Type
         prop1Units = MainForm.Property1Units
         prop2Units = MainForm.Property2Units
         prop1Val1 = MainForm.Property1Value1
@@ -149,20 +149,20 @@ Module StmCalcWork
                                             ByRef cancelOp As Boolean)
 
         If CalcASME Then
-            ASMEMod97.CalcASME97Props(1, CType(prop1Type, Integer), prop1Val, prop1Units, _
-                CType(prop2Type, Integer), prop2Val, prop2Units, cancelOp)
+            ASMEMod97.CalcASME97Props(1, prop1Type, prop1Val, prop1Units, _
+                prop2Type, prop2Val, prop2Units, cancelOp)
 
             If cancelOp Then Exit Sub
 
         Else
             'Calculate state properties
-            SteamMod.CalcSteamProps(CType(prop1Type, Integer), prop1Val, prop1Units, _
-                            CType(prop2Type, Integer), prop2Val, prop2Units, cancelOp)
+            SteamMod.CalcSteamProps(prop1Type, prop1Val, prop1Units, _
+                            prop2Type, prop2Val, prop2Units, cancelOp)
 
             If cancelOp Then Exit Sub
 
             'Calculate output properites
-            SteamMod.CalcOutputProps(1, CType(prop1Type, Integer), CType(prop2Type, Integer))
+            SteamMod.CalcOutputProps(1, prop1Type, prop2Type)
         End If
     End Sub
 
@@ -201,11 +201,11 @@ Module StmCalcWork
             ' second type.
             If (prop1Type = propertyEnum.propertySaturatedLiquid OrElse _
                 prop1Type = propertyEnum.propertySaturatedVapor) Then
-                ASMEMod97.CalcASME97Props(1, CType(prop2Type, Integer), prop2Val1, prop2Units, _
-                    CType(prop1Type, Integer), prop1Val1, prop1Units, cancelOp)
+                ASMEMod97.CalcASME97Props(1, prop2Type, prop2Val1, prop2Units, _
+                    prop1Type, prop1Val1, prop1Units, cancelOp)
             Else
-                ASMEMod97.CalcASME97Props(1, CType(prop1Type, Integer), prop1Val1, prop1Units, _
-                    CType(prop2Type, Integer), prop2Val1, prop2Units, cancelOp)
+                ASMEMod97.CalcASME97Props(1, prop1Type, prop1Val1, prop1Units, _
+                    prop2Type, prop2Val1, prop2Units, cancelOp)
             End If
             If cancelOp Then Exit Sub
 
@@ -215,18 +215,18 @@ Module StmCalcWork
                 prop1Type = propertyEnum.propertySaturatedVapor) Then
 
                 'Calculate state properties
-                SteamMod.CalcSteamProps(CType(prop2Type, propertyEnum), prop2Val1, prop2Units, _
-                            CType(prop1Type, propertyEnum), prop1Val1, prop1Units, cancelOp)
+                SteamMod.CalcSteamProps(prop2Type, prop2Val1, prop2Units, _
+                            prop1Type, prop1Val1, prop1Units, cancelOp)
 
             Else
-                SteamMod.CalcSteamProps(CType(prop1Type, propertyEnum), prop1Val1, prop1Units, _
-                            CType(prop2Type, propertyEnum), prop2Val1, prop2Units, cancelOp)
+                SteamMod.CalcSteamProps(prop1Type, prop1Val1, prop1Units, _
+                            prop2Type, prop2Val1, prop2Units, cancelOp)
             End If
 
             If cancelOp Then Exit Sub
 
             'Calculate output properites
-            SteamMod.CalcOutputProps(1, CType(prop1Type, propertyEnum), CType(prop2Type, propertyEnum))
+            SteamMod.CalcOutputProps(1, prop1Type, prop2Type)
         End If
 
         ' Calculate second point
@@ -243,11 +243,11 @@ Module StmCalcWork
         If CalcASME Then
             If (prop1Type = propertyEnum.propertySaturatedLiquid OrElse _
                 prop1Type = propertyEnum.propertySaturatedVapor) Then
-                ASMEMod97.CalcASME97Props(2, CType(prop2Type, Integer), prop2val2, prop2Units, _
-                    CType(prop1Type, Integer), prop1Val2, prop1Units, cancelOp)
+                ASMEMod97.CalcASME97Props(2, prop2Type, prop2val2, prop2Units, _
+                    prop1Type, prop1Val2, prop1Units, cancelOp)
             Else
-                ASMEMod97.CalcASME97Props(2, CType(prop1Type, Integer), prop1Val2, prop1Units, _
-                    CType(prop2Type, Integer), prop2val2, prop2Units, cancelOp)
+                ASMEMod97.CalcASME97Props(2, prop1Type, prop1Val2, prop1Units, _
+                    prop2Type, prop2val2, prop2Units, cancelOp)
             End If
 
             If cancelOp Then Exit Sub
@@ -257,19 +257,19 @@ Module StmCalcWork
                 prop1Type = propertyEnum.propertySaturatedVapor) Then
 
                 'Calculate state properties
-                SteamMod.CalcSteamProps(CType(prop2Type, propertyEnum), prop2val2, prop2Units, _
-                            CType(prop1Type, propertyEnum), prop1Val2, prop1Units, cancelOp)
+                SteamMod.CalcSteamProps(prop2Type, prop2val2, prop2Units, _
+                            prop1Type, prop1Val2, prop1Units, cancelOp)
 
             Else
                 'Calculate state properties
-                SteamMod.CalcSteamProps(CType(prop1Type, propertyEnum), prop1Val2, prop1Units, _
-                            CType(prop2Type, propertyEnum), prop2val2, prop2Units, cancelOp)
+                SteamMod.CalcSteamProps(prop1Type, prop1Val2, prop1Units, _
+                            prop2Type, prop2val2, prop2Units, cancelOp)
             End If
 
             If cancelOp Then Exit Sub
 
             'Calculate output properites
-            SteamMod.CalcOutputProps(2, CType(prop1Type, propertyEnum), CType(prop2Type, propertyEnum))
+            SteamMod.CalcOutputProps(2, prop1Type, prop2Type)
         End If
 
         'Calculate difference in columns 
@@ -331,8 +331,8 @@ Module StmCalcWork
             'Calculate ASME properites for each state
             For RangeLoopIndex As Integer = 1 To RangeNumValues
                 RangeXValues(RangeLoopIndex - 1) = RangeValue1
-                ASMEMod97.CalcASME97Props(RangeLoopIndex, CType(prop1Type, Integer), prop1Val, prop1Units, _
-                        CType(prop2Type, Integer), RangeValue1, prop2Units, cancelOp)
+                ASMEMod97.CalcASME97Props(RangeLoopIndex, prop1Type, prop1Val, prop1Units, _
+                        prop2Type, RangeValue1, prop2Units, cancelOp)
 
                 ' Stops at the first failing state. Sets already computed are cleared by the
                 ' caller.
@@ -346,13 +346,13 @@ Module StmCalcWork
                 RangeXValues(RangeLoopIndex - 1) = RangeValue1
 
                 'Calculate state properties
-                SteamMod.CalcSteamProps(CType(prop1Type, propertyEnum), prop1Val, prop1Units, _
-                            CType(prop2Type, propertyEnum), RangeValue1, prop2Units, cancelOp)
+                SteamMod.CalcSteamProps(prop1Type, prop1Val, prop1Units, _
+                            prop2Type, RangeValue1, prop2Units, cancelOp)
 
                 If cancelOp Then Exit Sub
 
                 'Calculate output properites
-                SteamMod.CalcOutputProps(RangeLoopIndex, CType(prop1Type, propertyEnum), CType(prop2Type, propertyEnum))
+                SteamMod.CalcOutputProps(RangeLoopIndex, prop1Type, prop2Type)
 
                 RangeValue1 += RangeIncr
             Next RangeLoopIndex
@@ -428,19 +428,19 @@ Module StmCalcWork
                 Application.DoEvents()
 
                 ' Calculate results
-                Call SteamMod.CalcSteamProps(CType(prop1Type, Integer), prop1Val, prop1Units, _
-                            CType(prop2Type, Integer), prop2Val, prop2Units, testerror)
+                Call SteamMod.CalcSteamProps(prop1Type, prop1Val, prop1Units, _
+                            prop2Type, prop2Val, prop2Units, testerror)
 
                 If testerror Then
                     Cursor.Current = Cursors.Default
                     Exit Sub
                 End If
 
-                Call SteamMod.CalcOutputProps(1, CType(prop1Type, Integer), CType(prop2Type, Integer))
+                Call SteamMod.CalcOutputProps(1, prop1Type, prop2Type)
 
                 ' Calculate results ASME
-                Call ASMEMod97.CalcASME97Props(2, CType(prop1Type, Integer), prop1Val, prop1Units, _
-                                CType(prop2Type, Integer), prop2Val, prop2Units, testerror)
+                Call ASMEMod97.CalcASME97Props(2, prop1Type, prop1Val, prop1Units, _
+                                prop2Type, prop2Val, prop2Units, testerror)
                 If testerror Then
                     Cursor.Current = Cursors.Default
                     Exit Sub
