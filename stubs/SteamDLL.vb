@@ -30,28 +30,28 @@ Friend Module SteamDLL
         Dim type1 As Integer = Math.Abs(Flag) \ 10
         Dim type2 As Integer = Math.Abs(Flag) Mod 10
         If Flag < 0 Then
-            type2 = 9
+            type2 = propertyEnum.propertySaturatedLiquid
         ElseIf type2 = 0 Then
-            type2 = 10
+            type2 = propertyEnum.propertySaturatedVapor
         End If
         Dim firstType As Integer = type1
         If type1 > type2 Then Common.Swap(type1, type2)
         ' The pairs ASMEMod97 can solve: P or T with any other but U, H with S, and P, T, H, D, V or
         ' S at saturation.
-        If type1 < 1 OrElse type1 >= type2 OrElse type1 = 7 OrElse type2 = 7 OrElse type1 >= 8 OrElse _
-           Not (type1 <= 2 OrElse type2 >= 9 OrElse (type1 = 3 AndAlso type2 = 6)) Then
+        If type1 < propertyEnum.propertyPressure OrElse type1 >= type2 OrElse type1 = propertyEnum.propertyInternalEnergy OrElse type2 = propertyEnum.propertyInternalEnergy OrElse type1 >= propertyEnum.propertyQuality OrElse _
+           Not (type1 <= propertyEnum.propertyTemperature OrElse type2 >= propertyEnum.propertySaturatedLiquid OrElse (type1 = propertyEnum.propertyEnthalpy AndAlso type2 = propertyEnum.propertyEntropy)) Then
             ErrCode = -1
             Exit Sub
         End If
 
         Dim values() As Double = {0, Pres, Temp, Enth, Rho, Rho, Entrop, 0, Qual, 0, 0}
         Dim v1 As Double = values(type1)
-        Dim t1 As Integer = If(type1 = 5, 4, type1)
+        Dim t1 As Integer = If(type1 = propertyEnum.propertySpecificVolume, propertyEnum.propertyDensity, type1)
         Dim st() As Double = Nothing, liq(StateTargets.Length - 1) As Double
-        Dim errNo As Integer = CalcState(t1, v1, InUnits(type1), If(type2 = 5, 4, type2), values(type2), If(type2 > 8, "", InUnits(type2)), st)
+        Dim errNo As Integer = CalcState(t1, v1, InUnits(type1), If(type2 = propertyEnum.propertySpecificVolume, propertyEnum.propertyDensity, type2), values(type2), If(type2 > propertyEnum.propertyQuality, "", InUnits(type2)), st)
         ' The given side first; then the vapour and the liquid at its pressure.
-        If errNo = 0 AndAlso type2 = 9 Then errNo = CalcState(1, st(0), "MPa", 10, 0, "", st)
-        If errNo = 0 AndAlso st(2) >= 0 AndAlso st(2) <= 1 Then errNo = CalcState(1, st(0), "MPa", 9, 0, "", liq)
+        If errNo = 0 AndAlso type2 = propertyEnum.propertySaturatedLiquid Then errNo = CalcState(propertyEnum.propertyPressure, st(0), "MPa", propertyEnum.propertySaturatedVapor, 0, "", st)
+        If errNo = 0 AndAlso st(2) >= 0 AndAlso st(2) <= 1 Then errNo = CalcState(propertyEnum.propertyPressure, st(0), "MPa", propertyEnum.propertySaturatedLiquid, 0, "", liq)
         If errNo <> 0 Then
             ErrCode = NBSErrorCode(errNo, firstType)
             Exit Sub
@@ -59,7 +59,7 @@ Friend Module SteamDLL
 
         ' ASMEMod97's 5 and 6, above one critical value only, are the DLL's -3 and -2.
         If st(2) = 5 Then st(2) = -3 Else If st(2) = 6 Then st(2) = -2
-        Pres = st(0) : Temp = st(1) : Qual = If(type2 = 9, 0, st(2))
+        Pres = st(0) : Temp = st(1) : Qual = If(type2 = propertyEnum.propertySaturatedLiquid, 0, st(2))
         Enth = st(3) : Rho = st(4) : Entrop = st(5) : Energy = st(6) : Cp = st(7) : Cv = st(8)
         Sound = st(9) : TCond = st(10) : DVisc = st(11)
         Gibbs = Enth - Temp * Entrop
@@ -74,7 +74,7 @@ Friend Module SteamDLL
     ''' </summary>
     Friend Function StmCalc(ByVal Flag1 As Integer, ByVal Flag2 As Integer, ByVal Flag3 As Integer, ByVal Guess As Double, ByVal Value As Double) As Double
         Dim st() As Double = Nothing
-        CalcState(1, Units.ConvertPressure(Value, "psia", "MPa"), "MPa", 10, 0, "", st)
+        CalcState(propertyEnum.propertyPressure, Units.ConvertPressure(Value, "psia", "MPa"), "MPa", propertyEnum.propertySaturatedVapor, 0, "", st)
         Return st(1) * 1.8
     End Function
 
@@ -109,7 +109,7 @@ Friend Module SteamDLL
                 Return -1
             Case 9100 To 9150, 9180
                 Dim t As Integer = rangeType((errNo - 9100) \ 10)
-                Return If(t = If(firstType = 5, 4, firstType), 4, 5)
+                Return If(t = If(firstType = propertyEnum.propertySpecificVolume, propertyEnum.propertyDensity, firstType), 4, 5)
             Case 9200 To 9250, 9270, 9280, 9295
                 Return 3
             Case 9500 To 9560

@@ -192,10 +192,10 @@ Module SteamMod
             ' A temperature difference takes no zero offset, so only a factor is applied, unlike
             ' the absolute temperature case.
             Case propertyEnum.propertySubcooled 'base deg. K
-                PropertyValue = PropertyValue * GetConversionFactor(30, "Deg. K", PropertyUnits)
+                PropertyValue = PropertyValue * GetConversionFactor(CompData.UnitEnum.unitDiffT, "Deg. K", PropertyUnits)
 
             Case propertyEnum.propertySuperheated 'base deg. K
-                PropertyValue = PropertyValue * GetConversionFactor(30, "Deg. K", PropertyUnits)
+                PropertyValue = PropertyValue * GetConversionFactor(CompData.UnitEnum.unitDiffT, "Deg. K", PropertyUnits)
         End Select
 
         ' In demo mode every converted result is scaled by GetRandomMultiplier(0.25, 4.0), so
@@ -305,19 +305,19 @@ Module SteamMod
 
             Select Case PropIndex
 
-                Case 1 'Pressure
+                Case propertyEnum.propertyPressure 'Pressure
                     GetPropertyResults = Pres
 
-                Case 2 'Temperature
+                Case propertyEnum.propertyTemperature 'Temperature
                     GetPropertyResults = Temp
 
-                Case 3 'Enthalpy
+                Case propertyEnum.propertyEnthalpy 'Enthalpy
                     GetPropertyResults = EnthL
 
-                Case 4 'Density
+                Case propertyEnum.propertyDensity 'Density
                     GetPropertyResults = RhoL
 
-                Case 5 'Specific Vol.
+                Case propertyEnum.propertySpecificVolume 'Specific Vol.
                     ' A zero density yields 0 rather than infinity.
                     If RhoL <> 0.0# Then
                         GetPropertyResults = 1.0# / RhoL
@@ -325,13 +325,13 @@ Module SteamMod
                         GetPropertyResults = 0.0#
                     End If
 
-                Case 6 'Entropy
+                Case propertyEnum.propertyEntropy 'Entropy
                     GetPropertyResults = EntL
 
-                Case 7 'Internal Energy
+                Case propertyEnum.propertyInternalEnergy 'Internal Energy
                     GetPropertyResults = EnrgL
 
-                Case 8 'Quality
+                Case propertyEnum.propertyQuality 'Quality
                     ' Quality outside 0 to 1 has no physical meaning here, so a marker is returned
                     ' instead.
                     If Qual < 0.0# Or Qual > 1.0# Then
@@ -340,37 +340,37 @@ Module SteamMod
                         GetPropertyResults = Qual
                     End If
 
-                Case 9, 10
+                Case propertyEnum.propertySaturatedLiquid, propertyEnum.propertySaturatedVapor
                     GetPropertyResults = 0.0#
 
                     '-------
-                Case 11 'Quality (s,h, etc)
+                Case propertyEnum.propertyPhase 'Quality (s,h, etc)
                     GetPropertyResults = Qual
 
-                Case 12 'Thermal Cond.
+                Case propertyEnum.propertyThermalConductivity 'Thermal Cond.
                     GetPropertyResults = TCondL
 
-                Case 13 'Viscosity
+                Case propertyEnum.propertyViscosity 'Viscosity
                     GetPropertyResults = DViscL
 
-                Case 14 'Cp
+                Case propertyEnum.propertyCp 'Cp
                     GetPropertyResults = CpL
 
-                Case 15 'Cv
+                Case propertyEnum.propertyCv 'Cv
                     GetPropertyResults = CvL
 
-                Case 16 'Sonic Velocity
+                Case propertyEnum.propertySonicVelocity 'Sonic Velocity
                     GetPropertyResults = SoundL
 
-                Case 17 'Specific Heat Ratio (Cp/Cv)
+                Case propertyEnum.propertyGamma 'Specific Heat Ratio (Cp/Cv)
                     ' A zero Cv gives infinity or NaN in Double division, with no exception.
                     GetPropertyResults = CpL / CvL
 
                 ' Subcooling and superheat have no value on the liquid side.
-                Case 24
+                Case propertyEnum.propertySubcooled
                     GetPropertyResults = GetSpecialOutputFlags(3, False)
 
-                Case 25
+                Case propertyEnum.propertySuperheated
                     GetPropertyResults = GetSpecialOutputFlags(3, False)
 
             End Select
@@ -381,64 +381,64 @@ Module SteamMod
 
             Select Case PropIndex
 
-                Case 1 'Pressure
+                Case propertyEnum.propertyPressure 'Pressure
                     GetPropertyResults = Pres
 
-                Case 2 'Temperature
+                Case propertyEnum.propertyTemperature 'Temperature
                     GetPropertyResults = Temp
 
-                Case 3 'Enthalpy
+                Case propertyEnum.propertyEnthalpy 'Enthalpy
                     GetPropertyResults = Enth
 
-                Case 4 'Density
+                Case propertyEnum.propertyDensity 'Density
                     GetPropertyResults = Rho
 
-                Case 5 'Spec Volume
+                Case propertyEnum.propertySpecificVolume 'Spec Volume
                     If Rho <> 0.0# Then
                         GetPropertyResults = 1.0# / Rho
                     Else
                         GetPropertyResults = 0.0#
                     End If
 
-                Case 6 'Entropy
+                Case propertyEnum.propertyEntropy 'Entropy
                     GetPropertyResults = Entrop
 
-                Case 7 'Energy
+                Case propertyEnum.propertyInternalEnergy 'Energy
                     GetPropertyResults = Energy
 
-                Case 8 'Quality
+                Case propertyEnum.propertyQuality 'Quality
                     If Qual < 0.0# Or Qual > 1.0# Then
                         GetPropertyResults = GetSpecialOutputFlags(3, False)
                     Else
                         GetPropertyResults = Qual
                     End If
 
-                Case 9, 10
+                Case propertyEnum.propertySaturatedLiquid, propertyEnum.propertySaturatedVapor
                     GetPropertyResults = 0.0#
 
                     '-------
-                Case 11 'Quality (s,h, etc)
+                Case propertyEnum.propertyPhase 'Quality (s,h, etc)
                     GetPropertyResults = Qual
 
-                Case 12 'Thermal Cond.
+                Case propertyEnum.propertyThermalConductivity 'Thermal Cond.
                     GetPropertyResults = TCond
 
-                Case 13 'Viscosity
+                Case propertyEnum.propertyViscosity 'Viscosity
                     GetPropertyResults = DVisc
 
-                Case 14 'Cp
+                Case propertyEnum.propertyCp 'Cp
                     GetPropertyResults = Cp
 
-                Case 15 'Cv
+                Case propertyEnum.propertyCv 'Cv
                     GetPropertyResults = Cv
 
-                Case 16 'Sonic Velocity
+                Case propertyEnum.propertySonicVelocity 'Sonic Velocity
                     GetPropertyResults = Sound
 
-                Case 17 'Specific Heat Ratio (Cp/Cv)
+                Case propertyEnum.propertyGamma 'Specific Heat Ratio (Cp/Cv)
                     GetPropertyResults = Cp / Cv
 
-                Case 24
+                Case propertyEnum.propertySubcooled
 
                     ' Do calculation based on Pressure curve
                     Select Case Qual
@@ -458,7 +458,7 @@ Module SteamMod
                             GetPropertyResults = GetSpecialOutputFlags(3, False)
                     End Select
 
-                Case 25
+                Case propertyEnum.propertySuperheated
 
                     Select Case Qual
                         Case -2
