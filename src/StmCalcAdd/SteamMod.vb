@@ -315,9 +315,9 @@ Module SteamMod
                     Else
                         GetPropertyResults = Qual
                     End If
-                Case propertyEnum.propertySaturatedLiquid       'Superheat State Temp (not valid results at saturation)
+                Case propertyEnum.propertySaturatedLiquid       'Saturated Liquid (not valid results at saturation)
                     GetPropertyResults = 0
-                Case propertyEnum.propertySaturatedVapor        'Subcooled State Temp (not valid results at saturation)
+                Case propertyEnum.propertySaturatedVapor        'Saturated Vapor (not valid results at saturation)
                     GetPropertyResults = 0
                 Case propertyEnum.propertyPhase                 'Quality
                     GetPropertyResults = Qual
@@ -340,7 +340,7 @@ Module SteamMod
                 Case propertyEnum.propertyPrandtlNumber To propertyEnum.propertyVaporPressure 'Temperature Difference - Not Valid Results at Saturation
                 Case propertyEnum.propertySubcooled
                     GetPropertyResults = Common.GetSpecialOutputFlags(3, False)
-                Case propertyEnum.propertySuperheated 'Temperature Difference (between subcooled state and dew point)
+                Case propertyEnum.propertySuperheated 'Temperature Difference (between superheated state and dew point)
                     GetPropertyResults = Common.GetSpecialOutputFlags(3, False)
             End Select
             'These results are only valid for Saturated Liquid State, return N/A otherwise
@@ -376,9 +376,9 @@ Module SteamMod
                     Else
                         GetPropertyResults = Qual
                     End If
-                Case propertyEnum.propertySaturatedLiquid       'Superheat State Temp (not valid results at saturation)
+                Case propertyEnum.propertySaturatedLiquid       'Saturated Liquid (not valid results at saturation)
                     GetPropertyResults = 0
-                Case propertyEnum.propertySaturatedVapor        'Subcooled State Temp (not valid results at saturation)
+                Case propertyEnum.propertySaturatedVapor        'Saturated Vapor (not valid results at saturation)
                     GetPropertyResults = 0
                 Case propertyEnum.propertyPhase                 'Quality
                     GetPropertyResults = Qual
@@ -394,12 +394,12 @@ Module SteamMod
                     GetPropertyResults = Sound
                 Case propertyEnum.propertyGamma                 'Heat Capacity Ratio
                     GetPropertyResults = Cp / Cv
-                Case propertyEnum.propertySubcooled             'Superheat
-                    ' StmProp reports a superheated state by setting Qual to -1, and a subcooled
+                Case propertyEnum.propertySubcooled             'Subcooling
+                    ' StmProp reports a subcooled state by setting Qual to -1, and a superheated
                     ' one by -2 (see case 25). Any other value means the difference does not
                     ' apply.
                     Select Case Qual
-                        Case -1                                    'Superheat Relationship (-1 is a possible output of the Steam Subroutine call
+                        Case -1                                    'Subcooling Relationship (-1 is a possible output of the Steam Subroutine call
                             'Need to Calculate Dewpoint and Saturated Temp
                             Pres_PSIA = Units.ConvertPressure(Pres, "MPa", "psia")
                             IPFlag = 0  'We want the Dewpoint
@@ -411,10 +411,10 @@ Module SteamMod
                             ' 540 R becomes 300 K, so the difference with Temp is in kelvin.
                             TSat = TSat / 1.8   'Output is in Rankine
                             GetPropertyResults = TSat - Temp
-                        Case Else         'Superheat Temp Diff not valid if not a superheated state
+                        Case Else         'Subcooled Temp Diff not valid if not a subcooled state
                             GetPropertyResults = Common.GetSpecialOutputFlags(3, False)
                     End Select
-                Case propertyEnum.propertySuperheated 'Subcooled Temp Diff (Diff between Saturated and Temp)
+                Case propertyEnum.propertySuperheated 'Superheat Temp Diff (Diff between Temp and Saturated)
                     Select Case Qual
                         Case -2
                             'Need to Calculate Saturated Temp
@@ -426,7 +426,7 @@ Module SteamMod
                             TSat = StmCalc(IPFlag, TCtr, R2, TSat, Pres_PSIA)
                             TSat = TSat / 1.8   'Output is in Rankine
                             GetPropertyResults = Temp - TSat
-                        Case Else         'Subcooled Temp Diff not valid if not a subcooled state
+                        Case Else         'Superheat Temp Diff not valid if not a superheated state
                             GetPropertyResults = Common.GetSpecialOutputFlags(3, False)
                     End Select
             End Select
