@@ -38,8 +38,11 @@ Friend Module SteamDLL
         If type1 > type2 Then Common.Swap(type1, type2)
         ' The pairs ASMEMod97 can solve: P or T with any other but U, H with S, and P, T, H, D, V or
         ' S at saturation.
-        If type1 < propertyEnum.propertyPressure OrElse type1 >= type2 OrElse type1 = propertyEnum.propertyInternalEnergy OrElse type2 = propertyEnum.propertyInternalEnergy OrElse type1 >= propertyEnum.propertyQuality OrElse _
-           Not (type1 <= propertyEnum.propertyTemperature OrElse type2 >= propertyEnum.propertySaturatedLiquid OrElse (type1 = propertyEnum.propertyEnthalpy AndAlso type2 = propertyEnum.propertyEntropy)) Then
+        If type1 < propertyEnum.propertyPressure OrElse type1 >= type2 OrElse _
+           type1 = propertyEnum.propertyInternalEnergy OrElse type2 = propertyEnum.propertyInternalEnergy OrElse _
+           type1 >= propertyEnum.propertyQuality OrElse _
+           Not (type1 <= propertyEnum.propertyTemperature OrElse type2 >= propertyEnum.propertySaturatedLiquid OrElse _
+                (type1 = propertyEnum.propertyEnthalpy AndAlso type2 = propertyEnum.propertyEntropy)) Then
             ErrCode = -1
             Exit Sub
         End If
@@ -48,10 +51,14 @@ Friend Module SteamDLL
         Dim v1 As Double = values(type1)
         Dim t1 As Integer = If(type1 = propertyEnum.propertySpecificVolume, propertyEnum.propertyDensity, type1)
         Dim st() As Double = Nothing, liq(StateTargets.Length - 1) As Double
-        Dim errNo As Integer = CalcState(t1, v1, InUnits(type1), If(type2 = propertyEnum.propertySpecificVolume, propertyEnum.propertyDensity, type2), values(type2), If(type2 > propertyEnum.propertyQuality, "", InUnits(type2)), st)
+        Dim errNo As Integer = CalcState(t1, v1, InUnits(type1), _
+            If(type2 = propertyEnum.propertySpecificVolume, propertyEnum.propertyDensity, type2), values(type2), _
+            If(type2 > propertyEnum.propertyQuality, "", InUnits(type2)), st)
         ' The given side first; then the vapour and the liquid at its pressure.
-        If errNo = 0 AndAlso type2 = propertyEnum.propertySaturatedLiquid Then errNo = CalcState(propertyEnum.propertyPressure, st(0), "MPa", propertyEnum.propertySaturatedVapor, 0, "", st)
-        If errNo = 0 AndAlso st(2) >= 0 AndAlso st(2) <= 1 Then errNo = CalcState(propertyEnum.propertyPressure, st(0), "MPa", propertyEnum.propertySaturatedLiquid, 0, "", liq)
+        If errNo = 0 AndAlso type2 = propertyEnum.propertySaturatedLiquid Then _
+            errNo = CalcState(propertyEnum.propertyPressure, st(0), "MPa", propertyEnum.propertySaturatedVapor, 0, "", st)
+        If errNo = 0 AndAlso st(2) >= 0 AndAlso st(2) <= 1 Then _
+            errNo = CalcState(propertyEnum.propertyPressure, st(0), "MPa", propertyEnum.propertySaturatedLiquid, 0, "", liq)
         If errNo <> 0 Then
             ErrCode = NBSErrorCode(errNo, firstType)
             Exit Sub
@@ -74,7 +81,8 @@ Friend Module SteamDLL
     ''' </summary>
     Friend Function StmCalc(ByVal Flag1 As Integer, ByVal Flag2 As Integer, ByVal Flag3 As Integer, ByVal Guess As Double, ByVal Value As Double) As Double
         Dim st() As Double = Nothing
-        CalcState(propertyEnum.propertyPressure, Units.ConvertPressure(Value, "psia", "MPa"), "MPa", propertyEnum.propertySaturatedVapor, 0, "", st)
+        CalcState(propertyEnum.propertyPressure, Units.ConvertPressure(Value, "psia", "MPa"), "MPa", _
+                  propertyEnum.propertySaturatedVapor, 0, "", st)
         Return st(1) * 1.8
     End Function
 
