@@ -465,79 +465,79 @@ Module AddInRoutines
             Dim refName As String = ""
             Dim refComment As String = ""
             Select Case i
-                Case 1
+                Case GlobalMod.propertyEnum.propertyPressure
                     refName = "P"
                     refComment = "Pressure"
-                Case 2
+                Case GlobalMod.propertyEnum.propertyTemperature
                     refName = "T"
                     refComment = "Temperature"
-                Case 4
+                Case GlobalMod.propertyEnum.propertyDensity
                     refName = "D"
                     refComment = "Density"
-                Case 5
+                Case GlobalMod.propertyEnum.propertySpecificVolume
                     refName = "V"
                     refComment = "Specific Volume"
-                Case 3
+                Case GlobalMod.propertyEnum.propertyEnthalpy
                     refName = "H"
                     refComment = "Enthalpy"
-                Case 7
+                Case GlobalMod.propertyEnum.propertyInternalEnergy
                     refName = "U"
                     refComment = "Internal Energy"
-                Case 6
+                Case GlobalMod.propertyEnum.propertyEntropy
                     refName = "S"
                     refComment = "Entropy"
-                Case 8
+                Case GlobalMod.propertyEnum.propertyQuality
                     refName = "X"
                     refComment = "Quality"
-                Case 11
+                Case GlobalMod.propertyEnum.propertyPhase
                     refName = "PH"
                     refComment = "Phase"
-                Case 23
+                Case GlobalMod.propertyEnum.propertyVaporPressure
                     refName = "PSAT"
                     refComment = "Saturation Pressure"
-                Case 19
+                Case GlobalMod.propertyEnum.propertyCompressibilityFactor
                     refName = "Z"
                     refComment = "Compressibility Factor"
-                Case 14
+                Case GlobalMod.propertyEnum.propertyCp
                     refName = "CP"
                     refComment = "Specific Heat, cp"
-                Case 15
+                Case GlobalMod.propertyEnum.propertyCv
                     refName = "CV"
                     refComment = "Specific Heat, cv"
-                Case 13
+                Case GlobalMod.propertyEnum.propertyViscosity
                     refName = "MU"
                     refComment = "Viscosity"
-                Case 12
+                Case GlobalMod.propertyEnum.propertyThermalConductivity
                     refName = "K"
                     refComment = "Thermal Conductivity"
-                Case 16
+                Case GlobalMod.propertyEnum.propertySonicVelocity
                     refName = "A"
                     refComment = "Sonic Velocity"
-                Case 17
+                Case GlobalMod.propertyEnum.propertyGamma
                     refName = "GA"
                     refComment = "Gamma"
-                Case 18
+                Case GlobalMod.propertyEnum.propertyPrandtlNumber
                     refName = "PR"
                     refComment = "Prandtl Number"
-                Case 21
+                Case GlobalMod.propertyEnum.propertyBulkModulus
                     refName = "KB"
                     refComment = "Bulk Modulus of Elasticity"
-                Case 20
+                Case GlobalMod.propertyEnum.propertyKinematicViscosity
                     refName = "NU"
                     refComment = "Kinematic Viscosity"
-                Case 22
+                Case GlobalMod.propertyEnum.propertyTempSat
                     refName = "TSAT"
                     refComment = "Saturation Temperature"
-                Case 24
+                Case GlobalMod.propertyEnum.propertySubcooled
                     refName = "TSUB"
                     refComment = "Temperature Subcool"
-                Case 25
+                Case GlobalMod.propertyEnum.propertySuperheated
                     refName = "TSUP"
                     refComment = "Temperature Superheat"
-                Case 9
+                Case GlobalMod.propertyEnum.propertySaturatedLiquid
                     refName = "SATL"
                     refComment = "Saturated Liquid"
-                Case 10
+                Case GlobalMod.propertyEnum.propertySaturatedVapor
                     refName = "SATV"
                     refComment = "Saturated Vapor"
             End Select
