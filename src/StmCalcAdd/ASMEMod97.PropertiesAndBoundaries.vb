@@ -19,7 +19,6 @@ Partial Module ASMEMod97
         Dim DeltaVal As Double
         Dim Tau As Double
         Dim PiVal As Double
-        Dim Pi17 As Double
         Dim CV1 As Double
         Dim CV2 As Double
 
@@ -33,9 +32,9 @@ Partial Module ASMEMod97
             ' The result is the dimensionless cv/R. No function in this group multiplies by the
             ' gas constant.
             GetSpecificCV = -Tau ^ 2 * GetGammaTauTau(CurrentRegion, PiVal, Tau)
-            Pi17 = GetGammaPi(CurrentRegion, PiVal, Tau, False) _
+            CV1 = GetGammaPi(CurrentRegion, PiVal, Tau, False) _
              - Tau * GetGammaPiTau(CurrentRegion, PiVal, Tau, False)
-            GetSpecificCV = GetSpecificCV + Pi17 ^ 2 / GetGammaPiPi(CurrentRegion, PiVal, Tau, False)
+            GetSpecificCV = GetSpecificCV + CV1 ^ 2 / GetGammaPiPi(CurrentRegion, PiVal, Tau, False)
         Case 2
             SetRegionInterpValues(CurrentRegion, 0)
             ' Regions 2 and 5 reduce by 1 MPa, so pi equals the pressure in MPa.
